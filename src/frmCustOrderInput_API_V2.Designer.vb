@@ -1,0 +1,91 @@
+Partial Class frmCustOrderInput_API_V2
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form 覆寫 Dispose 以清除元件清單。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    '為 Windows Form 設計工具的必要項
+    Private components As System.ComponentModel.IContainer
+
+    Private PrevResizeX As Long = 0
+    Private PrevResizeY As Long = 0
+
+    Dim timeAutoEnd As DateTime = Now
+    Dim intRowY As Integer = 1
+    Dim intRowchack As Integer = 1
+    Dim str明細缺 As String = "X"
+    Dim END1 As Boolean = False
+    Dim mydt平台商品, mydt2, mydt3, mydt4 As New DataTable
+    Dim dtP, dtS, dtO, dtOSave As New DataTable
+    Dim intErr As Integer = 0
+    Dim intRight As Integer = 0
+    Dim myDataFlag As Int16 = 1
+
+    Dim bolLast As Boolean = False
+    Dim dtOColDL As Object = 0, dtOCol編號 As Object = 1, dt0Col明細 As Object = 2, dt0Col訂購日期 As Object = 3,
+        dtOCol訂購人 As Object = 4, dt0Col訂購人行動電話 As Object = 5, dt0Col訂購人電話 As Object = 6,
+        dtOCol收件人 As Object = 7, dt0Col收件人行動電話 As Object = 8, dt0Col收件人電話 As Object = 9,
+        dtOCol郵遞區號 As Object = 10, dt0Col收件地址 As Object = 11, dt0Col服務員 As Object = 12,
+        dtOCol訂金 As Object = 13, dt0Col運費 As Object = 14, dt0Col折扣 As Object = 15,
+        dtOCol訂單備註 As Object = 16, dt0Col物流商 As Object = 17, dt0Col物流方式 As Object = 18,
+        dt0Col物流名稱 As Object = 23, dtOCol統一編號 As Object = 20, dt0Col發票抬頭 As Object = 21,
+        dt0Col顧客付款方式 As Object = 22, dt0Col顧客付款方式名稱 As Object = 19, dtOCol收件人EMail As Object = 24,
+        dt0Col預計出貨日 As Object = 25, dt0Col訂單單號 As Object = 26, dt0Col來源付款方式 As Object = 27,
+        dt0Col來源付款方式已關聯 As Object = 28, dt0Col來源貨運方式 As Object = 29, dt0Col來源貨運方式已關聯 As Object = 30,
+        dt0Col可能重複說明 As Short = 31, dt0Col顧客備註 As Object = 32, dt0ColtxtPS1 As Object = 33,
+        dt0Col物流備註1 As Object = 34, dt0Col物流備註2 As Object = 35, dt0ColChackFlag As Object = 36,
+        dt0Col日期時間 As Object = 37, dt0Col時間 As Object = 38, dt0Col貨運單號 As Object = 39
+    Dim dt0Col平台單號 As Short = 40, dt0Col平台代碼 As Short = 41, dt0Col平台顧客帳號 As Short = 42,
+        dt0Col系統備註 As Short = 43, dt0Col蝦幣 As Short = 44, dt0Col蝦皮折扣 As Short = 45,
+        dt0Col平台運費補貼給賣家 As Short = 46, dt0Col賣家優惠劵 As Short = 47
+    Dim dt0Col蝦皮優惠劵 As Short = 48, dtOCol可能重複訂單說明 As Short = 49, dt0Col可能重複報價單說明 As Short = 50,
+        dt0Col可能重複銷售單說明 As Short = 51, dt0Col行數 As Short = 52, dt0Col顧客付款總額 As Short = 53,
+        dt0Col訂單明細總額 As Short = 54, dt0ColEZ顧客編號 As Short = 55
+    Dim dtPColDLp As Object = 0, dtPCol編號 As Object = 1, dtPCol序號 As Object = 2, dtPCol商品代碼 As Object = 3,
+        dtPCol商品名稱 As Object = 4, dtPCol商品數量 As Object = 5, dtPCol商品單價 As Object = 6,
+        dtPCol組合商品 As Object = 7, dtPCol平台名稱 As Object = 8, dtPCol比對 As Object = 9,
+        dtPCol蝦皮商品代碼 As Object = 10, dtPCol蝦皮商品名稱 As Object = 11, dtPColitem_id As Object = 12,
+        dtPColvariation_id As Object = 13, dtPColEZ平台商品對應碼 As Object = 14, dtPCol商品金額 As Object = 15
+    Dim MaxCol As String = ""
+    Dim MaxColMsgErr As String = ""
+    Dim sA As String = MaxCol
+    Dim sAName As String = ""
+    Dim sB As String = MaxCol
+    Dim sBName As String = ""
+    Dim sC As String = MaxCol
+    Dim sCName As String = ""
+    Dim sD As String = MaxCol, sE As String = MaxCol, sF As String = MaxCol, sG As String = MaxCol,
+        sH As String = MaxCol, aI As String = MaxCol, bI As String = MaxCol, sI As String = MaxCol,
+        sJ As String = MaxCol, sK As String = MaxCol, sL As String = MaxCol, aM As String = MaxCol,
+        sM As String = MaxCol, sN As String = MaxCol, bO As String = MaxCol, aO As String = MaxCol,
+        sO As String = MaxCol, gO As String = MaxCol, lO As String = MaxCol, sP As String = MaxCol,
+        aQ As String = MaxCol, sQ As String = MaxCol, sR As String = MaxCol, sS As String = MaxCol,
+        sT As String = MaxCol, sU As String = MaxCol, sV As String = MaxCol, sW As String = MaxCol,
+        sX As String = MaxCol, sY As String = MaxCol, sZ As String = MaxCol
+    Dim G1 As String = MaxCol, G2 As String = MaxCol, G1Name As String = MaxCol, G2Name As String = MaxCol,
+        Z1 As String = MaxCol, Z2 As String = MaxCol, Z3 As String = MaxCol,
+        Z1Name As String = "", Z2Name As String = "", Z3Name As String = "",
+        Y1 As String = MaxCol, Y2 As String = MaxCol, Y3 As String = MaxCol,
+        XX As String = MaxCol, XXName As String = "", XX判斷文字 As String = ""
+    Dim myle_itemadd_權限 As Boolean = False
+    Public cell_1 As String = ""
+    Public cell_2 As String = ""
+
+    Dim myInfileFlag As String = ""
+    Dim myInfileCode As String = ""
+    Dim myFromName As String = ""
+    Dim my蝦皮商品轉入 As Boolean = False
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmItemGroup
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LinkHttpSelect As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkHttpCopy As System.Windows.Forms.LinkLabel
+    Friend WithEvents cmdHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LinkhttpHelp As System.Windows.Forms.LinkLabel
+    Friend WithEvents cmdInput As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TxtHttp As System.Windows.Forms.TextBox
+    Friend WithEvents Labeladdnew As System.Windows.Forms.Label
+    Friend WithEvents TxtC07 As System.Windows.Forms.TextBox
+    Friend WithEvents CSelect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Cquest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents txtC39 As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents txtC38 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents ComboC07 As System.Windows.Forms.ComboBox
+    Friend WithEvents AA03 As System.Windows.Forms.Label
+    Friend WithEvents txtPhoto As System.Windows.Forms.TextBox
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents lblC07 As System.Windows.Forms.Label
+    Friend WithEvents cmdUpdate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents G2D As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabelitemid As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdFirst As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdPrevious As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdNext As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdLast As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdCancel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CheckC27 As System.Windows.Forms.CheckBox
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents G1D As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents G1Image As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents TxtC30 As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents LabA02 As System.Windows.Forms.Label
+    Friend WithEvents TxtC01 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+End Class
