@@ -1,15 +1,6 @@
 Partial Public Class frmCustOrderInput
     Inherits System.Windows.Forms.Form
 
-    Dim dtPCol序號 As Object
-    Dim dtPCol商品代碼 As Object
-    Dim dtPCol商品名稱 As Object
-    Dim dtPCol商品數量 As Object
-    Dim dtPCol商品單價 As Object
-    Dim dtPCol組合商品 As Object
-    Dim dtPCol平台名稱 As Object
-    Dim dtPCol比對 As Object
-
     Private Sub ShowgvP(ByVal sNo As String, ByVal row_index As Integer, Optional ByVal ck_all As Boolean = False)
         ' Quotes are doubled so an order number containing an apostrophe still parses as a filter
         ' literal, e.g. O'1 becomes 編號='O''1'.

@@ -27,7 +27,11 @@ Partial Public Class frmCustOrderInput
 
     Dim bolLast As Boolean = False
 
+    'Define Column
+    '表 dt0Table*****************************************************
     ''' <summary>
+    ''' The prefixes dtO, with the letter O, and dt0, with a zero, are both
+    ''' used, so a text search for one prefix misses fields that use the other.
     ''' These values run without gaps from 0 to 32 here, and continue from 33 to 48 on the next Dim
     ''' as Short. A new index must take the next free number and must not reuse one.
     ''' </summary>
@@ -36,9 +40,10 @@ Partial Public Class frmCustOrderInput
     dt0Col收件人電話 As Object = 9, dtOCol郵遞區號 As Object = 10, dt0Col收件地址 As Object = 11, dt0Col服務員 As Object = 12, dtOCol訂金 As Object = 13, dt0Col運費 As Object = 14, dt0Col折扣 As Object = 15, dtOCol訂單備註 As Object = 16,
    dt0Col物流商 As Object = 17, dt0Col物流方式 As Object = 18, dt0Col物流名稱 As Object = 19, dtOCol統一編號 As Object = 20, dt0Col發票抬頭 As Object = 21, dt0Col顧客付款方式 As Object = 22, dt0Col顧客付款方式名稱 As Object = 23, dtOCol收件人EMail As Object = 24,
    dt0Col預計出貨日 As Object = 25, dtOCol貨運單號 As Object = 26, dtOColCkFlag As Object = 27, dtOCol平台單號 As Object = 28, dtOCol超商貨運店 As Object = 29, dtOCol超商收付金額 As Object = 30, dt0Col顧客備註 As Object = 31,
-   dt0ColtxtPS1 As Object = 32
+   dt0ColtxtPS1 As Object = 32 '物流備註
     Dim dtOCol可能重複訂單說明 As Short = 33, dt0Col可能重複報價單說明 As Short = 34, dt0Col可能重複銷售單說明 As Short = 35, dtOCol行數 As Short = 36, dt0Col訂單單號 As Short = 37, dt0ColEZ顧客編號 As Short = 38, dt0Col系統備註 As Short = 39, dt0Col明細總額 As Short = 40, dt0Col平台顧客帳號 As Short = 41,
    dt0Col時間 As Short = 42, dt0Col物流備註1 As Short = 43, dt0Col物流備註2 As Short = 44, dt0Col手機載具 As Short = 45, dt0Col蝦幣折抵 As Short = 46, dt0Col蝦皮優惠券 As Short = 47, dt0Col買家總支付金額 As Short = 48
+    '表 dtPTable*****************************************************
     ''' <summary>
     ''' These values run 0 to 10 and continue with 11 and 12 on the Dim below. A new index must take
     ''' 13.

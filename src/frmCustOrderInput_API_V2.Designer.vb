@@ -35,6 +35,72 @@ Partial Class frmCustOrderInput_API_V2
     Dim myDataFlag As Int16 = 1
 
     Dim bolLast As Boolean = False
+    '=頭檔編號==========
+    '頭檔編號-檔案欄序
+    '頭檔編號-儲存用
+    '==C==================
+    '依照輸入先後的資料前後關係判別：
+    '2017/10/31 暫時少「訂購日期」，直接等於「訂購日期1」
+    '2017/10/31 其他欄位指定時間格式，即為 時間加上60秒，得到的數值僅為累進不重複的數值，與時間無關
+    '訂購人
+    '2017/10/19 TEL拆為「行動TEL」、「市內TEL」
+    ''' <summary>
+    ''' This is the landline field for the orderer, next to the mobile field above it.
+    ''' </summary>
+    '2017/10/19 TEL拆為「行動TEL」、「市內TEL」
+    ''' <summary>
+    ''' This is the landline field for the recipient, next to the mobile field above it.
+    ''' </summary>
+    '運費
+    '在2017/5/30有紀錄「新增費用欄」測試，
+    '訂單匯入會匯「轉入客戶代碼：10001」的資料會有「關連」，其他則無
+    '所以看「_轉入客戶代碼：10001(固定值)」，來判斷另外的費用收款是否為：「運費」
+    '發票
+    '統一編號
+    '發票抬頭
+    '顧客付款方式
+    '顧客付款方式名稱
+    'EZ
+    '7-11C
+    '黑貓宅急便C
+    '=C case P==========
+    '這個不一定有資料，在判斷新增時 不須比對===============================
+    '======================================================================
+    '=========
+    ''' <summary>
+    ''' dt0Col日期時間 and dt0Col時間 are separate fields, so a date-time value and a time value are each
+    ''' tracked on their own.
+    ''' </summary>
+    '表頭DataGridView
+    '項目標號
+    '此項目是否刪除
+    '項目標號
+    '備註欄位
+    '我們訂單資料庫
+    '項目編號
+    '商品編號
+    '商品名稱
+    '數量
+    '單位金額
+    '數量
+    '沒關連的資料-沒有對應的資料表
+    '組合商品，註記用
+    '成本
+    '平台名稱
+    '訂單資料庫
+    '判斷是否有資料 (有：在本地端資料表中找到這個商品；無：表示本地端做沒有這個商品，亦不是訂組合商品)
+    '對方訂單資料庫
+    '編號
+    '蝦皮商品代碼-平台商品ID-SKU
+    '平台商品名稱-變更商品
+    ''' <summary>
+    ''' The name matches the item_id grid column.
+    ''' </summary>
+    '蝦皮商品選項-平台變種ID-variation_id是 model_id
+    '我們訂單資料庫
+    'EZSKU-平台商品名稱-EZ平台商品對應碼
+    '我們訂單資料庫
+    '商品金額
     Dim dtOColDL As Object = 0, dtOCol編號 As Object = 1, dt0Col明細 As Object = 2, dt0Col訂購日期 As Object = 3,
         dtOCol訂購人 As Object = 4, dt0Col訂購人行動電話 As Object = 5, dt0Col訂購人電話 As Object = 6,
         dtOCol收件人 As Object = 7, dt0Col收件人行動電話 As Object = 8, dt0Col收件人電話 As Object = 9,

@@ -10,12 +10,6 @@ Imports NPOI.HSSF.Record
 Partial Public Class frmCustOrderInput_API_momo
     Inherits System.Windows.Forms.Form
 
-    Dim dtOColDL, dtOCol訂購人, dt0Col訂購人行動電話, dt0Col訂購人電話, _
-        dt0Col物流商, dt0Col物流方式, dt0Col物流名稱, _
-        dt0Col顧客付款方式, dt0Col顧客付款方式名稱, _
-        dt0Col來源付款方式, dt0Col來源付款方式已關聯, _
-        dt0Col來源貨運方式, dt0Col來源貨運方式已關聯 As Object
-
     ''' <summary>
     ''' Clears the row filters on all three tables so each view shows every row again.
     ''' </summary>

@@ -6,9 +6,6 @@ Imports System.Security.Cryptography
 Partial Public Class frmCustOrderInput_API_momo
     Inherits System.Windows.Forms.Form
 
-    Private dtPCol商品代碼, dtPCol商品名稱, dtPCol商品數量, dtPCol商品單價, dtPCol組合商品, dtPCol平台名稱,
-            dtPCol比對 As Object
-
     Private Sub gvP_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellDoubleClick
         If gvP.RowCount <= 0 Then Return
         If gvP.CurrentCell.RowIndex < 0 Then Return
