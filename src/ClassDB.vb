@@ -1,11 +1,15 @@
-Imports System.Data.OleDb
+Imports System.Data.SqlClient
 
 Public Class ClassDB
 
-    Public Cn As New OleDbConnection
-    Public objCmd As New OleDbCommand
-    Public objAdapt As New OleDbDataAdapter
+    Public Cn As New SqlConnection
+    Public objCmd As New SqlCommand
+    Public objAdapt As New SqlDataAdapter
     Private strConnTemp As String
+
+    '會計科目：現金、應收帳款
+    Public puAC_Ce_現金 As String = "1111"
+    Public puAC_Ce_應收帳款 As String = "1191"
 
     Public Sub New(ByVal rDataBase As String)
         strConnTemp = rDataBase
@@ -43,6 +47,36 @@ Public Class ClassDB
             Open = False
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' 執行查詢並傳回資料表；失敗時 rErr 為錯誤訊息，傳回空的資料表。
+    ''' </summary>
+    Public Function GetDataTable(ByRef DB As ClassDB, ByVal rSql As String, ByRef rErr As String) As DataTable
+        Dim dt As New DataTable
+        Try
+            DB.objCmd.CommandText = rSql
+            DB.objAdapt.SelectCommand = DB.objCmd
+            DB.objAdapt.Fill(dt)
+            rErr = ""
+        Catch ex As Exception
+            rErr = ex.Message
+        End Try
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' 傳回查詢第一列第一欄的文字，沒有資料時傳回 ""；leMsg 為 True 時，錯誤會顯示訊息。
+    ''' </summary>
+    Public Function GetData(ByRef DB As ClassDB, ByVal rSql As String, Optional ByVal leMsg As Boolean = True) As String
+        Dim rErr As String = ""
+        Dim dt As DataTable = GetDataTable(DB, rSql, rErr)
+        If rErr <> "" Then
+            If leMsg Then MsgBox(rErr, MsgBoxStyle.OkOnly)
+            Return ""
+        End If
+        If dt.Rows.Count = 0 Then Return ""
+        Return dt.Rows(0)(0).ToString
     End Function
 
 End Class

@@ -49,4 +49,11 @@ Public Class ClassOrder
     Public dec運費 As Decimal = 0
     Public str平台單號 As String = ""
     Public str預計出貨日 As String = ""
+
+    ''' <summary>
+    ''' 訂單的購物車商品明細(一筆)。呼叫端(frmCustOrderInput_API_V2.10.vb)目前只宣告
+    ''' List(Of ClassOrder.order_add_items)，還沒有讀寫任何欄位，所以這裡沒有成員。
+    ''' </summary>
+    Public Class order_add_items
+    End Class
 End Class

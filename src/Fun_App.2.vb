@@ -146,7 +146,7 @@ Partial Module Fun_App
    ''' can pair gifts, and comptb from comp_set1 feeds both comp_set3 and comp_set5. The function
    ''' returns False with msgx set on failure.
    ''' </summary>
-   Function comp_start(ByRef mydt2 As DataTable, ByRef mydt3 As DataTable, ByRef DB As EZTSlogic.ClassDB, ByRef DataGridView1 As DataGridView, ByRef DataGridView2 As DataGridView, ByRef ComboC05 As ComboBox, ByVal ItemColImage As Integer, ByRef msgx As String, ByVal By倉庫代號 As String, Optional ByVal resetps As Boolean = False, Optional ByVal ps1 As Boolean = True, Optional ByRef re_msg As Boolean = False, Optional ByVal bydec匯率 As Decimal = 1) As Boolean
+   Function comp_start(ByRef mydt2 As DataTable, ByRef mydt3 As DataTable, ByRef DB As ClassDB, ByRef DataGridView1 As DataGridView, ByRef DataGridView2 As DataGridView, ByRef ComboC05 As ComboBox, ByVal ItemColImage As Integer, ByRef msgx As String, ByVal By倉庫代號 As String, Optional ByVal resetps As Boolean = False, Optional ByVal ps1 As Boolean = True, Optional ByRef re_msg As Boolean = False, Optional ByVal bydec匯率 As Decimal = 1) As Boolean
       ' An empty msgx with a False result means pairing is switched off, not that it failed.
       If PuC29 <> "Y" Then
          msgx = ""
@@ -247,7 +247,7 @@ Partial Module Fun_App
    ''' Loads every bundle rule that involves at least one unmarked item on the bill into comptb.
    ''' bingo1 and bingo2 start at 0 and 'N' as the unpaired state.
    ''' </summary>
-   Function comp_set1(ByRef mydt2 As DataTable, ByRef mydt3 As DataTable, ByRef comptb As DataTable, ByRef DB As EZTSlogic.ClassDB, ByRef msgx As String, ByVal bydec匯率 As Decimal) As Boolean
+   Function comp_set1(ByRef mydt2 As DataTable, ByRef mydt3 As DataTable, ByRef comptb As DataTable, ByRef DB As ClassDB, ByRef msgx As String, ByVal bydec匯率 As Decimal) As Boolean
       Dim projno As String = ""
       Dim qq As String = ""
       Dim mSql As String = ""

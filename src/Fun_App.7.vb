@@ -133,7 +133,7 @@ Module Fun_App1
 #End Region
 End Module
 Module Fun_App10
-    Function fun_whstock(ByRef DB As EZTSlogic.ClassDB, ByVal strType As String, ByVal strTable As String, ByVal leInto As Boolean, ByVal intpn As Integer, ByVal str單號 As String, ByVal str店號 As String, ByRef ErrMessage As String) As Boolean
+    Function fun_whstock(ByRef DB As ClassDB, ByVal strType As String, ByVal strTable As String, ByVal leInto As Boolean, ByVal intpn As Integer, ByVal str單號 As String, ByVal str店號 As String, ByRef ErrMessage As String) As Boolean
         Dim ObjLogic As EZTSlogic.Bislogic
         If intpn >= -1 And intpn <= 1 Then
         Else
@@ -151,8 +151,8 @@ Module Fun_App10
     End Function
 
 #Region "取得時間"
-    Function get_dayHms()
-        get_dayHms = FormatDay(Now, "yyyy/MM/dd HH:mm:ss")
+    Function dayHms()
+        dayHms = FormatDay(Now, "yyyy/MM/dd HH:mm:ss")
     End Function
 #End Region
 

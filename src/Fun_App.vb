@@ -318,4 +318,249 @@ Partial Module Fun_App
         End Try
         Return True
     End Function
+
+#Region "數值轉換(可為空值)"
+    '數值文字的格式：半形數字，可有前後空白、正負號、千分位(1,234.5)、小數點、科學記號(1E+05)
+    Private Const NumStyle_X As Globalization.NumberStyles = Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands
+
+    '是否為數值型別(Integer、Double、Decimal…)
+    Private Function IsNumType_X(ByVal INSER As Object) As Boolean
+        Select Case Type.GetTypeCode(INSER.GetType)
+            Case TypeCode.Byte, TypeCode.SByte, TypeCode.Int16, TypeCode.UInt16, TypeCode.Int32, TypeCode.UInt32,
+                 TypeCode.Int64, TypeCode.UInt64, TypeCode.Single, TypeCode.Double, TypeCode.Decimal
+                Return True
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' 是否為數值：Nothing、DBNull、空白、全形數字、文字都傳回 False。
+    ''' 例："12"、" 1,234.5 "、"-3"、"1E+05" 為 True；"１２"、"12元"、"" 為 False。
+    ''' </summary>
+    Public Function IsNumeric_X(ByVal INSER As Object) As Boolean
+        Dim dbl As Double = 0
+        Try
+            If INSER Is Nothing OrElse IsDBNull(INSER) Then Return False
+            If IsNumType_X(INSER) Then Return True
+            If Double.TryParse(INSER.ToString, NumStyle_X, Globalization.CultureInfo.InvariantCulture, dbl) Then
+                Return Not (Double.IsNaN(dbl) Or Double.IsInfinity(dbl))
+            End If
+        Catch ex As Exception
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' 轉成 Double：Nothing、DBNull、空白或不是數值時傳回 0(不會發生錯誤)。
+    ''' 例：CDBL_X(" 1,234.5 ") = 1234.5，CDBL_X(DBNull.Value) = 0，CDBL_X("abc") = 0。
+    ''' </summary>
+    Public Function CDBL_X(ByVal INSER As Object) As Double
+        Dim dbl As Double = 0
+        Try
+            If INSER Is Nothing OrElse IsDBNull(INSER) Then Return 0
+            If IsNumType_X(INSER) Then Return Convert.ToDouble(INSER)
+            If IsNumeric_X(INSER) Then
+                Double.TryParse(INSER.ToString, NumStyle_X, Globalization.CultureInfo.InvariantCulture, dbl)
+                Return dbl
+            End If
+        Catch ex As Exception
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' 轉成 Decimal：Nothing、DBNull、空白、不是數值或超出 Decimal 範圍時傳回 0(不會發生錯誤)。
+    ''' 例：DEC_X("1,234.50") = 1234.5D，DEC_X("") = 0D。
+    ''' </summary>
+    Public Function DEC_X(ByVal INSER As Object) As Decimal
+        Dim dec As Decimal = 0
+        Try
+            If INSER Is Nothing OrElse IsDBNull(INSER) Then Return 0
+            If IsNumType_X(INSER) Then Return Convert.ToDecimal(INSER)
+            If Not IsNumeric_X(INSER) Then Return 0
+            If Decimal.TryParse(INSER.ToString, NumStyle_X, Globalization.CultureInfo.InvariantCulture, dec) Then
+                Return dec
+            End If
+            '科學記號等 Decimal 讀不到的寫法，先轉 Double 再轉
+            Return Convert.ToDecimal(CDBL_X(INSER))
+        Catch ex As Exception
+        End Try
+        Return 0
+    End Function
+#End Region
+
+#Region "網頁"
+    ''' <summary>
+    ''' 用系統預設的瀏覽器開啟網址(http/https；www. 開頭自動加 http://)。
+    ''' 網址空白、格式不對或開啟失敗時傳回 False；leMsg 為 True 時才顯示錯誤訊息(目前呼叫者都傳 False，打不開時不打擾使用者)。
+    ''' </summary>
+    Public Function GetWeb(ByVal strUrl As String, Optional ByVal leMsg As Boolean = False) As Boolean
+        Dim strErr As String = ""
+        Dim myUri As Uri = Nothing
+        Try
+            strUrl = Trim(strUrl)
+            If strUrl.StartsWith("www.", StringComparison.OrdinalIgnoreCase) Then strUrl = "http://" & strUrl
+            If strUrl = "" Then
+                strErr = fw("沒有網址，無法開啟網頁。")
+            ElseIf Not Uri.TryCreate(strUrl, UriKind.Absolute, myUri) OrElse
+                   (myUri.Scheme <> Uri.UriSchemeHttp And myUri.Scheme <> Uri.UriSchemeHttps) Then
+                strErr = fw("網址格式錯誤，無法開啟網頁:") & strUrl
+            Else
+                Dim psi As New ProcessStartInfo(myUri.AbsoluteUri)
+                psi.UseShellExecute = True
+                Process.Start(psi)
+                Return True
+            End If
+        Catch ex As Exception
+            strErr = fw("無法開啟網頁:") & strUrl & strNewLine & ex.Message
+        End Try
+        If leMsg Then MsgBox_fw(strErr, MsgBoxStyle.OkOnly, "")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' 下載網頁(MyWebClient，逾時 5 秒)，傳回 strStart 與其後第一個 strEnd 之間的文字(不分大小寫，去頭尾空白、HTML 字元解碼)。
+    ''' 說明頁(frmHelp)用來取出頁面中的連結：get_webdata(cHttpHelp &amp; "B-02.htm", "&lt;a href=""", """ target=")，
+    ''' 取到的相對網址會依網頁位址轉成完整網址。下載失敗、找不到標記時傳回 ""，不會發生錯誤。
+    ''' </summary>
+    Public Function get_webdata(ByVal strUrl As String, ByVal strStart As String, ByVal strEnd As String) As String
+        Dim strHtml As String = ""
+        Dim strGet As String = ""
+        Dim i As Integer, j As Integer
+        Try
+            strUrl = Trim(strUrl)
+            If strUrl = "" Or (strStart & "") = "" Or (strEnd & "") = "" Then Return ""
+
+            Using wc As New MyWebClient(5000)
+                Dim bytData() As Byte = wc.DownloadData(strUrl)
+                strHtml = get_webdata_Text(bytData, wc.ResponseHeaders)
+            End Using
+
+            i = strHtml.IndexOf(strStart, StringComparison.OrdinalIgnoreCase)
+            If i < 0 Then Return ""
+            i = i + strStart.Length
+            j = strHtml.IndexOf(strEnd, i, StringComparison.OrdinalIgnoreCase)
+            If j < 0 Then Return ""
+            strGet = System.Net.WebUtility.HtmlDecode(strHtml.Substring(i, j - i)).Trim
+            If strGet = "" Then Return ""
+
+            '相對網址(例 teach/B-02.html)依網頁位址轉成完整網址
+            Dim uriGet As Uri = Nothing
+            If Not (Uri.TryCreate(strGet, UriKind.Absolute, uriGet) AndAlso
+                    (uriGet.Scheme = Uri.UriSchemeHttp Or uriGet.Scheme = Uri.UriSchemeHttps)) Then
+                If Uri.TryCreate(New Uri(strUrl), strGet, uriGet) Then strGet = uriGet.AbsoluteUri
+            End If
+            Return strGet
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    '網頁位元組轉文字：依回應標頭或 meta 的 charset，沒有指定時用 UTF-8
+    Private Function get_webdata_Text(ByVal bytData() As Byte, ByVal headers As System.Net.WebHeaderCollection) As String
+        Dim strCharset As String = ""
+        Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
+        Dim m As System.Text.RegularExpressions.Match
+        If bytData Is Nothing OrElse bytData.Length = 0 Then Return ""
+        Try
+            If headers IsNot Nothing Then
+                m = System.Text.RegularExpressions.Regex.Match(headers("Content-Type") & "", "charset\s*=\s*[""']?([\w\-]+)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If m.Success Then strCharset = m.Groups(1).Value
+            End If
+            If strCharset = "" Then
+                Dim strHead As String = System.Text.Encoding.ASCII.GetString(bytData, 0, Math.Min(bytData.Length, 4096))
+                m = System.Text.RegularExpressions.Regex.Match(strHead, "charset\s*=\s*[""']?([\w\-]+)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If m.Success Then strCharset = m.Groups(1).Value
+            End If
+            If strCharset <> "" Then enc = System.Text.Encoding.GetEncoding(strCharset)
+        Catch ex As Exception
+            enc = System.Text.Encoding.UTF8
+        End Try
+        Return enc.GetString(bytData)
+    End Function
+#End Region
+
+#Region "明細編輯"
+    ''' <summary>
+    ''' 結束 mydt2(服務)、mydt3(商品)各列尚未完成的編輯(DataRow.EndEdit)，之後讀到的都是已確定的值。
+    ''' </summary>
+    Public Sub end_edit_mydt(ByRef mydt2 As DataTable, ByRef mydt3 As DataTable)
+        For Each tb As DataTable In New DataTable() {mydt2, mydt3}
+            If tb Is Nothing Then Continue For
+            For Each dr As DataRow In tb.Rows
+                If dr.RowState <> DataRowState.Deleted AndAlso dr.RowState <> DataRowState.Detached Then
+                    If dr.HasVersion(DataRowVersion.Proposed) Then dr.EndEdit()
+                End If
+            Next
+        Next
+    End Sub
+#End Region
+
+#Region "平台單號重複檢查"
+    ''' <summary>
+    ''' 確認是否已有訂單(只比對平台單號 TBB009L.C89，狀態 C45 為 '1'、'3')。
+    ''' 有重複時 msgx 為提示文字，沒有時為 ""；平台單號空白不檢查。傳回 True 表示檢查完成，查詢失敗時 False、msgx 為錯誤訊息。
+    ''' </summary>
+    Public Function frmGet_doubleTBB009L_訂單S(ByVal by平台單號 As String, ByRef msgx As String) As Boolean
+        Dim strExc1 As String = ""
+        msgx = ""
+        If Trim(by平台單號) = "" Then Return True
+        strExc1 = " select top 1 A01 from TBB009L"
+        strExc1 &= " where C45 in('1','3')"
+        strExc1 &= String.Format(" and C89={0}", SqlInsert(by平台單號, False))
+        strExc1 &= " and C89<>''"
+        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+                "平台單號:" & by平台單號 & " " &
+                "已有訂單,重覆匯入."), msgx)
+    End Function
+
+    ''' <summary>
+    ''' 確認是否已有銷單(只比對平台單號 TBB009L.C89，狀態 C45 = '3')。傳回值與 msgx 同 frmGet_doubleTBB009L_訂單S。
+    ''' </summary>
+    Public Function frmGet_doubleTBB009L_銷售S(ByVal by平台單號 As String, ByRef msgx As String) As Boolean
+        Dim strExc1 As String = ""
+        msgx = ""
+        If Trim(by平台單號) = "" Then Return True
+        strExc1 = " select top 1 A01 from TBB009L"
+        strExc1 &= " where C45='3'"
+        strExc1 &= String.Format(" and C89={0}", SqlInsert(by平台單號, False))
+        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+                "平台單號:" & by平台單號 & "" &
+                "已有銷單,重覆匯入."), msgx)
+    End Function
+
+    ''' <summary>
+    ''' 確認是否已有報價單(只比對平台單號 TBB009L.C89，報價單 C48 不空白)。傳回值與 msgx 同 frmGet_doubleTBB009L_訂單S。
+    ''' </summary>
+    Public Function frmGet_doubleTBB009L_報價S(ByVal by平台單號 As String, ByRef msgx As String) As Boolean
+        Dim strExc1 As String = ""
+        msgx = ""
+        If Trim(by平台單號) = "" Then Return True
+        strExc1 = " select top 1 A01 from TBB009L"
+        strExc1 &= String.Format(" where C89={0}", SqlInsert(by平台單號, False))
+        strExc1 &= " and C48<>''"
+        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+                "平台單號:" & by平台單號 & "" &
+                "已有報價單,重覆匯入."), msgx)
+    End Function
+
+    '執行重複檢查的查詢：有資料時 msgx = msg1
+    Private Function frmGet_doubleTBB009L_S(ByVal strExc1 As String, ByVal msg1 As String, ByRef msgx As String) As Boolean
+        Dim strErr As String = ""
+        Dim dt As DataTable
+        msgx = ""
+        Try
+            dt = AdoConn1.GetDataTable(AdoConn1, strExc1, strErr)
+            If strErr <> "" Then
+                msgx = Fun_frmAuto.fw(strErr)
+                Return False
+            End If
+            If dt.Rows.Count > 0 Then msgx = msg1
+            Return True
+        Catch ex As Exception
+            msgx = Fun_frmAuto.fw(Err.Description)
+            Return False
+        End Try
+    End Function
+#End Region
 End Module

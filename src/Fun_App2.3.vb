@@ -6,7 +6,7 @@ Partial Module Fun_App2
     ''' writes nothing and still returns True. ref訂單單號 receives the order number in both modes.
     ''' An exception inside the save puts the error text in cMsg and returns False.
     ''' </summary>
-    Function QuotationIn(ByRef formx As Form, ByRef cMsg As String, ByRef AdoConn1 As EZTSlogic.ClassDB, ByRef myDataFlag As Int16, _
+    Function QuotationIn(ByRef formx As Form, ByRef cMsg As String, ByRef AdoConn1 As ClassDB, ByRef myDataFlag As Int16, _
                           ByRef cNo As String, ByRef add1 As String, ByRef ref訂單單號 As String) As Boolean
 
         '----參數說明---

@@ -475,5 +475,201 @@ Partial Module Fun_App2
         Return True
     End Function
 
+#Region "組合商品明細"
+    ''' <summary>
+    ''' 檢查商品代碼清單 strItemList(SqlInsert 加好引號、逗號分隔，例 'A001','A002')：
+    ''' 每個代碼都要在 TBA011 且不是組合品(C51 空白)。全部正確傳回 ""，否則傳回錯誤訊息並列出有問題的代碼；查詢失敗時傳回錯誤訊息。
+    ''' </summary>
+    Public Function fun_chackItemNotGRItem(ByRef DB As ClassDB, ByVal strItemList As String) As String
+        Dim lstItem As New List(Of String)
+        Dim strSQL As String = ""
+        Dim strErr As String = ""
+        Dim str不存在 As String = ""
+        Dim str組合品 As String = ""
+        Dim dt As DataTable
+        Dim dicItem As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
+        Try
+            '拆回代碼(引號內 '' 為一個單引號)；沒有引號時以逗號分開
+            For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(strItemList & "", "'((?:[^']|'')*)'")
+                lstItem.Add(m.Groups(1).Value.Replace("''", "'"))
+            Next
+            If lstItem.Count = 0 Then lstItem.AddRange(Split(strItemList & "", ","))
+            lstItem = lstItem.Select(Function(x) x.Trim).Where(Function(x) x <> "").Distinct(StringComparer.OrdinalIgnoreCase).ToList
+            If lstItem.Count = 0 Then Return ""
+
+            strSQL = " select A01," & Ft_IIF_Isnull("C51", "''") & " as C51 from TBA011"
+            strSQL &= " where A01 in(" & String.Join(",", lstItem.Select(Function(x) SqlInsert(x, False))) & ")"
+            dt = DB.GetDataTable(DB, strSQL, strErr)
+            If strErr <> "" Then Return strErr
+            For Each dr As DataRow In dt.Rows
+                dicItem(Trim(dr("A01"))) = Trim(dr("C51"))
+            Next
+
+            For Each strItem As String In lstItem
+                If Not dicItem.ContainsKey(strItem) Then
+                    str不存在 &= strItem & ","
+                ElseIf dicItem(strItem) <> "" Then
+                    str組合品 &= strItem & ","
+                End If
+            Next
+        Catch ex As Exception
+            Return Err.Description
+        End Try
+
+        Dim strMsg As String = ""
+        If str不存在 <> "" Then
+            strMsg = "錯誤!!商品代碼 " & str不存在.TrimEnd(","c) & " 不存在，無法存檔!!"
+        End If
+        If str組合品 <> "" Then
+            If strMsg <> "" Then strMsg &= strNewLine
+            strMsg &= "錯誤!!商品代碼 " & str組合品.TrimEnd(","c) & " 是組合商品，不可當一般商品存檔!!"
+        End If
+        Return strMsg
+    End Function
+
+    ''' <summary>
+    ''' 組合商品(mydt4：mydt3 中 C17 有值的列，C01 組合品代碼、C02 數量、C03 單價、C04 金額、C05 人員、C06 折扣、C13、C18 G2Flag、C22)
+    ''' 寫入暫存表的 SQL 加到 sbSQL(由呼叫者執行，跟著同一批交易)：
+    ''' 1. 每個組合品一列寫入 Ft_TableTemp("TBB011" &amp; by組合表 &amp; "Temp")，欄位 LangTBHand("TBB011" &amp; by組合表)，序號 A03 由 1 起算；
+    ''' 2. 組合明細(TBA011GRIT：A01 組合品、C01 商品、C02 每組數量)展開成一般商品列寫入 Ft_TableTemp("TBB011" &amp; by商品表 &amp; "Temp")，
+    '''    序號接著 j1，數量 = 組合品數量 × 每組數量，金額依商品原價(TBA011.C09)比例分攤組合品金額(原價都是 0 時依數量)，尾差放最後一項，
+    '''    C17 記錄所屬組合品的序號(組合表的 A03)，所以單頭合計(加總商品暫存表 C04)含組合品金額，庫存也依組合明細過帳。
+    ''' mydt4 是倒序放入的(InsertAt 0)，這裡由最後一列往前處理，回復畫面上的順序。
+    ''' 有寫入時 mychk = True，j1 為下一個商品序號；組合明細只有商品，by服務表 與 j(服務序號)不變。
+    ''' 組合品沒有設定組合明細、或明細商品不存在時發生錯誤(Err.Raise)，由呼叫者的 Catch 接到。
+    ''' 組合明細以 AdoConn1(呼叫者傳入的同一個連線)讀取。
+    ''' </summary>
+    Public Sub OrderIn_DtillUpdate_mydt4_ALL_TEST(ByVal byA01 As String, ByVal byA02 As String,
+                                                 ByVal by組合表 As String, ByVal by服務表 As String, ByVal by商品表 As String,
+                                                 ByRef mychk As Boolean, ByRef j As Integer, ByRef j1 As Integer,
+                                                 ByRef mydt4 As DataTable, ByRef sbSQL As System.Text.StringBuilder)
+        Dim strSQL As String = ""
+        Dim strErr As String = ""
+        Dim strGR表 As String = Ft_TableTemp("TBB011" & by組合表 & "Temp")
+        Dim strGR欄 As String = LangTBHand("TBB011" & by組合表)
+        Dim strL表 As String = Ft_TableTemp("TBB011" & by商品表 & "Temp")
+        Dim strL欄 As String = LangTBHand("TBB011" & by商品表)
+        Dim intGR As Integer = 1        '組合表序號
+        Dim intRd As Integer = Math.Max(intRound, 0)
+        Dim lst組合品 As New List(Of String)
+        Dim dtGR As DataTable
+
+        If mydt4 Is Nothing OrElse mydt4.Rows.Count = 0 Then Exit Sub
+
+        For i As Integer = mydt4.Rows.Count - 1 To 0 Step -1
+            Dim str組合品 As String = Trim(mydt4.Rows(i)("C01"))
+            If str組合品 <> "" AndAlso Not lst組合品.Contains(str組合品) Then lst組合品.Add(str組合品)
+        Next
+        If lst組合品.Count = 0 Then Exit Sub
+
+        '組合明細(商品原價用來分攤金額)
+        strSQL = " select a.A01,a.C01," & Ft_IIF_Isnull("a.C02", "1") & " as C02,b.A01 as ItemA01," & Ft_IIF_Isnull("b.C09", "0") & " as C09"
+        strSQL &= " from TBA011GRIT a left join TBA011 b on a.C01=b.A01"
+        strSQL &= " where a.A01 in(" & String.Join(",", lst組合品.Select(Function(x) SqlInsert(x, False))) & ")"
+        strSQL &= " order by a.A01,a.C01"
+        dtGR = AdoConn1.GetDataTable(AdoConn1, strSQL, strErr)
+        If strErr <> "" Then
+            Err.Description = strErr
+            Err.Raise(1)
+        End If
+
+        For i As Integer = mydt4.Rows.Count - 1 To 0 Step -1
+            Dim dr As DataRow = mydt4.Rows(i)
+            Dim str組合品 As String = Trim(dr("C01"))
+            If str組合品 = "" Then Continue For
+
+            Dim dec數量 As Decimal = DEC_X(dr("C02"))
+            Dim dec金額 As Decimal = DEC_X(dr("C04"))
+            Dim strC22 As String = ""
+            If mydt4.Columns.IndexOf("C22") >= 0 Then strC22 = dr("C22") & ""
+
+            Dim drItems() As DataRow = dtGR.Select("A01=" & SqlInsert(str組合品, False))
+            If drItems.Length = 0 Then
+                Err.Description = "錯誤!!組合商品 " & str組合品 & " 沒有設定組合明細，無法存檔!!"
+                Err.Raise(1)
+            End If
+            For Each drI As DataRow In drItems
+                If Trim(drI("ItemA01")) = "" Then
+                    Err.Description = "錯誤!!組合商品 " & str組合品 & " 的組合明細 " & Trim(drI("C01")) & " 不存在於商品資料，無法存檔!!"
+                    Err.Raise(1)
+                End If
+            Next
+
+            '組合品本身
+            sbSQL.AppendLine(fun_TBB011Insert(strGR表, strGR欄, byA01, byA02, intGR, str組合品, dr("C02") & "", dr("C03") & "", dr("C04") & "",
+                                              dr("C05") & "", dr("C06") & "", "", dr("C13") & "", "", dr("C18") & "", strC22))
+
+            '組合明細：數量與分攤金額
+            Dim dec每組() As Decimal = drItems.Select(Function(x) DEC_X(x("C02"))).ToArray
+            Dim dec比重() As Decimal = drItems.Select(Function(x) DEC_X(x("C09")) * DEC_X(x("C02"))).ToArray
+            If dec比重.Sum = 0 Then dec比重 = dec每組.ToArray
+            Dim dec總比重 As Decimal = dec比重.Sum
+            Dim dec已分攤 As Decimal = 0
+            For k As Integer = 0 To drItems.Length - 1
+                Dim decQty As Decimal = dec數量 * dec每組(k)
+                Dim decAmt As Decimal
+                If k = drItems.Length - 1 Then
+                    decAmt = dec金額 - dec已分攤
+                ElseIf dec總比重 <> 0 Then
+                    decAmt = Math.Round(dec金額 * dec比重(k) / dec總比重, intRd, MidpointRounding.AwayFromZero)
+                Else
+                    decAmt = 0
+                End If
+                dec已分攤 += decAmt
+                Dim decPrice As Decimal = 0
+                If decQty <> 0 Then decPrice = Math.Round(decAmt / decQty, 4, MidpointRounding.AwayFromZero)
+
+                sbSQL.AppendLine(fun_TBB011Insert(strL表, strL欄, byA01, byA02, j1, Trim(drItems(k)("C01")),
+                                                  decQty.ToString(Globalization.CultureInfo.InvariantCulture),
+                                                  decPrice.ToString(Globalization.CultureInfo.InvariantCulture),
+                                                  decAmt.ToString(Globalization.CultureInfo.InvariantCulture),
+                                                  dr("C05") & "", "100", "【" & fw("組合品") & ":" & str組合品 & "】", dr("C13") & "",
+                                                  intGR.ToString, dr("C18") & "", ""))
+                j1 = j1 + 1
+            Next
+
+            intGR = intGR + 1
+            mychk = True
+        Next
+    End Sub
+
+    '訂單商品/組合品明細暫存表的 insert，值的順序依 LangTBHand("TBB011L")：
+    'A01,A02,A03,C01,C02,C03,C04,C05,C06,C07,C08,C10,C11,C12,C13,C14,C15,C16,C17,C18,C19,C20,C21,C22,C23,C24,C25
+    Private Function fun_TBB011Insert(ByVal strTable As String, ByVal strCols As String, ByVal byA01 As String, ByVal byA02 As String,
+                                      ByVal intA03 As Integer, ByVal strC01 As String, ByVal strC02 As String, ByVal strC03 As String,
+                                      ByVal strC04 As String, ByVal strC05 As String, ByVal strC06 As String, ByVal strC11 As String,
+                                      ByVal strC13 As String, ByVal strC17 As String, ByVal strC18 As String, ByVal strC22 As String) As String
+        Dim SqlStr As String
+        SqlStr = " insert into " & strTable & " (" & strCols & ") values ("
+        SqlStr = SqlStr & SqlInsert(byA01, False) & ","
+        SqlStr = SqlStr & SqlInsert(byA02, False) & ","
+        SqlStr = SqlStr & SqlInsert(intA03, True) & ","
+        SqlStr = SqlStr & SqlInsert(strC01, False) & ","
+        SqlStr = SqlStr & SqlInsert(strC02, True) & ","
+        SqlStr = SqlStr & SqlInsert(strC03, True) & ","
+        SqlStr = SqlStr & SqlInsert(strC04, True) & ","
+        SqlStr = SqlStr & SqlInsert(strC05, False) & ","
+        SqlStr = SqlStr & SqlInsert(strC06, True) & ","
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C07
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C08
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C10
+        SqlStr = SqlStr & SqlInsert(strC11, False) & ","
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C12
+        SqlStr = SqlStr & SqlInsert(strC13, False) & ","
+        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C14
+        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C15
+        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C16
+        SqlStr = SqlStr & SqlInsert(strC17, False) & ","
+        SqlStr = SqlStr & SqlInsert(strC18, False) & ","   'G2Flag
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C19
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C20
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C21
+        SqlStr = SqlStr & SqlInsert(strC22, False) & ","
+        SqlStr = SqlStr & SqlInsert("", False) & ","       'C23
+        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C24
+        SqlStr = SqlStr & SqlInsert("0", True) & ")"       'C25
+        Return SqlStr
+    End Function
+#End Region
 End Module

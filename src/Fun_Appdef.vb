@@ -571,7 +571,7 @@ Module Fun_Appdef
     ''各單據檢查售價不可低價於平均成本
     ''各單儲存需要檢查. 刪除不檢查
 
-    Function fun_售價_員工價_chack(ByRef DB As EZTSlogic.ClassDB, ByVal str單號 As String _
+    Function fun_售價_員工價_chack(ByRef DB As ClassDB, ByVal str單號 As String _
                          , ByVal str單據tb As String, ByRef referrmsg As String) As Boolean
 
 

@@ -16,7 +16,7 @@ Partial Public Class frmCustOrderInput
                     Case dtPCol商品代碼
                         Dim dtbase As New DataTable
                         AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 " &
-                        "where A01=? "
+                        "where A01=@A01 "
                         AdoConn1.objCmd.Parameters.Clear()
                         AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                         AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd

@@ -54,9 +54,7 @@ Partial Public Class frmCustOrderInput2
                 ' The command object is shared, so parameters are cleared before and after and no
                 ' other query inherits them.
                 AdoConn1.objCmd.Parameters.Clear()
-                ' OleDb binds "?" placeholders by position, so the parameter name is not used for
-                ' matching.
-                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=? "
+                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=@A01 "
                 AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                 AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
                 AdoConn1.objAdapt.Fill(dt)

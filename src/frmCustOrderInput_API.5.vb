@@ -89,9 +89,9 @@ Partial Public Class frmCustOrderInput_API
                 Exit Sub
             Case dtPCol商品代碼
                 Dim tmp1 As New System.Data.DataTable
-                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=? "
+                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=@A01 "
                 AdoConn1.objCmd.Parameters.Clear()
-                AdoConn1.objCmd.Parameters.AddWithValue("?", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
+                AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                 AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
                 AdoConn1.objAdapt.Fill(tmp1)
                 ' The command object is shared, so parameters are cleared to keep them from

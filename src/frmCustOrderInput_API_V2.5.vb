@@ -101,9 +101,7 @@ Partial Public Class frmCustOrderInput_API_V2
                     Call RestMaoney()
                 Case dtPCol商品代碼
                     Dim dtC As New DataTable
-                    ' OleDb binds "?" placeholders by position, so the "@A01" name has no effect.
-                    ' Only the order of Add calls matters.
-                    AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=? "
+                    AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=@A01 "
                     AdoConn1.objCmd.Parameters.Clear()
                     AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                     AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd

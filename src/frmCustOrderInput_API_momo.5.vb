@@ -116,11 +116,9 @@ Partial Public Class frmCustOrderInput_API_momo
             Case dtPCol商品代碼
                 Dim xGrp As New DataTable
 
-                ' OleDb parameters are positional, so the "A01" name is ignored and only the order
-                ' of the "?" marks matters.
-                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=? "
+                AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=@A01 "
                 AdoConn1.objCmd.Parameters.Clear()
-                AdoConn1.objCmd.Parameters.AddWithValue("A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
+                AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                 AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
                 AdoConn1.objAdapt.Fill(xGrp)
                 ' Parameters are cleared after the fill so the next caller gets an empty

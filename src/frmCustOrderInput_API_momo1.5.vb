@@ -98,11 +98,9 @@ Partial Public Class frmCustOrderInput_API_momo1
                     End If
                 Case dtPCol商品代碼
                     Dim da As New DataTable
-                    ' OleDb binds "?" placeholders by position, so the order of added parameters
-                    ' matters, not their names.
-                    AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=? "
+                    AdoConn1.objCmd.CommandText = "select A01,C01,C51 from TBA011 where A01=@A01 "
                     AdoConn1.objCmd.Parameters.Clear()
-                    AdoConn1.objCmd.Parameters.AddWithValue("A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
+                    AdoConn1.objCmd.Parameters.AddWithValue("@A01", gvP.Item(dtPCol商品代碼, e.RowIndex).Value.ToString.Trim)
                     AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
                     Try
                         AdoConn1.objAdapt.Fill(da)

@@ -22,29 +22,212 @@ Partial Class frmMenu
     '請不要使用程式碼編輯器進行修改。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.ComboShop = New System.Windows.Forms.ComboBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.ComboType = New System.Windows.Forms.ComboBox()
         Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel()
+        Me.btnItemQuest = New System.Windows.Forms.Button()
+        Me.btnPhraseTBA014 = New System.Windows.Forms.Button()
+        Me.btnPhraseTBB009AC = New System.Windows.Forms.Button()
+        Me.btnGetHelp = New System.Windows.Forms.Button()
+        Me.btnLoadImage = New System.Windows.Forms.Button()
+        Me.btnHelp = New System.Windows.Forms.Button()
+        Me.btnCustOrderSet = New System.Windows.Forms.Button()
+        Me.btnCustOrderSet4 = New System.Windows.Forms.Button()
+        Me.btnCustOrderSet5 = New System.Windows.Forms.Button()
+        Me.btnHelpDB = New System.Windows.Forms.Button()
+        Me.LabMsg = New System.Windows.Forms.Label()
+        Me.Panel1.SuspendLayout()
+        Me.FlowLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.Label1)
+        Me.Panel1.Controls.Add(Me.ComboShop)
+        Me.Panel1.Controls.Add(Me.Label2)
+        Me.Panel1.Controls.Add(Me.ComboType)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(560, 64)
+        Me.Panel1.TabIndex = 0
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 12)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(29, 12)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "商店"
+        '
+        'ComboShop
+        '
+        Me.ComboShop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboShop.Location = New System.Drawing.Point(80, 8)
+        Me.ComboShop.Name = "ComboShop"
+        Me.ComboShop.Size = New System.Drawing.Size(260, 20)
+        Me.ComboShop.TabIndex = 1
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(12, 38)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(53, 12)
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "匯入類型"
+        '
+        'ComboType
+        '
+        Me.ComboType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboType.Location = New System.Drawing.Point(80, 34)
+        Me.ComboType.Name = "ComboType"
+        Me.ComboType.Size = New System.Drawing.Size(260, 20)
+        Me.ComboType.TabIndex = 3
         '
         'FlowLayoutPanel1
         '
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemQuest)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnPhraseTBA014)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnPhraseTBB009AC)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnGetHelp)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnLoadImage)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnHelp)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet4)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet5)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 0)
+        Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
         Me.FlowLayoutPanel1.Padding = New System.Windows.Forms.Padding(8)
-        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(520, 360)
-        Me.FlowLayoutPanel1.TabIndex = 0
+        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(560, 274)
+        Me.FlowLayoutPanel1.TabIndex = 1
+        '
+        'btnItemQuest
+        '
+        Me.btnItemQuest.Name = "btnItemQuest"
+        Me.btnItemQuest.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemQuest.TabIndex = 0
+        Me.btnItemQuest.Text = "商品查詢"
+        Me.btnItemQuest.UseVisualStyleBackColor = True
+        '
+        'btnPhraseTBA014
+        '
+        Me.btnPhraseTBA014.Name = "btnPhraseTBA014"
+        Me.btnPhraseTBA014.Size = New System.Drawing.Size(120, 40)
+        Me.btnPhraseTBA014.TabIndex = 1
+        Me.btnPhraseTBA014.Text = "服務類別"
+        Me.btnPhraseTBA014.UseVisualStyleBackColor = True
+        '
+        'btnPhraseTBB009AC
+        '
+        Me.btnPhraseTBB009AC.Name = "btnPhraseTBB009AC"
+        Me.btnPhraseTBB009AC.Size = New System.Drawing.Size(120, 40)
+        Me.btnPhraseTBB009AC.TabIndex = 2
+        Me.btnPhraseTBB009AC.Text = "付款方式"
+        Me.btnPhraseTBB009AC.UseVisualStyleBackColor = True
+        '
+        'btnGetHelp
+        '
+        Me.btnGetHelp.Name = "btnGetHelp"
+        Me.btnGetHelp.Size = New System.Drawing.Size(120, 40)
+        Me.btnGetHelp.TabIndex = 3
+        Me.btnGetHelp.Text = "人員查詢"
+        Me.btnGetHelp.UseVisualStyleBackColor = True
+        '
+        'btnLoadImage
+        '
+        Me.btnLoadImage.Name = "btnLoadImage"
+        Me.btnLoadImage.Size = New System.Drawing.Size(120, 40)
+        Me.btnLoadImage.TabIndex = 4
+        Me.btnLoadImage.Text = "檢視圖片"
+        Me.btnLoadImage.UseVisualStyleBackColor = True
+        '
+        'btnHelp
+        '
+        Me.btnHelp.Name = "btnHelp"
+        Me.btnHelp.Size = New System.Drawing.Size(120, 40)
+        Me.btnHelp.TabIndex = 5
+        Me.btnHelp.Text = "教學說明"
+        Me.btnHelp.UseVisualStyleBackColor = True
+        '
+        'btnCustOrderSet
+        '
+        Me.btnCustOrderSet.Name = "btnCustOrderSet"
+        Me.btnCustOrderSet.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderSet.TabIndex = 6
+        Me.btnCustOrderSet.Text = "自訂欄位順序"
+        Me.btnCustOrderSet.UseVisualStyleBackColor = True
+        '
+        'btnCustOrderSet4
+        '
+        Me.btnCustOrderSet4.Name = "btnCustOrderSet4"
+        Me.btnCustOrderSet4.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderSet4.TabIndex = 7
+        Me.btnCustOrderSet4.Text = "訂單助手設定"
+        Me.btnCustOrderSet4.UseVisualStyleBackColor = True
+        '
+        'btnCustOrderSet5
+        '
+        Me.btnCustOrderSet5.Name = "btnCustOrderSet5"
+        Me.btnCustOrderSet5.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderSet5.TabIndex = 8
+        Me.btnCustOrderSet5.Text = "庫存助手設定"
+        Me.btnCustOrderSet5.UseVisualStyleBackColor = True
+        '
+        'btnHelpDB
+        '
+        Me.btnHelpDB.Name = "btnHelpDB"
+        Me.btnHelpDB.Size = New System.Drawing.Size(120, 40)
+        Me.btnHelpDB.TabIndex = 9
+        Me.btnHelpDB.Text = "助手異常紀錄"
+        Me.btnHelpDB.UseVisualStyleBackColor = True
+        '
+        'LabMsg
+        '
+        Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.LabMsg.Location = New System.Drawing.Point(0, 338)
+        Me.LabMsg.Name = "LabMsg"
+        Me.LabMsg.Size = New System.Drawing.Size(560, 22)
+        Me.LabMsg.TabIndex = 2
         '
         'frmMenu
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(520, 360)
+        Me.ClientSize = New System.Drawing.Size(560, 360)
         Me.Controls.Add(Me.FlowLayoutPanel1)
+        Me.Controls.Add(Me.LabMsg)
+        Me.Controls.Add(Me.Panel1)
         Me.Name = "frmMenu"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "SeltaLor"
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        Me.FlowLayoutPanel1.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ComboShop As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ComboType As System.Windows.Forms.ComboBox
     Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents btnItemQuest As System.Windows.Forms.Button
+    Friend WithEvents btnPhraseTBA014 As System.Windows.Forms.Button
+    Friend WithEvents btnPhraseTBB009AC As System.Windows.Forms.Button
+    Friend WithEvents btnGetHelp As System.Windows.Forms.Button
+    Friend WithEvents btnLoadImage As System.Windows.Forms.Button
+    Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderSet As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderSet4 As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderSet5 As System.Windows.Forms.Button
+    Friend WithEvents btnHelpDB As System.Windows.Forms.Button
+    Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

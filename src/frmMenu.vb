@@ -1,6 +1,89 @@
 ''' <summary>
-''' 主選單：每個沒有其他畫面開啟的作業，在這裡有一個按鈕。
+''' 主選單：每個沒有其他畫面開啟的作業，在這裡有一個按鈕；需要平台商店或匯入類型的作業，由上方選取。
 ''' </summary>
 Public Class frmMenu
+
+    Private Sub frmMenu_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.Icon = MBastIn.AppFromIcon
+        Me.Text = "SeltaLor " & strUserName
+
+        Dim dt As New DataTable
+        Fun_GetData(AdoConn1, "select A01,A02,rtrim(A01)+' '+rtrim(A02)+' '+rtrim(C02) as C02 from TBA142 order by A01,A02", dt, False)
+        ComboShop.DataSource = dt
+        ComboShop.DisplayMember = "C02"
+        ComboShop.ValueMember = "A02"
+        ComboLists(ComboType, "select distinct A01 as cNo,A01 as cText from TBA129 order by A01", "", Nothing, Nothing)
+    End Sub
+
+    '選取的商店：平台代碼(A01)、商店號碼(A02)、名稱
+    Private Function pri_商店(ByVal rField As String) As String
+        If ComboShop.SelectedItem Is Nothing Then Return ""
+        Return Trim(CType(ComboShop.SelectedItem, DataRowView)(rField))
+    End Function
+
+    Private Sub btnItemQuest_Click(sender As Object, e As EventArgs) Handles btnItemQuest.Click
+        Dim aRet() As String = Nothing
+        Dim aSelFlag() As String = Nothing
+        Dim tb As New DataTable
+        Dim tx1 As String = "", tx2 As String = ""
+        If New frmItemQuest().gHelp(aRet, aSelFlag, tb, tx1, tx2) Then
+            LabMsg.Text = Trim(aRet(1)) & " " & Trim(aRet(2))
+        End If
+    End Sub
+
+    Private Sub btnPhraseTBA014_Click(sender As Object, e As EventArgs) Handles btnPhraseTBA014.Click
+        Dim f As New frmPhraseAll
+        f.Owner = Me
+        f.gHelp("TBA014")
+    End Sub
+
+    Private Sub btnPhraseTBB009AC_Click(sender As Object, e As EventArgs) Handles btnPhraseTBB009AC.Click
+        Dim f As New frmPhraseAll
+        f.Owner = Me
+        f.gHelp("TBB009AC")
+    End Sub
+
+    Private Sub btnGetHelp_Click(sender As Object, e As EventArgs) Handles btnGetHelp.Click
+        LabMsg.Text = ShowHelp.GetHelp("1", "COL1") & ""
+    End Sub
+
+    Private Sub btnLoadImage_Click(sender As Object, e As EventArgs) Handles btnLoadImage.Click
+        Using dlg As New OpenFileDialog
+            dlg.Filter = "*.jpg;*.png;*.bmp;*.gif|*.jpg;*.png;*.bmp;*.gif"
+            If dlg.ShowDialog(Me) = DialogResult.OK Then Call New frmLoadImage().gHelp(dlg.FileName)
+        End Using
+    End Sub
+
+    Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
+        Fun_App.get_teach("N19")
+    End Sub
+
+    Private Sub btnCustOrderSet_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet.Click
+        If Trim(ComboType.SelectedValue) = "" Then Exit Sub
+        Call New frmCustOrderSet().gHelp(ComboType.SelectedValue, Me.Text, ComboType.Text)
+    End Sub
+
+    Private Sub btnCustOrderSet4_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet4.Click
+        Dim sYN As String = "", s據點 As String = ""
+        If pri_商店("A02") = "" Then Exit Sub
+        If New frmCustOrderSet4().gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+    End Sub
+
+    Private Sub btnCustOrderSet5_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet5.Click
+        Dim sYN As String = "", s據點 As String = ""
+        If pri_商店("A02") = "" Then Exit Sub
+        If New frmCustOrderSet5().gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+    End Sub
+
+    Private Sub btnHelpDB_Click(sender As Object, e As EventArgs) Handles btnHelpDB.Click
+        Dim db As ClassMSDB = Nothing
+        Dim msg As String = ""
+        If Not OpenDB(db, msg) Then
+            MsgBox_fw(msg)
+            Exit Sub
+        End If
+        Call New sHelpDB().gHelp(db, "A", pri_商店("A02"))
+        db.Close()
+    End Sub
 
 End Class

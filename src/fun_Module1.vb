@@ -515,7 +515,7 @@ Module fun_Module1
         Return True
     End Function
 
-    Public Sub funInsert_TBA001_Computer(ByVal DB As EZTSlogic.ClassDB)
+    Public Sub funInsert_TBA001_Computer(ByVal DB As ClassDB)
         ' The row for this system key and computer, with blank A03 to A05, is deleted and then
         ' re-inserted, so repeated calls never leave duplicates.
         Dim cls_SqlCmd As String = String.Format(" delete from TBA001USER ")

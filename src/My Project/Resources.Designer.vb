@@ -304,5 +304,86 @@ Namespace My.Resources
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1151() As String
+            Get
+                Return ResourceManager.GetString("a1151", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1152() As String
+            Get
+                Return ResourceManager.GetString("a1152", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1153() As String
+            Get
+                Return ResourceManager.GetString("a1153", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1254() As String
+            Get
+                Return ResourceManager.GetString("a1254", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1297() As String
+            Get
+                Return ResourceManager.GetString("a1297", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property a1298() As String
+            Get
+                Return ResourceManager.GetString("a1298", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TBB010L() As String
+            Get
+                Return ResourceManager.GetString("TBB010L", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TBB011L() As String
+            Get
+                Return ResourceManager.GetString("TBB011L", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TBB011LGR() As String
+            Get
+                Return ResourceManager.GetString("TBB011LGR", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -1,6 +1,7 @@
 ''' <summary>
-''' 程式啟動：啟動畫面與主選單。
+''' 程式啟動：啟動畫面、登入載入的人員與系統參數、主選單。
 ''' </summary>
+<Collection("StandIn")>
 Public Class StartTests
 
     <Fact>
@@ -11,11 +12,13 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub 主選單可以開啟()
+    Public Sub 登入後主選單列出平台商店()
+        Assert.NotEqual("", SeltaLor.Fun_Days.strUserName)
         Using f As New SeltaLor.frmMenu
             f.Show()
             Application.DoEvents()
             Assert.True(f.Visible)
+            Assert.Equal(2, f.ComboShop.Items.Count)
         End Using
     End Sub
 

@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# 啟動程式：建置程式與 SQL Server 替身，啟動替身(第一次時依 src/Database 建立資料庫，並複製平台替身的範例資料)，
+# 再開啟程式；程式結束時一併結束替身。設定檔 src/SeltaLor.ini 指向本機 127.0.0.1,14330。
+set -e
+cd "$(dirname "$0")"
+dotnet build src -nologo -v q
+dotnet build stubs/SqlServerStandIn -nologo -v q
+out=src/bin/Debug/net48
+data=$out/StandInData
+mkdir -p "$data/sql"
+cp -rn stubs/Shopee/sample/. stubs/MomoSDK/sample/. "$data/"
+mono stubs/SqlServerStandIn/bin/Debug/net48/SqlServerStandIn.exe 14330 "$data/sql" src/Database > "$data/standin.out" 2> "$data/standin.log" &
+pid=$!
+trap 'kill $pid' EXIT
+until grep -q LISTENING "$data/standin.out"; do
+  kill -0 $pid
+  sleep 0.2
+done
+cd "$out"
+MONO_IOMAP=all mono SeltaLor.exe
