@@ -56,6 +56,8 @@ CREATE TABLE TBA001WH (
   A01    nvarchar(10)   NOT NULL,                          -- warehouse code
   C105   nvarchar(10)   NOT NULL DEFAULT 'B',              -- PuC105: 'A' = item query shows pictures (frmItemQuest.vb:576-588)
   C137   nvarchar(10)   NOT NULL DEFAULT 'B',              -- PuC137: item query sort, 'B' = by item code, 'A' = by name (frmItemQuest.vb:72,287,795-802)
+  C248   nvarchar(10)   NOT NULL DEFAULT '',               -- this warehouse's start marker of the item code inside a platform item text (frmCustOrderInput lKList, set_欄位符號 loads it into PuC248)
+  C249   nvarchar(10)   NOT NULL DEFAULT '',               -- end marker for C248 (frmCustOrderInput lKList, set_欄位符號 loads it into PuC249)
   PRIMARY KEY (A01)
 );
 
