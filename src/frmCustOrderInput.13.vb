@@ -31,7 +31,8 @@ Partial Public Class frmCustOrderInput
                         Else
                             ' The code and name are written back as stored in TBA011, so the cell
                             ' holds the master's form of the code.
-                            gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dtbase.Rows(0)("A01") & ""
+                            'Mono 設定相同的值也會再觸發 CellValueChanged，不同時才寫回
+                            If gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "" <> dtbase.Rows(0)("A01") & "" Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dtbase.Rows(0)("A01") & ""
                             gvP.Item(dtPCol商品名稱, e.RowIndex).Value = dtbase.Rows(0)("C01") & ""
                             gvP.Item(dtPCol比對, e.RowIndex).Value = fw("比對成功")
                             '加入組合品

@@ -468,7 +468,7 @@ CREATE TABLE TBA006Item (
 -- ==== Customers ====
 
 -- TBA037: customers
--- note: Fun_App2.6.vb:438-511 (AddCuID) lists 61 columns (A01,C01..C60) and gives 62 values, the updates in the same sub (Fun_App2.6.vb:532-608: C31=zip, C40, C43, C44, C45, C59) show the extra value is one of the four '' at value positions 29-32 (counting A01 as 1), so the columns below follow the updates, C61 is read (frmCustOrderInput.6.vb:36) but never inserted
+-- AddCuID (Fun_App2.6.vb:438-511) inserts A01,C01..C60 (the updates in the same sub: C31=zip, C40, C43, C44, C45, C59), C61 is read (frmCustOrderInput.6.vb:36) but never inserted
 CREATE TABLE TBA037 (
   A01    nvarchar(20)   NOT NULL,                          -- customer code (numeric text, numbered by code)
   C01    nvarchar(50)   NOT NULL DEFAULT '',               -- card flag (rtrim(C01)='' in Fun_App.vb:116)
