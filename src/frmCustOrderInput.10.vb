@@ -60,6 +60,7 @@ Partial Public Class frmCustOrderInput
         ' Counters, labels and the three tables are reset first, so a second run does not add onto
         ' the previous results.
         intErr = 0 : intRight = 0
+        END1 = False   '上一次匯入完成的標記不留到這次(檢查中途結束時不可顯示匯入完畢)
         lblRt.Text = "0" : lblErr.Text = "0"
         dtO.Clear() : dtP.Clear() : dtS.Clear()
 
