@@ -167,6 +167,27 @@ Public Class frmCustOrderInputTests
     End Sub
 
     <Fact>
+    Public Sub 組合商品不能轉報價單_存訂單時寫入組合明細()
+        Dim fn As String = 建立檔案(".xlsx", 蝦皮標題(), 蝦皮列("SP200", "示範組合商品", "1", "180"))
+        Dim 方式 As New Queue(Of String)({"AA", "A"})
+        Dim msgs = 開啟("shopee_", "蝦皮購物", Sub(f)
+                                                f.lblFile.Text = fn
+                                                f.btnIn.PerformClick()
+                                                Assert.Equal("G0001", f.gvP.Item(3, 0).Value)
+                                                f.btnAdd.PerformClick()
+                                                f.btnAdd.PerformClick()
+                                            End Sub, Function(frm) TypeOf frm Is SeltaLor.frmCOITooLs2 AndAlso 對話框(方式.Dequeue())(frm))
+        Assert.Contains(msgs, Function(m) m.Contains("組合商品無法轉入報價單"))
+        Dim dt As DataTable = 查詢("select A01,C45 from TBB009L where C89='SP200'")
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("1", dt.Rows(0)("C45") & "")
+        Assert.Equal("G0001", 查詢("select C01 from TBB011LGR where A01='" & dt.Rows(0)("A01") & "'").Rows(0)(0) & "")
+        dt = 查詢("select C01,C02 from TBB011L where A01='" & dt.Rows(0)("A01") & "'")
+        Assert.Equal("A0001", dt.Rows(0)("C01") & "")
+        Assert.Equal(2D, CDec(dt.Rows(0)("C02")))
+    End Sub
+
+    <Fact>
     Public Sub 自訂格式xls匯入_存成報價單()
         '雅虎購物中心的自訂格式(TBA129 預設字母)：A 訂單編號、B 訂購日期、C 訂購人、F 收件人、L 商品自訂編號、M 商品名稱、O 數量、P 單價
         Dim fn As String = 建立檔案(".xls",
