@@ -170,7 +170,7 @@ Partial Public Class frmCustOrderInput_API
         Me.Labelmoney.Text = CStr(SellMoney)
     End Sub
 
-    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgain.Click
         ' This resets the screen for a new import. The import button is shown again, the counters
         ' go to zero, and all three tables are emptied.
         btnIn.Visible = True : btnAgain.Visible = False

@@ -220,7 +220,7 @@ Partial Public Class frmCustOrderInput_API_V2
                 Dim strValue As String = ""
                 ' The saved range is read from an ini key made of the form name plus the account
                 ' ID.
-                Call ini_rw("DorroVia_RpWork", "frmCustOrderInput_API" & Trim(ComboAPID.SelectedValue & ""), strValue, False)
+                Call ini_rw("EZTooL_RpWork", "frmCustOrderInput_API" & Trim(ComboAPID.SelectedValue & ""), strValue, False)
 
                 Dim strArray() As String = Split(strValue, "|")
 

@@ -23,7 +23,7 @@ Partial Public Class frmCustOrderInput_API_V2
         dtS.DefaultView.RowFilter = ""
     End Sub
 
-    Private Sub gvOrder_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvOrder_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellContentClick
         ' RowCount is tested first, so CurrentCell is never read on an empty grid; header clicks
         ' arrive with RowIndex -1.
         If gvOrder.RowCount <= 0 OrElse gvOrder.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then
@@ -218,7 +218,7 @@ Partial Public Class frmCustOrderInput_API_V2
 
     End Sub
 
-    Private Sub gvOrder_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvOrder_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellClick
         If e.ColumnIndex = dtOColDL Then
             ' DL toggles between "V" and an empty string, and navy text marks the flagged rows.
             If dtO.Rows(e.RowIndex)("DL") = "V" Then
@@ -251,17 +251,17 @@ Partial Public Class frmCustOrderInput_API_V2
     End Sub
 
 
-    Private Sub gvOrder_DataBindingComplete(sender As Object, e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub gvOrder_DataBindingComplete(sender As Object, e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles gvOrder.DataBindingComplete
     End Sub
 
-    Private Sub gvOrder_DataError(sender As System.Object, e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub gvOrder_DataError(sender As System.Object, e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles gvOrder.DataError
     End Sub
 
-    Private Sub gvP_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvP_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellClick
 
     End Sub
 
-    Private Sub gvP_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvP_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellContentClick
         If gvP.RowCount <= 0 Then Exit Sub
         If gvP.CurrentCell.RowIndex < 0 Then Exit Sub
 

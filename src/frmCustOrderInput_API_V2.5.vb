@@ -8,7 +8,7 @@ Partial Public Class frmCustOrderInput_API_V2
     '=============================================
     '接單商品
 #Region "gvP"
-    Private Sub gvP_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvP_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellDoubleClick
         If gvP.RowCount > 0 AndAlso gvP.CurrentCell.RowIndex >= 0 Then
             Dim aArray(6), aArray1(4) As String
             Dim dt As New DataTable
@@ -90,7 +90,7 @@ Partial Public Class frmCustOrderInput_API_V2
         End If
     End Sub
     '=================================================
-    Private Sub gvP_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gvP_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellValueChanged
         '說明:防止點擊空白處錯誤
         If e.RowIndex >= 0 AndAlso gvP.RowCount > 0 AndAlso gvP.CurrentCell.RowIndex >= 0 Then
             Select Case e.ColumnIndex
@@ -135,13 +135,13 @@ Partial Public Class frmCustOrderInput_API_V2
     ''' Handling DataError, even with an empty body, stops the grid from showing its default error
     ''' dialog.
     ''' </summary>
-    Private Sub gvP_DataError(sender As Object, e As DataGridViewDataErrorEventArgs)
+    Private Sub gvP_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles gvP.DataError
         '說明:防止點擊空白處錯誤
 
     End Sub
     '=============================================
     '說明: 數量, 單價
-    Private Sub gvP_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
+    Private Sub gvP_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles gvP.CellValidating
         ' Empty input is not checked, so a cell can be cleared.
         If e.RowIndex >= 0 AndAlso e.FormattedValue.ToString.Length <> 0 Then
             Select Case e.ColumnIndex

@@ -1,7 +1,7 @@
 Partial Public Class frmCustOrderInput_API_V2
     Inherits System.Windows.Forms.Form
 
-    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Dim sb As New System.Text.StringBuilder '定義字串變數
         Dim sb2 As New System.Text.StringBuilder '定義字串變數
         Dim Msg As String = ""

@@ -40,9 +40,9 @@ Partial Public Class frmCustOrderInput_API_V2
         by_item_id = Fun_Days.Trim(orderItem_V2.model_id)
 
         by_Ezitemname1 = ""
-        by_Ezitemname2 = Left(Fun_Days.Trim(orderItem_V2.model_name), 255)
-        by_平台代碼 = Left(Fun_Days.Trim(orderItem_V2.item_sku).Trim, 255)
-        by_Ezitemsku = Left(Fun_Days.Trim(orderItem_V2.model_sku), 255)
+        by_Ezitemname2 = Strings.Left(Fun_Days.Trim(orderItem_V2.model_name), 255)
+        by_平台代碼 = Strings.Left(Fun_Days.Trim(orderItem_V2.item_sku).Trim, 255)
+        by_Ezitemsku = Strings.Left(Fun_Days.Trim(orderItem_V2.model_sku), 255)
         by_Ezitemname = ""
         dec折扣價格 = Fun_App.DEC_X(orderItem_V2.model_discounted_price)
         dec價格 = Fun_App.DEC_X(orderItem_V2.model_original_price)
@@ -51,12 +51,12 @@ Partial Public Class frmCustOrderInput_API_V2
         ' after joining, e.g. "Shirt" and "Red" give "Shirt_Red". A long item name can push the
         ' model part out.
         If Fun_Days.Trim(orderItem_V2.model_name) <> "" Then
-            by_Ezitemname1 = Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
-            by_Ezitemname = Left(Fun_Days.Trim(orderItem_V2.item_name) _
+            by_Ezitemname1 = Strings.Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
+            by_Ezitemname = Strings.Left(Fun_Days.Trim(orderItem_V2.item_name) _
                 & "_" & Fun_Days.Trim(orderItem_V2.model_name), 255)
         Else
-            by_Ezitemname1 = Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
-            by_Ezitemname = Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
+            by_Ezitemname1 = Strings.Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
+            by_Ezitemname = Strings.Left(Fun_Days.Trim(orderItem_V2.item_name), 255)
         End If
         '----這個是啟用一個新的
         Fun_Days.AdoConn1.objCmd.Transaction = Fun_Days.AdoConn1.Cn.BeginTransaction
