@@ -107,7 +107,8 @@ Partial Public Class frmCustOrderInput_API
                 End If
                 ' Writing the stored A01 back replaces whatever was typed with the code as held in
                 ' TBA011.
-                gvP.Item(dtPCol商品代碼, e.RowIndex).Value = tmp1.Rows(0).Item("A01") & ""
+                '代碼相同時不寫回，寫回會再觸發 CellValueChanged(一再遞迴)
+                If gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "" <> tmp1.Rows(0).Item("A01") & "" Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = tmp1.Rows(0).Item("A01") & ""
                 gvP.Item(dtPCol商品名稱, e.RowIndex).Value = tmp1.Rows(0).Item("C01") & ""
                 gvP.Item(dtPCol比對, e.RowIndex).Value = fw("比對成功")
                 ' A non-empty C51 is what marks an item as a bundle.

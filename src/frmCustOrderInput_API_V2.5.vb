@@ -116,7 +116,8 @@ Partial Public Class frmCustOrderInput_API_V2
                         gvP.Item(dtPCol比對, e.RowIndex).Value = "失敗"
                         gvP.Item(dtPCol組合商品, e.RowIndex).Value = ""
                     Else
-                        gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dtC.Rows(0)("A01") & ""
+                        '代碼相同時不寫回，寫回會再觸發 CellValueChanged(一再遞迴)
+                        If gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "" <> dtC.Rows(0)("A01") & "" Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dtC.Rows(0)("A01") & ""
                         gvP.Item(dtPCol商品名稱, e.RowIndex).Value = dtC.Rows(0)("C01") & ""
                         gvP.Item(dtPCol比對, e.RowIndex).Value = Fun_frmAuto.fw("比對成功")
                         ' A non-empty C51 marks the item as a bundle.
