@@ -22,6 +22,7 @@ Partial Module Fun_App2
         Dim temp_api_frm As frmCustOrderInput_API = Nothing
         Dim temp_api_v2_frm As frmCustOrderInput_API_V2 = Nothing
         Dim temp_api_momo_frm As frmCustOrderInput_API_momo1 = Nothing
+        Dim temp_api_momo0_frm As frmCustOrderInput_API_momo = Nothing
 
         Dim strA01 As String = ""       '訂單單號
         Dim strC24 As String = ""
@@ -271,6 +272,54 @@ Partial Module Fun_App2
             strC86 = temp_api_momo_frm.TxtC86.Text      '取貨代碼
             strC87 = temp_api_momo_frm.TxtC87.Text      '取貨地址
             strC89 = temp_api_momo_frm.TxtC89.Text      '退貨單號
+
+        ElseIf formx.Name.ToLower = "frmCustOrderInput_API_momo".ToLower Then 'momo API
+            temp_api_momo0_frm = formx
+            strA01 = temp_api_momo0_frm.TxtA01.Text   '訂單單號
+            strA02 = CType(temp_api_momo0_frm.ComboA02.SelectedValue, String)   '單號
+            strC01 = temp_api_momo0_frm.TxtC01.Text  '客戶代號
+            strC03 = temp_api_momo0_frm.TxtC03.Text   '建單日期
+            strC04 = temp_api_momo0_frm.TxtC04.Text   '聯絡人
+            strC05 = temp_api_momo0_frm.ComboC05.SelectedValue
+
+            Dim strC13 As String = IIf(temp_api_momo0_frm.TxtC13.Text = "", "0", temp_api_momo0_frm.TxtC13.Text)
+            Dim strC15 As String = IIf(temp_api_momo0_frm.TxtC15.Text = "", "0", temp_api_momo0_frm.TxtC15.Text)
+
+            strC24 = temp_api_momo0_frm.TxtC24.Text
+            strC35 = IIf(temp_api_momo0_frm.TxtC35.Text = "", "0", temp_api_momo0_frm.TxtC35.Text)
+            strC36 = IIf(temp_api_momo0_frm.TxtC36.Text = "", "0", temp_api_momo0_frm.TxtC36.Text)
+            strC37 = temp_api_momo0_frm.TxtC37.Text
+            strC38 = temp_api_momo0_frm.TxtC38.Text
+            strC39 = temp_api_momo0_frm.TxtC39.Text
+            strC40 = temp_api_momo0_frm.TxtC40.Text   '備註
+            strC41 = temp_api_momo0_frm.TxtC41.Text   '交貨地址
+            strC42 = temp_api_momo0_frm.txtC42.Text
+            strC46 = "0"
+            strC49 = temp_api_momo0_frm.TxtC49.Text   '收貨人
+            strC50 = temp_api_momo0_frm.TxtC50.Text   '收貨人-電話
+            strC51 = temp_api_momo0_frm.TxtC51.Text   '付款日期
+            strC52 = temp_api_momo0_frm.ComboC52.SelectedValue  '計價單位
+
+            strC31 = IIf(temp_api_momo0_frm.Txttax1.Text = "", "0", temp_api_momo0_frm.Txttax1.Text)                    '單頭稅
+            strC32 = IIf(temp_api_momo0_frm.Txttax2.Text = "", "0", temp_api_momo0_frm.Txttax2.Text)                  '折扣
+
+            strC59 = temp_api_momo0_frm.TxtC59.Text       '發票抬頭
+            strC60 = temp_api_momo0_frm.TxtC60.Text       '統一編號
+
+            strC72 = temp_api_momo0_frm.txtC72.Text       '統一編號 (改國外統一編號)
+            strC73 = temp_api_momo0_frm.txtC73.Text       '居留證號
+
+            strC62 = temp_api_momo0_frm.TxtC62.Text       '出貨地址
+            strC63 = temp_api_momo0_frm.ComboC63.SelectedValue & ""  '送貨方式
+            strC68 = FormatDay(Convert.ToDateTime(Cdays).AddDays(PuC173), "yyyy/MM/dd")       '出貨日期
+            strC47 = temp_api_momo0_frm.LabelC46.Text     '出貨單號
+            strC67 = PuC21
+
+            strC70 = temp_api_momo0_frm.txtC70.Text         '發票號碼
+            strC77 = temp_api_momo0_frm.TxtC77.Text       '客戶備註
+            strC86 = temp_api_momo0_frm.TxtC86.Text      '取貨代碼
+            strC87 = temp_api_momo0_frm.TxtC87.Text      '取貨地址
+            strC89 = temp_api_momo0_frm.TxtC89.Text      '退貨單號
 
         Else '未處理到
             ' Execution continues after this message, so the save below still runs with the

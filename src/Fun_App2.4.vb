@@ -22,6 +22,7 @@ Partial Module Fun_App2
         Dim Form1_API As frmCustOrderInput_API = Nothing
         Dim Form1_API_V2 As frmCustOrderInput_API_V2 = Nothing
         Dim Form1_API_momo1 As frmCustOrderInput_API_momo1 = Nothing
+        Dim Form1_API_momo As frmCustOrderInput_API_momo = Nothing
 
         Dim TxtA01 As TextBox = Nothing '入庫編號
         Dim TxtC13 As TextBox = Nothing '總重
@@ -262,6 +263,56 @@ Partial Module Fun_App2
             TxtC15.Text = IIf(Form1_API_momo1.TxtC15.Text = "", "0", Form1_API_momo1.TxtC15.Text) '總件數
             TxtC25.Text = IIf(Form1_API_momo1.TxtC25.Text = "", "0", Form1_API_momo1.TxtC25.Text)  '尺寸一件數
             TxtC26.Text = IIf(Form1_API_momo1.TxtC26.Text = "", "0", Form1_API_momo1.TxtC26.Text)  '尺寸二件數  
+
+            fw("訂單")
+        ElseIf formx.Name = "frmCustOrderInput_API_momo" Then 'momo API
+            Form1_API_momo = formx
+            TxtC13 = Form1_API_momo.TxtC13 '總重
+            Txttax1 = Form1_API_momo.Txttax1 '代收金額  
+            Txttax2 = Form1_API_momo.Txttax2 '代收貨款金額 
+            txtC46 = Form1_API_momo.txtC46 '代收貨款手續費
+
+            TxtC35 = Form1_API_momo.TxtC35 '代收運費                    
+            TxtC36 = Form1_API_momo.TxtC36 '代收運費手續費
+
+            TxtC01 = Form1_API_momo.TxtC01 '註記
+            TxtC03 = Form1_API_momo.TxtC03 '廠商編號        
+            ComboC05 = Form1_API_momo.ComboC05 '出貨單身對應號
+            ComboC52 = Form1_API_momo.ComboC52 '運送方式
+            ComboA02 = Form1_API_momo.ComboA02 '廠別編號
+            ComboC63 = Form1_API_momo.ComboC63 '訂單類別
+
+            TxtC37 = Form1_API_momo.TxtC37  '內容物
+            TxtC38 = Form1_API_momo.TxtC38  '收件人地址
+            TxtC39 = Form1_API_momo.TxtC39  '收件人電話１
+            TxtC40 = Form1_API_momo.TxtC40  '寄件人名稱
+            TxtC41 = Form1_API_momo.TxtC41  '寄件人電話
+
+            TxtC49 = Form1_API_momo.TxtC49  '到著地(宅配批次A)
+            TxtC50 = Form1_API_momo.TxtC50  '取件地(宅配批次B)
+            TxtC51 = Form1_API_momo.TxtC51  '子母單號(宅配批次C)
+
+            txtC04 = Form1_API_momo.TxtC04   '依勾選服務往來廠商帶入物流單號
+            TxtC15 = Form1_API_momo.TxtC15   '總件數
+
+            TxtA01 = Form1_API_momo.TxtA01 '入庫編號
+            TxtC24 = Form1_API_momo.TxtC24   '固定常溫尺寸
+            TxtC25 = Form1_API_momo.TxtC25   '尺寸一件數
+            TxtC26 = Form1_API_momo.TxtC26   '尺寸二件數  
+
+            txtPS = Form1_API_momo.txtPS
+            txtPS1 = Form1_API_momo.txtPS1
+            TxtC13.Text = IIf(Form1_API_momo.TxtC13.Text = "", "0", Form1_API_momo.TxtC13.Text) '總重
+            Txttax1.Text = IIf(Form1_API_momo.Txttax1.Text = "", "0", Form1_API_momo.Txttax1.Text) '代收金額  
+            Txttax2.Text = IIf(Form1_API_momo.Txttax2.Text = "", "0", Form1_API_momo.Txttax2.Text) '代收貨款金額 
+            txtC46.Text = IIf(Form1_API_momo.txtC46.Text = "", "0", Form1_API_momo.txtC46.Text) '代收貨款手續費
+
+            TxtC35.Text = IIf(Form1_API_momo.TxtC35.Text = "", "0", Form1_API_momo.TxtC35.Text) '代收運費                    
+            TxtC36.Text = IIf(Form1_API_momo.TxtC36.Text = "", "0", Form1_API_momo.TxtC36.Text) '代收運費手續費
+
+            TxtC15.Text = IIf(Form1_API_momo.TxtC15.Text = "", "0", Form1_API_momo.TxtC15.Text) '總件數
+            TxtC25.Text = IIf(Form1_API_momo.TxtC25.Text = "", "0", Form1_API_momo.TxtC25.Text)  '尺寸一件數
+            TxtC26.Text = IIf(Form1_API_momo.TxtC26.Text = "", "0", Form1_API_momo.TxtC26.Text)  '尺寸二件數  
 
             fw("訂單")
         Else

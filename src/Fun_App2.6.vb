@@ -15,6 +15,7 @@ Partial Module Fun_App2
         Dim frmIn_API As frmCustOrderInput_API = Nothing
         Dim frmIn_API_v2 As frmCustOrderInput_API_V2 = Nothing
         Dim frmIn_API_momo1 As frmCustOrderInput_API_momo1 = Nothing
+        Dim frmIn_API_momo As frmCustOrderInput_API_momo = Nothing
 
         Dim Txtb1 As TextBox = Nothing
         Dim TxtC13 As TextBox = Nothing '總計
@@ -259,6 +260,50 @@ Partial Module Fun_App2
                         _TxtC57.Text = ""
                         _TxtC55 = frmIn_API_momo1.TxtC55 '運費
                         _TxtC56 = frmIn_API_momo1.TxtC56 '包裝費
+                        _TxtC58.Text = ""
+                        _TxtC59.Text = "0"
+
+                    ElseIf formx.Name.ToLower = "frmCustOrderInput_API_momo".ToLower Then 'momo API
+                        frmIn_API_momo = CType(formx, frmCustOrderInput_API_momo)
+
+                        Txtb1 = Nothing
+                        TxtC13 = frmIn_API_momo.TxtC13
+                        Txttax1 = frmIn_API_momo.Txttax1
+                        Txttax2 = frmIn_API_momo.Txttax2
+                        txtC46 = frmIn_API_momo.txtC46
+                        TxtC35 = frmIn_API_momo.TxtC35
+                        TxtC36 = frmIn_API_momo.TxtC36
+                        TxtC01 = frmIn_API_momo.TxtC01
+                        TxtC03 = frmIn_API_momo.TxtC03
+                        ComboC05 = frmIn_API_momo.ComboC05
+                        ComboC52 = frmIn_API_momo.ComboC52
+                        ComboA02 = frmIn_API_momo.ComboA02
+                        TxtC37 = frmIn_API_momo.TxtC37
+                        TxtC38 = frmIn_API_momo.TxtC38
+                        TxtC39 = frmIn_API_momo.TxtC39
+                        TxtC40 = frmIn_API_momo.TxtC40
+                        TxtC41 = frmIn_API_momo.TxtC41
+                        txtC42 = frmIn_API_momo.txtC42
+                        TxtC49 = frmIn_API_momo.TxtC49
+                        TxtC50 = frmIn_API_momo.TxtC50
+                        TxtC51 = frmIn_API_momo.TxtC51
+                        TxtC04 = frmIn_API_momo.TxtC04
+                        TxtC15 = frmIn_API_momo.TxtC15
+                        txtA01 = frmIn_API_momo.TxtA01
+                        txtC24 = frmIn_API_momo.TxtC24
+
+                        _TxtC19.Text = frmIn_API_momo.txtPS.Text
+                        _txtC40.Text = frmIn_API_momo.txtPS1.Text
+                        TxtC13.Text = IIf(frmIn_API_momo.TxtC13.Text = "", "0", frmIn_API_momo.TxtC13.Text)
+                        Txttax1.Text = IIf(frmIn_API_momo.Txttax1.Text = "", "0", frmIn_API_momo.Txttax1.Text)
+                        Txttax2.Text = IIf(frmIn_API_momo.Txttax2.Text = "", "0", frmIn_API_momo.Txttax2.Text)
+                        txtC46.Text = IIf(frmIn_API_momo.txtC46.Text = "", "0", frmIn_API_momo.txtC46.Text)
+                        TxtC35.Text = IIf(frmIn_API_momo.TxtC35.Text = "", "0", frmIn_API_momo.TxtC35.Text)
+                        TxtC36.Text = IIf(frmIn_API_momo.TxtC36.Text = "", "0", frmIn_API_momo.TxtC36.Text)
+                        TxtC15.Text = IIf(frmIn_API_momo.TxtC15.Text = "", "0", frmIn_API_momo.TxtC15.Text)
+                        _TxtC57.Text = ""
+                        _TxtC55 = frmIn_API_momo.TxtC55 '運費
+                        _TxtC56 = frmIn_API_momo.TxtC56 '包裝費
                         _TxtC58.Text = ""
                         _TxtC59.Text = "0"
 

@@ -13,6 +13,7 @@ Partial Module Fun_App2
         Dim fq0_api As frmCustOrderInput_API = Nothing
         Dim fq0_api_v2 As frmCustOrderInput_API_V2 = Nothing
         Dim self As frmCustOrderInput_API_momo1 = Nothing
+        Dim self_momo As frmCustOrderInput_API_momo = Nothing
 
         Dim myA01 As String = "" '訂單單號
         Dim myA02 As String = "" '倉庫代號
@@ -265,6 +266,51 @@ Partial Module Fun_App2
             myC86 = Trim(self.TxtC86.Text)
             myC87 = Trim(self.TxtC87.Text)
             myC89 = Trim(self.TxtC89.Text)
+        ElseIf formx.Name.ToLower = "frmCustOrderInput_API_momo".ToLower Then 'momo API
+            self_momo = formx
+            myA01 = self_momo.TxtA01.Text
+            myA02 = self_momo.ComboA02.SelectedValue
+            myC01 = self_momo.TxtC01.Text
+            myC02 = self_momo.TxtC02.Text
+            myC03 = self_momo.TxtC03.Text
+            myC04 = self_momo.TxtC04.Text
+            myC05 = self_momo.ComboC05.SelectedValue
+            myC10 = IIf(self_momo.TxtC13.Text = "", "0", self_momo.TxtC13.Text)
+            myC11 = IIf(self_momo.TxtC15.Text = "", "0", self_momo.TxtC15.Text)
+
+            myC24 = self_momo.TxtC24.Text
+            myC35 = IIf(self_momo.TxtC35.Text = "", "0", self_momo.TxtC35.Text)
+            myC36 = IIf(self_momo.TxtC36.Text = "", "0", self_momo.TxtC36.Text)
+            myC37 = self_momo.TxtC37.Text
+            myC38 = self_momo.TxtC38.Text
+            myC39 = self_momo.TxtC39.Text
+            myC40 = self_momo.TxtC40.Text
+            myC41 = self_momo.TxtC41.Text
+            myC42 = self_momo.txtC42.Text
+            myC46 = IIf(self_momo.txtC46.Text = "", "0", self_momo.txtC46.Text)
+            myC49 = self_momo.TxtC49.Text
+
+            myC50 = self_momo.TxtC50.Text
+            myC51 = self_momo.TxtC51.Text
+            myC52 = self_momo.ComboC52.SelectedValue
+
+            myC31 = IIf(self_momo.Txttax1.Text = "", "0", self_momo.Txttax1.Text)
+            myC32 = IIf(self_momo.Txttax2.Text = "", "0", self_momo.Txttax2.Text)
+            myC59 = self_momo.TxtC59.Text
+            myC60 = self_momo.TxtC60.Text
+            myC72 = self_momo.txtC72.Text
+            myC73 = self_momo.txtC73.Text
+            myC62 = self_momo.TxtC62.Text
+            myC63 = self_momo.ComboC63.SelectedValue & ""
+            myC68 = FormatDay(Convert.ToDateTime(Cdays).AddDays(PuC173), "yyyy/MM/dd")
+            myC47 = self_momo.LabelC46.Text
+            myC67 = PuC21
+            myC70 = self_momo.txtC70.Text
+            myC77 = self_momo.TxtC77.Text
+
+            myC86 = Trim(self_momo.TxtC86.Text)
+            myC87 = Trim(self_momo.TxtC87.Text)
+            myC89 = Trim(self_momo.TxtC89.Text)
         Else
             ' Execution continues after this message, using the initial values declared above.
             MsgBox_fw("工程師!!無設定")

@@ -177,7 +177,7 @@ Partial Public Class frmCustOrderInput_API_momo1
         Labelpro.Text = pr '這是商品數量
         Labelmoney.Text = m
     End Sub
-    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgain.Click
 
         ' This resets the screen to its starting state: import shown, retry hidden, tables emptied
         ' and counters zeroed.

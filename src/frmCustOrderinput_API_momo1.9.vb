@@ -362,7 +362,7 @@ Partial Public Class frmCustOrderInput_API_momo1
     ''' Picking a start date also copies it to Day2, so the range collapses to that single day until
     ''' Day2 is changed. A read-only box does nothing.
     ''' </summary>
-    Private Sub Day1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Day1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Day1.DoubleClick
         If Day1.ReadOnly = True Then
 
         Else
@@ -372,7 +372,7 @@ Partial Public Class frmCustOrderInput_API_momo1
 
         End If
     End Sub
-    Private Sub Day2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Day2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Day2.DoubleClick
         If Day2.ReadOnly = True Then
 
         Else
