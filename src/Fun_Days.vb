@@ -154,10 +154,6 @@ Module Fun_Days
         Return FormatDay(Now, "HH:mm")
     End Function
 
-    ''' <summary>日期文字轉 Unix 秒數(當地時間)</summary>
-    Public Function ToUnixTime(ByVal rDay As Object) As Long
-        Return CLng((CDate(rDay).ToUniversalTime - New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds)
-    End Function
 #End Region
 
 #Region "文字"
@@ -492,6 +488,67 @@ Module Fun_Days
             Dim d As Double = Val(Trim(rDt.Rows(i)(rField)))
             If d < d1 OrElse d > d2 Then rDt.Rows.RemoveAt(i)
         Next
+    End Sub
+#End Region
+
+#Region "蝦皮商品"
+    '商品代碼會當作圖檔名稱(Image\Item+商品代碼)，不可用的字元
+    Private Const str不可用字元 As String = "\/:*?""<>|"
+
+    ''' <summary>去除代碼中不能當檔名的字元(\ / : * ? " &lt; &gt; |)及頭尾空白。n：1 商品代碼。</summary>
+    Public Function upDatafineName(ByVal rCode As String, ByVal n As Integer) As String
+        Dim s As String = Trim(rCode)
+        For Each c As Char In str不可用字元
+            s = s.Replace(c, "")
+        Next
+        Return s.Trim
+    End Function
+
+    ''' <summary>代碼含有不能當檔名的字元時傳回訊息，沒有問題傳回 ""。n：1 商品代碼。</summary>
+    Public Function ChackDatafineName(ByVal rCode As String, ByVal rColName As String, ByVal n As Integer) As String
+        ChackDatafineName = ""
+        If Trim(rCode).IndexOfAny(str不可用字元.ToCharArray) >= 0 Then
+            ChackDatafineName = "「" & rColName & "」 " & Trim(rCode) & fw(" 不可含有 \ / : * ? "" < > | 等字元") & strNewLine
+        End If
+    End Function
+
+    ''' <summary>
+    ''' 新商品的代碼：已輸入代碼就用輸入的；沒有輸入時，系統自動編碼(PuC15="A")取下一個代碼，
+    ''' 否則傳回 False(rErr 為訊息)。rInput 為畫面上原本輸入的代碼。
+    ''' </summary>
+    Public Function fun_newItem_strCodeGet(ByVal rColName As String, ByRef rCode As String, ByRef rErr As String, ByVal rInput As String) As Boolean
+        rErr = ""
+        If Trim(rCode) <> "" Then Return True
+        If PuC15 = "A" Then
+            Return fun_newItem_strCodeGet_auto(rColName, rCode, rErr, rInput)
+        End If
+        rErr = "「" & rColName & "」 " & Trim(rInput) & fw(" 必須輸入!!")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' 系統自動編碼：今天日期 yyMMdd 加 4 位流水號(TBA011.A01 最大號 + 1)，例如 2612150001。
+    ''' 用 AdoConn1，跟著呼叫者的交易，同一交易中新增的商品也算在內。
+    ''' </summary>
+    Public Function fun_newItem_strCodeGet_auto(ByVal rColName As String, ByRef rCode As String, ByRef rErr As String, ByVal rInput As String) As Boolean
+        rErr = ""
+        Try
+            rCode = NumberMY(AdoConn1, "TBA011", "A01", FormatDay(Now, "yyMMdd"))
+        Catch ex As Exception
+            rCode = ""
+            rErr = "「" & rColName & "」 " & fw("自動編碼失敗!!") & ex.Message
+            Return False
+        End Try
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' 重算商品平均成本(TBA011.C05)。本程式沒有進貨單據，以傳入的成本為平均成本。
+    ''' 用 DB.objCmd，跟著呼叫者的交易；錯誤拋回呼叫者。
+    ''' </summary>
+    Public Sub subTBBCostAvg(ByRef DB As ClassDB, ByVal rItem As String, ByVal rCost As String)
+        DB.objCmd.CommandText = String.Format("update TBA011 set C05={0} where A01={1}", SqlInsert(rCost, True), SqlInsert(rItem, False))
+        DB.objCmd.ExecuteNonQuery()
     End Sub
 #End Region
 

@@ -289,7 +289,7 @@ Partial Public Class frmItemAddshopee2_V2
     ''' A double-click on the bundle column opens the lookup, and a double-click on the item-number
     ''' column does nothing. An error in the lookup shows no message.
     ''' </summary>
-    Private Sub DataGridView4_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView4_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView4.CellDoubleClick
         Dim ifun As Integer
         '1.組合表 執行雙擊的事件
         '2.主商品貨號
@@ -347,7 +347,7 @@ Partial Public Class frmItemAddshopee2_V2
     ''' <summary>
     ''' Commits a checkbox click at once so Cells(0).Value is current before the cell loses focus.
     ''' </summary>
-    Private Sub DataGridView4_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView4_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView4.CurrentCellDirtyStateChanged
         DataGridView4.CommitEdit(DataGridViewDataErrorContexts.Commit)
     End Sub
 
@@ -403,11 +403,11 @@ Partial Public Class frmItemAddshopee2_V2
         End If
     End Sub
 
-    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
 
-    Private Sub LinkLabel6_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel6_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel6.LinkClicked
 
         Dim myfrm As New frmCustOrderSet1
         myfrm.Owner = Me

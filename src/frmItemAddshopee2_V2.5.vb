@@ -508,7 +508,7 @@ Partial Public Class frmItemAddshopee2_V2
 
   End Sub
 
-  Private Sub ComboType_SelectionChangeCommitted(sender As Object, e As EventArgs)
+  Private Sub ComboType_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboType.SelectionChangeCommitted
     '20200121 搶貨改直送  Shopee 不用輸入
     If ComboType.SelectedValue & "" = "A" Then
       DataGridView4.Columns(ColEZA01).Visible = False  '項目類別
@@ -522,7 +522,7 @@ Partial Public Class frmItemAddshopee2_V2
 
   End Sub
 
-  Private Sub LinkLabel1_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs)
+  Private Sub LinkLabel1_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
     GetWeb("https://www.toolvendor.example/sp_memo.htm", False)
 

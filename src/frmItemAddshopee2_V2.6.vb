@@ -36,9 +36,9 @@ Partial Public Class frmItemAddshopee2_V2
         stritem_id = Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_id"))
         strvariation_id = Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_id"))
         ' Each text field is cut to 255 characters before it reaches SQL.
-        str顏色尺寸 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_name")), 255)
-        strSKU = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_sku")), 255)
-        str國際條碼 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_sku")), 255)
+        str顏色尺寸 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_name")), 255)
+        strSKU = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_sku")), 255)
+        str國際條碼 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_sku")), 255)
         dble價格 = Fun_App.DEC_X(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("price")))
         dble庫存 = Fun_App.DEC_X(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("price")))
         strE商品名稱 = ""
@@ -49,13 +49,13 @@ Partial Public Class frmItemAddshopee2_V2
         ' a whole. For example "Tee" and "Red/L" give "Tee_Red/L". Without one, both names are the
         ' item name.
         If Fun_Days.Trim(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_name"))) <> "" Then
-            str商品名稱 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
-            strE商品名稱 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")) &
+            str商品名稱 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
+            strE商品名稱 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")) &
                                  "_" &
                                  Fun_Days.Trim(bydt_APIItem.Rows(0).Item("variation_name")), 255)
         Else
-            str商品名稱 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
-            strE商品名稱 = Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
+            str商品名稱 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
+            strE商品名稱 = Microsoft.VisualBasic.Left(Fun_Days.Trim(bydt_APIItem.Rows(0).Item("item_name")), 255)
         End If
 
 
@@ -252,7 +252,7 @@ Partial Public Class frmItemAddshopee2_V2
     ''' (SKU), and the value is run through fun_代碼加工_符號_蝦皮API. A row whose chosen column is empty
     ''' keeps its previous EZA01.
     ''' </summary>
-    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         Dim I As Integer
 
         ProgressBar1.Maximum = mydt.Rows.Count + 1
@@ -296,18 +296,18 @@ Partial Public Class frmItemAddshopee2_V2
 
     End Sub
 
-    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Dim frm As New frmItemGroup
         frm.Owner = Me
         frm.ShowDialog()
     End Sub
 
-    Private Sub Day1_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub Day1_DoubleClick(sender As Object, e As EventArgs) Handles Day1.DoubleClick
         If Day1.ReadOnly = True Then Exit Sub
         Day1.Text = ShowHelp.SelectDate(Day1.Text, "", False, False, False)
     End Sub
 
-    Private Sub Day2_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub Day2_DoubleClick(sender As Object, e As EventArgs) Handles Day2.DoubleClick
         If Day2.ReadOnly = True Then Exit Sub
         Day2.Text = ShowHelp.SelectDate(Day2.Text, "", False, False, False)
     End Sub
@@ -317,7 +317,7 @@ Partial Public Class frmItemAddshopee2_V2
     ''' Removes every occurrence of the TxtC01ref text from each EZC01 name. The match is
     ''' case-sensitive, and an empty box does nothing.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If mydt.Rows.Count <= 0 Then Exit Sub
         If TxtC01ref.Text = "" Then Exit Sub
         ' The current row is saved here so the Finally can put the selection back after the loop.
@@ -367,7 +367,7 @@ Partial Public Class frmItemAddshopee2_V2
     ''' Imports listings for a date range. Both dates must parse, the span must be under 15 days,
     ''' and the end must not precede the start.
     ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         ' Both groups stay disabled during the fetch so the import cannot be started twice. The
         ' Finally re-enables them even after an error.
@@ -420,7 +420,7 @@ Partial Public Class frmItemAddshopee2_V2
         End Try
     End Sub
 
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
 
         GroupBox1.Enabled = False
         GroupBox2.Enabled = False
@@ -447,14 +447,14 @@ Partial Public Class frmItemAddshopee2_V2
         End Try
     End Sub
 
-    Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
         Fun_Days.MsgBox_fw("當匯入" & "蝦皮" & "商品時，會有商品名稱過長的狀況" & Fun_Days.strNewLine2 &
          "此功能可去除商品名稱中多餘的字" & Fun_Days.strNewLine2 &
          "請在右側文字方塊輸入要去除的字" & Fun_Days.strNewLine2 &
          "按【去除】按鈕", MsgBoxStyle.OkOnly, "")
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked_2(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked_2(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Fun_App.get_teach("frmItemAddshopee2")
     End Sub
 End Class

@@ -484,8 +484,8 @@ Public Class frmItemAddshopee4
             ' Locked, shaded style for the key and marketplace columns. A user can read these
             ' cells but not change them under the protected sheet.
             ExcelCellStyleD.IsLocked = True
-            ExcelCellStyleD.FillForegroundColor = HSSFColor.LIGHT_TURQUOISE.index
-            ExcelCellStyleD.FillPattern = FillPatternType.SOLID_FOREGROUND
+            ExcelCellStyleD.FillForegroundColor = HSSFColor.LightTurquoise.Index
+            ExcelCellStyleD.FillPattern = FillPattern.SolidForeground
 
             Dim ExcelCellStyleD1 As HSSFCellStyle = workbook.CreateCellStyle
             ExcelCellStyleD1.VerticalAlignment = VerticalAlignment.Center
