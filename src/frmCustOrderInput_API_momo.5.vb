@@ -131,7 +131,8 @@ Partial Public Class frmCustOrderInput_API_momo
                     gvP.Item(dtPCol比對, e.RowIndex).Value = "失敗"
                     gvP.Item(dtPCol組合商品, e.RowIndex).Value = ""
                 Else
-                    gvP.Item(dtPCol商品代碼, e.RowIndex).Value = xGrp.Rows(0)("A01") & ""
+                    'Mono 值相同也會再觸發 CellValueChanged，相同時不寫回
+                    If (gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "") <> (xGrp.Rows(0)("A01") & "") Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = xGrp.Rows(0)("A01") & ""
                     gvP.Item(dtPCol商品名稱, e.RowIndex).Value = xGrp.Rows(0)("C01") & ""
                     gvP.Item(dtPCol比對, e.RowIndex).Value = fw("比對成功")
                     ' A non-blank C51 marks the product as a bundle.

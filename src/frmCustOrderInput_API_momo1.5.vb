@@ -116,7 +116,8 @@ Partial Public Class frmCustOrderInput_API_momo1
                         gvP.Item(dtPCol比對, e.RowIndex).Value = fw("失敗")
                         gvP.Item(dtPCol組合商品, e.RowIndex).Value = ""
                     Else
-                        gvP.Item(dtPCol商品代碼, e.RowIndex).Value = da.Rows(0).Item("A01") & ""
+                        'Mono 值相同也會再觸發 CellValueChanged，相同時不寫回
+                        If (gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "") <> (da.Rows(0).Item("A01") & "") Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = da.Rows(0).Item("A01") & ""
                         gvP.Item(dtPCol商品名稱, e.RowIndex).Value = da.Rows(0).Item("C01") & ""
                         gvP.Item(dtPCol比對, e.RowIndex).Value = fw("比對成功")
                         ' A non-blank C51 on the product marks it as a combo product.
