@@ -155,8 +155,10 @@ Partial Public Class frmCustOrderInput_API_momo
                 Call Fun_frmAuto.SubAutoFromX(Me, PrevResizeX)
             End If
         End If
-        '預覽區跟著視窗放大
+        '預覽區跟著視窗放大(表格不在 SubAutoFromX 內調整)
         GroupBox2.Height = Me.ClientSize.Height - GroupBox2.Top - 5
+        gvOrder.Width = Labelpro.Left - gvOrder.Left - 5
+        gvP.Width = GroupBox2.Width - gvP.Left - 5
         gvP.Height = GroupBox2.Height - gvP.Top - 5
     End Sub
 
@@ -632,6 +634,7 @@ Partial Public Class frmCustOrderInput_API_momo
         End If
 
         intErr = 0 : intRight = 0 : intRowY = 1
+        my蝦皮商品轉入 = False
         lblRt.Text = "0" : lblErr.Text = "0" : lblCount.Text = "0"
         dtO.Clear() : dtP.Clear() : dtS.Clear()
         List2.Items.Clear()

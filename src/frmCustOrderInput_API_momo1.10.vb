@@ -150,8 +150,10 @@ Partial Public Class frmCustOrderInput_API_momo1
                 Call Fun_frmAuto.SubAutoFromX(Me, PrevResizeX)
             End If
         End If
-        '預覽區跟著視窗放大
+        '預覽區跟著視窗放大(表格不在 SubAutoFromX 內調整)
         GroupBox2.Height = Me.ClientSize.Height - GroupBox2.Top - 5
+        gvOrder.Width = Labelpro.Left - gvOrder.Left - 5
+        gvP.Width = GroupBox2.Width - gvP.Left - 5
         gvP.Height = GroupBox2.Height - gvP.Top - 5
     End Sub
 
@@ -588,6 +590,7 @@ Partial Public Class frmCustOrderInput_API_momo1
         End If
 
         intErr = 0 : intRight = 0 : intRowY = 1
+        my蝦皮商品轉入 = False
         dtO.Clear() : dtP.Clear() : dtS.Clear()
 
         ComboAPID.Enabled = False
