@@ -472,7 +472,6 @@ Partial Module Fun_App2
                 strSQL &= SqlInsert("", False) & ","
                 strSQL &= SqlInsert("", False) & ","
                 strSQL &= SqlInsert("", False) & ","
-                strSQL &= SqlInsert("", False) & ","
                 strSQL &= String.Format("{0},", SqlInsert(TxtC38.Text.Trim, False))
                 If Not leadd Then
                     strSQL &= SqlInsert("Y", False) & "" & ","

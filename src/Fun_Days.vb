@@ -348,8 +348,9 @@ Module Fun_Days
         DB.objCmd.ExecuteNonQuery()
     End Sub
 
-    ''' <summary>下一個單號：rPrefix 加流水號，例如 rPrefix=20261215 得 202612150001。</summary>
+    ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
     Public Function NumberMY(ByRef DB As ClassDB, ByVal rTable As String, ByVal rField As String, ByVal rPrefix As String) As String
+        rPrefix = Trim(rPrefix).Replace("/", "").Replace("-", "")
         Dim s As String = Fun_GetData(DB, String.Format("select max({1}) from {0} where {1} like {2}", rTable, rField, SqlInsert(rPrefix & "%", False)))
         Dim n As Integer = 0
         If s.Length > rPrefix.Length Then n = CInt(Val(s.Substring(rPrefix.Length)))
