@@ -266,7 +266,7 @@ Module Fun_Excel
 
             font.FontHeightInPoints = byintsize
             If bybold Then
-                font.Boldweight = HSSFFont.BOLDWEIGHT_BOLD
+                font.Boldweight = NPOI.SS.UserModel.FontBoldWeight.Bold
             End If
             ' A colour of 0 leaves the font's existing colour unchanged.
             If byColor <> 0 Then
