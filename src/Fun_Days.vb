@@ -515,6 +515,7 @@ Module Fun_Days
         PuWarehouse = Trim(dt.Rows(0)("C33"))
         PuUC06 = Trim(dt.Rows(0)("C06"))
 
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001", dt, False) Then
             With dt.Rows(0)
                 PuC15 = Trim(.Item("C15")) : PuC21 = Trim(.Item("C21")) : PuC26 = Trim(.Item("C26"))
@@ -528,6 +529,7 @@ Module Fun_Days
                 PuC960 = Trim(.Item("C960"))
             End With
         End If
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001WH where A01=" & SqlInsert(PuWarehouse, False), dt, False) Then
             PuC105 = Trim(dt.Rows(0)("C105"))
             PuC137 = Trim(dt.Rows(0)("C137"))
