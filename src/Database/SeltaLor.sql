@@ -233,6 +233,7 @@ CREATE TABLE TBA011 (
   C66    nvarchar(100)  NULL,
   C67    nvarchar(100)  NULL,
   C68    nvarchar(100)  NULL,
+  C69    nvarchar(500)  NOT NULL DEFAULT '',               -- 庫存圖網址: web address of the item's picture (frmItemGroup TxtHttp)
   PRIMARY KEY (A01)
 );
 
@@ -241,6 +242,18 @@ CREATE TABLE TBA011GRIT (
   A01    nvarchar(30)   NOT NULL,                          -- bundle item code
   C01    nvarchar(30)   NOT NULL,                          -- member item code
   C02    decimal(18,4)  NOT NULL DEFAULT 1,                -- quantity of the member in one bundle. Not read by any code in src, for the missing bundle helpers (fun_chackItemNotGRItem, OrderIn_DtillUpdate_mydt4_ALL_TEST)
+  C03    decimal(18,4)  NOT NULL DEFAULT 0,                -- unit price of the member in the bundle (frmItemGroup grid 1 column C03)
+  C04    decimal(18,4)  NOT NULL DEFAULT 0,                -- amount C02 x C03 (frmItemGroup grid 1 column C04)
+  PRIMARY KEY (A01, C01)
+);
+
+-- TBA011GRSV: services of a bundle (frmItemGroup grid 2: C01, C02, C03, C04 and the service price TBA015.C02 as BC02), same shape as TBA011GRIT
+CREATE TABLE TBA011GRSV (
+  A01    nvarchar(30)   NOT NULL,                          -- bundle item code (TBA011.A01 with C51='Y')
+  C01    nvarchar(20)   NOT NULL,                          -- service code (TBA015.A01)
+  C02    decimal(18,4)  NOT NULL DEFAULT 1,                -- quantity of the service in one bundle
+  C03    decimal(18,4)  NOT NULL DEFAULT 0,                -- unit price in the bundle
+  C04    decimal(18,4)  NOT NULL DEFAULT 0,                -- amount C02 x C03
   PRIMARY KEY (A01, C01)
 );
 
