@@ -177,12 +177,6 @@ Partial Public Class frmItemGroup
                     SubAutoFromX(Me, PrevResizeX)
                 End If
             End If
-            '明細表格填滿視窗寬度，服務明細到視窗底
-            DataGridView1.Width = Me.ClientSize.Width - DataGridView1.Left * 2
-            DataGridView2.Width = DataGridView1.Width
-            If Me.ClientSize.Height - DataGridView2.Top - 6 > 60 Then
-                DataGridView2.Height = Me.ClientSize.Height - DataGridView2.Top - 6
-            End If
         End If
     End Sub
 

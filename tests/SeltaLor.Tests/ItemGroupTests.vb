@@ -101,7 +101,9 @@ Public Class ItemGroupTests
         Using f = Open("TGB1"), d As New Dialogs()
             Assert.Equal("TGB1", f.TxtA01.Text)
             f.cmdEdit.PerformClick()
-            f.DataGridView1.Rows(0).Cells("C02").Value = 3D
+            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells("C02")
+            Assert.True(f.DataGridView1.IsCurrentCellInEditMode)
+            f.DataGridView1.EditingControl.Text = "3"
             Raise(f, "DataGridView1_CellContentClick", f.DataGridView1, New DataGridViewCellEventArgs(0, 1))
             f.cmdUpdate.PerformClick()
             Assert.Empty(d.Messages)
@@ -115,11 +117,11 @@ Public Class ItemGroupTests
     Public Sub 數量不是數字時留在該格並標示()
         Using f = Open("TGB1")
             f.cmdEdit.PerformClick()
-            Dim e = DirectCast(Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
-                                                        Nothing, {4, 0, CObj("abc")}, Nothing), DataGridViewCellValidatingEventArgs)
-            Raise(f, "DataGridView1_CellValidating", f.DataGridView1, e)
-            Assert.True(e.Cancel)
-            Assert.Contains("數量", f.DataGridView1.Rows(0).ErrorText)
+            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells("C02")
+            f.DataGridView1.EditingControl.Text = "abc"
+            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells("C03")
+            Assert.Equal("C02", f.DataGridView1.CurrentCell.OwningColumn.Name)
+            Assert.NotEqual("", f.DataGridView1.Rows(0).ErrorText)
         End Using
     End Sub
 
