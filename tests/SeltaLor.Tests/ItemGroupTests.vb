@@ -2,10 +2,11 @@ Imports SeltaLor
 
 ''' <summary>
 ''' 組合商品(frmItemGroup)：開啟瀏覽、新增(商品查詢選兩項商品)、修改數量、刪除、取消編輯、必填檢查。
-''' 測試用商品 TGA1/TGA2、組合 TGB1/TGB2 每次重建。
+''' 測試用商品 TGA1/TGA2、組合 TGB1/TGB2 每個測試前建立、測試後刪除。
 ''' </summary>
 <Collection("StandIn")>
 Public Class ItemGroupTests
+    Implements IDisposable
 
     Public Sub New()
         Dim sb As New System.Text.StringBuilder
@@ -19,6 +20,11 @@ Public Class ItemGroupTests
         sb.AppendLine("insert into TBA011GRIT (A01,C01,C02,C03,C04) values ('TGB1','TGA2',1,20,20)")
         sb.AppendLine("insert into TBA011GRIT (A01,C01,C02,C03,C04) values ('TGB2','TGA1',3,10,30)")
         Assert.True(Fun_Days.Exec_Sql(Fun_Days.AdoConn1, sb.ToString, 0, False))
+    End Sub
+
+    '測試資料不留給其他測試
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "delete from TBA011GRIT where A01 like 'TG%'" & vbLf & "delete from TBA011 where A01 like 'TG%'", 0, False)
     End Sub
 
     Private Shared Function Q(ByVal sql As String) As String
