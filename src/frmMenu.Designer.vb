@@ -38,6 +38,7 @@ Partial Class frmMenu
         Me.btnCustOrderSet4 = New System.Windows.Forms.Button()
         Me.btnCustOrderSet5 = New System.Windows.Forms.Button()
         Me.btnHelpDB = New System.Windows.Forms.Button()
+        Me.btnItemGroup = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -101,6 +102,7 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet4)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet5)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemGroup)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -188,6 +190,14 @@ Partial Class frmMenu
         Me.btnHelpDB.Text = "助手異常紀錄"
         Me.btnHelpDB.UseVisualStyleBackColor = True
         '
+        'btnItemGroup
+        '
+        Me.btnItemGroup.Name = "btnItemGroup"
+        Me.btnItemGroup.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemGroup.TabIndex = 10
+        Me.btnItemGroup.Text = "組合商品"
+        Me.btnItemGroup.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -229,5 +239,6 @@ Partial Class frmMenu
     Friend WithEvents btnCustOrderSet4 As System.Windows.Forms.Button
     Friend WithEvents btnCustOrderSet5 As System.Windows.Forms.Button
     Friend WithEvents btnHelpDB As System.Windows.Forms.Button
+    Friend WithEvents btnItemGroup As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

@@ -86,4 +86,8 @@ Public Class frmMenu
         db.Close()
     End Sub
 
+    Private Sub btnItemGroup_Click(sender As Object, e As EventArgs) Handles btnItemGroup.Click
+        Call New frmItemGroup().ShowDialog()
+    End Sub
+
 End Class
