@@ -79,6 +79,50 @@ Partial Module Fun_App2
 
             REFDATA = Fun_frmAuto.fw("訂單")
 
+        ElseIf formx.Name = "frmCustOrderInput2" Then
+            Dim MyF As frmCustOrderInput2 = formx
+            TxtC13 = MyF.TxtC13
+            Txttax1 = MyF.Txttax1
+            Txttax2 = MyF.Txttax2
+            txtC46 = MyF.txtC46
+            TxtC35 = MyF.TxtC35
+            TxtC36 = MyF.TxtC36
+            TxtC01 = MyF.TxtC01
+            TxtC03 = MyF.TxtC03
+            cmbC05 = MyF.ComboC05
+            cmbC52 = MyF.ComboC52
+            cmbC12 = MyF.ComboA02
+            ComboC63 = MyF.ComboC63
+            TxtC37 = MyF.TxtC37
+            TxtC38 = MyF.TxtC38
+            TxtC39 = MyF.TxtC39
+            TxtC40 = MyF.TxtC40
+            TxtC41 = MyF.TxtC41
+            TxtC49 = MyF.TxtC49
+            TxtC50 = MyF.TxtC50
+            TxtC51 = MyF.TxtC51
+            TxtC04 = MyF.TxtC04
+            Dim TxtC15 As TextBox = MyF.TxtC15
+            TxtA01 = MyF.TxtA01
+            TxtC24 = MyF.TxtC24
+            TxtC25 = MyF.TxtC25
+            TxtC26 = MyF.TxtC26
+            txtPS = MyF.txtPS
+            txtPS1 = MyF.txtPS1
+
+            TxtC13.Text = IIf(MyF.TxtC13.Text = "", "0", MyF.TxtC13.Text)
+            Txttax1.Text = IIf(MyF.Txttax1.Text = "", "0", MyF.Txttax1.Text)
+            Txttax2.Text = IIf(MyF.Txttax2.Text = "", "0", MyF.Txttax2.Text)
+            txtC46.Text = IIf(MyF.txtC46.Text = "", "0", MyF.txtC46.Text)
+
+            TxtC35.Text = IIf(MyF.TxtC35.Text = "", "0", MyF.TxtC35.Text)
+            TxtC36.Text = IIf(MyF.TxtC36.Text = "", "0", MyF.TxtC36.Text)
+            TxtC15.Text = IIf(MyF.TxtC15.Text = "", "0", MyF.TxtC15.Text)
+            TxtC25.Text = IIf(MyF.TxtC25.Text = "", "0", MyF.TxtC25.Text)
+            TxtC26.Text = IIf(MyF.TxtC26.Text = "", "0", MyF.TxtC26.Text)
+
+            REFDATA = Fun_frmAuto.fw("訂單")
+
         ElseIf formx.Name = "frmCustOrderInput_API" Then
             Dim MyF As frmCustOrderInput_API = formx
             TxtC13 = MyF.TxtC13

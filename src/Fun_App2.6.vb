@@ -15,6 +15,7 @@ Partial Module Fun_App2
         Dim frmIn_API As frmCustOrderInput_API = Nothing
         Dim frmIn_API_v2 As frmCustOrderInput_API_V2 = Nothing
         Dim frmIn_API_momo1 As frmCustOrderInput_API_momo1 = Nothing
+        Dim frmIn2 As frmCustOrderInput2 = Nothing
 
         Dim Txtb1 As TextBox = Nothing
         Dim TxtC13 As TextBox = Nothing '總計
@@ -127,6 +128,50 @@ Partial Module Fun_App2
                         _TxtC57.Text = ""
                         _TxtC55 = frmIn.TxtC55 '運費
                         _TxtC56 = frmIn.TxtC56 '包裝費
+                        _TxtC58.Text = ""
+                        _TxtC59.Text = "0"
+
+                    ElseIf formx.Name.ToLower = "frmCustOrderInput2".ToLower Then
+                        frmIn2 = CType(formx, frmCustOrderInput2)
+
+                        Txtb1 = Nothing
+                        TxtC13 = frmIn2.TxtC13
+                        Txttax1 = frmIn2.Txttax1
+                        Txttax2 = frmIn2.Txttax2
+                        txtC46 = frmIn2.txtC46
+                        TxtC35 = frmIn2.TxtC35
+                        TxtC36 = frmIn2.TxtC36
+                        TxtC01 = frmIn2.TxtC01
+                        TxtC03 = frmIn2.TxtC03
+                        ComboC05 = frmIn2.ComboC05
+                        ComboC52 = frmIn2.ComboC52
+                        ComboA02 = frmIn2.ComboA02
+                        TxtC37 = frmIn2.TxtC37
+                        TxtC38 = frmIn2.TxtC38
+                        TxtC39 = frmIn2.TxtC39
+                        TxtC40 = frmIn2.TxtC40
+                        TxtC41 = frmIn2.TxtC41
+                        txtC42 = frmIn2.txtC42
+                        TxtC49 = frmIn2.TxtC49
+                        TxtC50 = frmIn2.TxtC50
+                        TxtC51 = frmIn2.TxtC51
+                        TxtC04 = frmIn2.TxtC04
+                        TxtC15 = frmIn2.TxtC15
+                        txtA01 = frmIn2.TxtA01
+                        txtC24 = frmIn2.TxtC24
+
+                        _TxtC19.Text = frmIn2.txtPS.Text
+                        _txtC40.Text = frmIn2.txtPS1.Text
+                        TxtC13.Text = IIf(frmIn2.TxtC13.Text = "", "0", frmIn2.TxtC13.Text)
+                        Txttax1.Text = IIf(frmIn2.Txttax1.Text = "", "0", frmIn2.Txttax1.Text)
+                        Txttax2.Text = IIf(frmIn2.Txttax2.Text = "", "0", frmIn2.Txttax2.Text)
+                        txtC46.Text = IIf(frmIn2.txtC46.Text = "", "0", frmIn2.txtC46.Text)
+                        TxtC35.Text = IIf(frmIn2.TxtC35.Text = "", "0", frmIn2.TxtC35.Text)
+                        TxtC36.Text = IIf(frmIn2.TxtC36.Text = "", "0", frmIn2.TxtC36.Text)
+                        TxtC15.Text = IIf(frmIn2.TxtC15.Text = "", "0", frmIn2.TxtC15.Text)
+                        _TxtC57.Text = ""
+                        _TxtC55 = frmIn2.TxtC55 '運費
+                        _TxtC56 = frmIn2.TxtC56 '包裝費
                         _TxtC58.Text = ""
                         _TxtC59.Text = "0"
 

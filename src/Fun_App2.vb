@@ -13,6 +13,7 @@ Partial Module Fun_App2
         Dim fq0_api As frmCustOrderInput_API = Nothing
         Dim fq0_api_v2 As frmCustOrderInput_API_V2 = Nothing
         Dim self As frmCustOrderInput_API_momo1 = Nothing
+        Dim fq0_2 As frmCustOrderInput2 = Nothing
 
         Dim myA01 As String = "" '訂單單號
         Dim myA02 As String = "" '倉庫代號
@@ -126,6 +127,53 @@ Partial Module Fun_App2
             myC86 = Trim(fq0.TxtC86.Text)
             myC87 = Trim(fq0.TxtC87.Text)
             myC89 = Trim(fq0.TxtC89.Text)
+
+        ElseIf formx.Name.ToLower = "frmCustOrderInput2".ToLower Then
+            '第二 Excel 匯入畫面：同 frmCustOrderInput，但畫面沒有 C86、C87、C89
+            fq0_2 = formx
+            myA01 = fq0_2.TxtA01.Text
+            myA02 = fq0_2.ComboA02.SelectedValue
+            myC01 = fq0_2.TxtC01.Text
+            If Trim(fq0_2.TxtC02.Text) = "" Then
+                myC02 = Format(TimeOfDay, "HH:mm")
+            Else
+                myC02 = Trim(fq0_2.TxtC02.Text)
+            End If
+            myC03 = fq0_2.TxtC03.Text
+            myC04 = fq0_2.TxtC04.Text
+            myC05 = fq0_2.ComboC05.SelectedValue
+            myC10 = IIf(fq0_2.TxtC13.Text = "", "0", fq0_2.TxtC13.Text)
+            myC11 = IIf(fq0_2.TxtC15.Text = "", "0", fq0_2.TxtC15.Text)
+
+            myC24 = fq0_2.TxtC24.Text
+            myC35 = IIf(fq0_2.TxtC35.Text = "", "0", fq0_2.TxtC35.Text)
+            myC36 = IIf(fq0_2.TxtC36.Text = "", "0", fq0_2.TxtC36.Text)
+            myC37 = fq0_2.TxtC37.Text
+            myC38 = fq0_2.TxtC38.Text
+            myC39 = fq0_2.TxtC39.Text
+            myC40 = fq0_2.TxtC40.Text
+            myC41 = fq0_2.TxtC41.Text
+            myC42 = fq0_2.txtC42.Text
+            myC46 = IIf(fq0_2.txtC46.Text = "", "0", fq0_2.txtC46.Text)
+            myC49 = fq0_2.TxtC49.Text
+
+            myC50 = fq0_2.TxtC50.Text
+            myC51 = fq0_2.TxtC51.Text
+            myC52 = fq0_2.ComboC52.SelectedValue
+
+            myC31 = IIf(fq0_2.Txttax1.Text = "", "0", fq0_2.Txttax1.Text)
+            myC32 = IIf(fq0_2.Txttax2.Text = "", "0", fq0_2.Txttax2.Text)
+            myC59 = fq0_2.TxtC59.Text
+            myC60 = fq0_2.TxtC60.Text
+            myC72 = fq0_2.txtC72.Text
+            myC73 = fq0_2.txtC73.Text
+            myC62 = fq0_2.TxtC62.Text
+            myC63 = fq0_2.ComboC63.SelectedValue & ""
+            myC68 = FormatDay(Convert.ToDateTime(Cdays).AddDays(PuC173), "yyyy/MM/dd")
+            myC47 = fq0_2.LabelC46.Text
+            myC67 = PuC21
+            myC70 = fq0_2.txtC70.Text
+            myC77 = fq0_2.TxtC77.Text
 
         ElseIf formx.Name.ToLower = "frmCustOrderInput_API".ToLower Then
             ' This branch matches the first one field for field, except that the order time is
