@@ -66,7 +66,8 @@ Partial Public Class frmCustOrderInput2
                     gvP.Item(dtPCol比對, e.RowIndex).Value = "失敗"
                     gvP.Item(dtPCol組合商品, e.RowIndex).Value = ""
                 Else
-                    gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dt.Rows(0)("A01") & ""
+                    ' Mono 的 DataGridView 設相同值也會再觸發 CellValueChanged，值不同才寫回
+                    If gvP.Item(dtPCol商品代碼, e.RowIndex).Value & "" <> dt.Rows(0)("A01") & "" Then gvP.Item(dtPCol商品代碼, e.RowIndex).Value = dt.Rows(0)("A01") & ""
                     gvP.Item(dtPCol商品名稱, e.RowIndex).Value = dt.Rows(0)("C01") & ""
                     gvP.Item(dtPCol比對, e.RowIndex).Value = fw("比對成功")
 
