@@ -200,23 +200,67 @@ Partial Public Class frmCustOrderInput2
     End Sub
 
     ''' <summary>
-    ''' 訂購日期不同時：打開旁邊的合併方式選單。
+    ''' 訂購日期不同時：說明旁邊合併方式選單的各選項。
     ''' </summary>
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
-        If ComboC122.Enabled = False Then Exit Sub
-        ComboC122.Focus()
-        ComboC122.DroppedDown = True
+        Dim strMsg As String = "EXCEL 同一訂購人(收件人、電話相同)的資料列合併成一張訂單：" & vbCrLf2
+        Dim dt As DataTable = TryCast(ComboC122.DataSource, DataTable)
+        If dt IsNot Nothing Then
+            For Each dr As DataRow In dt.Rows
+                strMsg &= dr("cText") & vbCrLf
+            Next
+        End If
+        MsgBox_fw(strMsg, MsgBoxStyle.OkOnly, "")
     End Sub
 
     ''' <summary>
-    ''' 選擇編輯：預覽區選取的儲存格所在訂單打勾。
+    ''' 選擇編輯：勾選的訂單一次改成同一個值，改哪一欄依預覽區目前的欄位(顧客付款方式名稱、服務員，其餘為物流)。
     ''' </summary>
     Private Sub lKC705C1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lKC705C1.LinkClicked
-        If gvOrder.RowCount <= 0 Then Exit Sub
-        For Each c As DataGridViewCell In gvOrder.SelectedCells
-            If c.RowIndex >= 0 Then dtO.Rows(c.RowIndex).Item("DL") = "V"
-        Next
-        gvOrder.Refresh()
+        Dim intCol As Integer = -1
+        Dim Sqlstr As String() = Nothing
+        If dtO.Select("DL='V'").Length = 0 Then
+            MsgBox_fw("請勾選資料", MsgBoxStyle.OkOnly, "")
+            Exit Sub
+        End If
+        If gvOrder.CurrentCell IsNot Nothing Then intCol = gvOrder.CurrentCell.ColumnIndex
+        Try
+            Select Case intCol
+                Case dt0Col顧客付款方式名稱
+                    Dim sSel As New sHelpSEL
+                    sSel.Owner = Me
+                    If sSel.gHelp("TBB009AC", Me.Name, Sqlstr, "", "", "", "") = True Then
+                        For Each dr As DataRow In dtO.Select("DL='V'")
+                            dr(dt0Col顧客付款方式) = Sqlstr(0) '顧客付款方式代碼
+                            dr(dt0Col顧客付款方式名稱) = Sqlstr(1) '顧客付款方式名稱
+                        Next
+                    End If
+                    sSel.Dispose()
+                Case dt0Col服務員
+                    Dim strBack As String = ""
+                    Dim objEmp As New frmPosEmp
+                    objEmp.Owner = Me
+                    If objEmp.gHelp(strBack, Fun_Days.funEmpSql(Fun_Days.PubstrSalon, Me.ComboC63, True, "", 0), fw("服務員")) = True Then
+                        For Each dr As DataRow In dtO.Select("DL='V'")
+                            dr(dt0Col服務員) = Split(strBack, "|_|")(0)
+                        Next
+                    End If
+                Case Else
+                    Dim sSel As New sHelpSEL
+                    sSel.Owner = Me
+                    If sSel.gHelp("TBA103", Me.Name, Sqlstr, "", "", "", "") = True Then
+                        For Each dr As DataRow In dtO.Select("DL='V'")
+                            dr(dt0Col物流商) = Trim(Sqlstr(0))  '物流商
+                            dr(dt0Col物流方式) = Trim(Sqlstr(1))    '物流方式
+                            dr(dt0Col物流名稱) = Trim(Sqlstr(3)) '物流名稱
+                        Next
+                    End If
+                    sSel.Dispose()
+            End Select
+            gvOrder.Refresh()
+        Catch ex As Exception
+            ShowMsg(Me, ex, Err, "")
+        End Try
     End Sub
 
     ''' <summary>
