@@ -39,6 +39,7 @@ Partial Class frmMenu
         Me.btnCustOrderSet5 = New System.Windows.Forms.Button()
         Me.btnHelpDB = New System.Windows.Forms.Button()
         Me.btnItemGroup = New System.Windows.Forms.Button()
+        Me.btnCustOrderInput2 = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -103,6 +104,7 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet5)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemGroup)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput2)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -198,6 +200,14 @@ Partial Class frmMenu
         Me.btnItemGroup.Text = "組合商品"
         Me.btnItemGroup.UseVisualStyleBackColor = True
         '
+        'btnCustOrderInput2
+        '
+        Me.btnCustOrderInput2.Name = "btnCustOrderInput2"
+        Me.btnCustOrderInput2.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderInput2.TabIndex = 11
+        Me.btnCustOrderInput2.Text = "舊版Excel匯入"
+        Me.btnCustOrderInput2.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -240,5 +250,6 @@ Partial Class frmMenu
     Friend WithEvents btnCustOrderSet5 As System.Windows.Forms.Button
     Friend WithEvents btnHelpDB As System.Windows.Forms.Button
     Friend WithEvents btnItemGroup As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderInput2 As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

@@ -90,4 +90,10 @@ Public Class frmMenu
         Call New frmItemGroup().ShowDialog()
     End Sub
 
+    Private Sub btnCustOrderInput2_Click(sender As Object, e As EventArgs) Handles btnCustOrderInput2.Click
+        Dim f As New frmCustOrderInput2
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
 End Class
