@@ -8,6 +8,8 @@ dotnet build stubs/SqlServerStandIn -nologo -v q
 out=src/bin/Debug/net48
 data=$out/StandInData
 mkdir -p "$data/sql"
+# 結構檔比資料庫新時，重新建立資料庫
+if [ -n "$(find src/Database -newer "$data/sql/seltalor.db" 2>/dev/null)" ]; then rm -f "$data"/sql/*.db; fi
 cp -rn stubs/Shopee/sample/. stubs/MomoSDK/sample/. "$data/"
 mono stubs/SqlServerStandIn/bin/Debug/net48/SqlServerStandIn.exe 14330 "$data/sql" src/Database > "$data/standin.out" 2> "$data/standin.log" &
 pid=$!
