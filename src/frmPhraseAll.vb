@@ -294,6 +294,8 @@ Public Class frmPhraseAll
     ''' </summary>
     Private Sub ShowGrid(ByVal rIndex As Short)
         Dim s_Sql As String
+        '先解除表格繫結再重讀資料表，表格才會顯示重讀的資料列(編輯中的儲存格也不會寫回已清除的列)
+        DataGridView1.DataSource = Nothing
         Select Case rIndex
 
 
