@@ -73,10 +73,10 @@ Public Class frmCustOrderSet5
     End Sub
 
     ''' <summary>
-    ''' Picking a warehouse reloads ComboC21 from a query built on it. If setting its value fails,
-    ''' it is left empty, and btnsave_Click then refuses to save.
+    ''' 抄自 frmCustOrderSet4(換據點重載店員)。本畫面沒有店員，ComboC21 是依據的數量(B/A)，
+    ''' 所以不接 ComboC20 的選取事件，以免換倉庫後 ComboC21 變成員工清單而無法存檔。
     ''' </summary>
-    Private Sub ComboC01_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboC20.SelectionChangeCommitted
+    Private Sub ComboC01_SelectionChangeCommitted(sender As Object, e As EventArgs)
         Dim sSql As String
         sSql = funEmpSql(PubstrSalon, ComboC20, True, "", 0)
         Call ComboLists(ComboC21, sSql, "TextClear", Nothing, Nothing)  '清空

@@ -4,7 +4,7 @@ Imports SeltaLor
 
 ''' <summary>
 ''' 查詢與設定畫面：人員/物流/收款方式/日期/商品查詢的點選回傳、摘要檔(商品分類、收款方式)、
-''' 自訂欄位順序、訂單/庫存輔助設定的存檔與檢查、教學網頁、圖片檢視、輔助異常紀錄。
+''' 自訂欄位順序、訂單/庫存輔助設定的存檔與檢查、圖片檢視、輔助異常紀錄。
 ''' </summary>
 <Collection("StandIn")>
 Public Class LookupSettingsTests
@@ -173,6 +173,174 @@ Public Class LookupSettingsTests
         Assert.Equal("轉帳", 查("select C01 from TBB009AC where A01='00005'"))
         執行("delete from TBB009 where A01='S0001'")
         執行("delete from TBB009AC where A01='00005'")
+    End Sub
+
+    <Fact>
+    Public Sub 圖片檢視_依圖片大小顯示_雙擊關閉_沒有檔案不開視窗()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "seltalor-" & Guid.NewGuid.ToString("N") & ".png")
+        Using b As New Drawing.Bitmap(40, 30)
+            b.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim sz As Drawing.Size
+        Dim shown As Integer = 0
+        Using d As New Dialogs(操作(Of frmLoadImage)(Sub(f)
+                                                        shown += 1
+                                                        sz = f.PictureBox1.Image.Size
+                                                        事件(f, "PictureBox1_DoubleClick", f.PictureBox1, EventArgs.Empty)
+                                                    End Sub))
+            Assert.True(New frmLoadImage().gHelp(file))
+            Assert.Equal(New Drawing.Size(40, 30), sz)
+            Assert.True(New frmLoadImage().gHelp(file & ".none"))
+            Assert.Equal(1, shown)
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
+    '自訂欄位順序：測試用的匯入類型 TESTTYPE 三個欄位
+    Private Shared Sub 自訂欄位資料()
+        執行("delete from TBA129 where A01='TESTTYPE'")
+        執行("insert into TBA129 (A01,A02,C01,C02,C03,C04) values ('TESTTYPE','C05','Y','訂單編號','',1)")
+        執行("insert into TBA129 (A01,A02,C01,C02,C03,C04) values ('TESTTYPE','C10','Y','商品名稱','',2)")
+        執行("insert into TBA129 (A01,A02,C01,C02,C03,C04) values ('TESTTYPE','C20','','備註','',3)")
+    End Sub
+
+    '開啟自訂欄位順序，依序填入每組 Excel 欄位並存檔；傳回每次存檔的訊息與重開時的欄位
+    Private Shared Function 自訂欄位存檔(ByVal ParamArray rSets()() As String) As List(Of String)
+        Dim m As New List(Of String)
+        Using d As New Dialogs(操作(Of frmCustOrderSet)(Sub(f)
+                                                           For Each cols In rSets
+                                                               For i As Integer = 0 To cols.Length - 1
+                                                                   f.DataGridView1.Rows(i).Cells(2).Value = cols(i)
+                                                               Next
+                                                               f.Button1.PerformClick()
+                                                           Next
+                                                           f.Close()
+                                                       End Sub))
+            Assert.True(New frmCustOrderSet().gHelp("TESTTYPE", "frmMenu", "測試平台"))
+            m.AddRange(d.Messages)
+        End Using
+        Using d As New Dialogs(操作(Of frmCustOrderSet)(Sub(f)
+                                                           m.Add(String.Join(",", f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value & "")))
+                                                           f.Close()
+                                                       End Sub))
+            Call New frmCustOrderSet().gHelp("TESTTYPE", "frmMenu", "測試平台")
+        End Using
+        Return m
+    End Function
+
+    <Fact>
+    Public Sub 自訂欄位順序_存檔後重開看得到()
+        自訂欄位資料()
+        Dim m = 自訂欄位存檔({"a", "B", ""})
+        Assert.Equal({"設定完成", "A,B,"}, m)
+        Assert.Equal("A", 查("select C03 from TBA129 where A01='TESTTYPE' and A02='C05'"))
+        執行("delete from TBA129 where A01='TESTTYPE'")
+    End Sub
+
+    <Fact>
+    Public Sub 自訂欄位順序_必填空白_欄位重覆_欄位格式錯誤不存檔()
+        自訂欄位資料()
+        Dim m = 自訂欄位存檔({"A", "", "C"}, {"A", "A", ""}, {"A", "B1", ""})
+        Assert.Equal(4, m.Count)
+        Assert.Contains("商品名稱 所對應的Excel欄位需填入資料", m(0))
+        Assert.Contains("Excel欄位重覆", m(1))
+        Assert.Contains("A~ZZ", m(2))
+        Assert.Equal(",,", m(3))
+        執行("delete from TBA129 where A01='TESTTYPE'")
+    End Sub
+
+    <Fact>
+    Public Sub 訂單輔助_開啟後存檔寫回商店設定()
+        Dim sYN As String = "", s據點 As String = ""
+        Dim ok As Boolean
+        Using d As New Dialogs(操作(Of frmCustOrderSet4)(Sub(f)
+                                                            f.ComboC11.SelectedValue = "Y"
+                                                            f.ComboC13.SelectedValue = "A"
+                                                            f.btnsave.PerformClick()
+                                                            f.btnClose.PerformClick()
+                                                        End Sub))
+            ok = New frmCustOrderSet4().gHelp("shopee_API", "10001", "示範蝦皮商店", sYN, s據點)
+            Assert.Equal({"訂單輔助更新完成"}, d.Messages)
+        End Using
+        Assert.True(ok)
+        Assert.Equal("Y", sYN)
+        Assert.Equal("主倉庫", s據點)
+        Assert.Equal("YA", 查("select C11+C13 from TBA142 where A01='shopee_API' and A02='10001'"))
+        執行("update TBA142 set C11='',C13='B' where A01='shopee_API' and A02='10001'")
+    End Sub
+
+    <Fact>
+    Public Sub 訂單輔助_代入的顧客不存在不存檔()
+        Dim sYN As String = "", s據點 As String = ""
+        Dim ok As Boolean
+        Using d As New Dialogs(操作(Of frmCustOrderSet4)(Sub(f)
+                                                            f.ComboC14.SelectedValue = "C"
+                                                            f.TxtC16.Text = "NOBODY"
+                                                            f.btnsave.PerformClick()
+                                                            f.btnClose.PerformClick()
+                                                        End Sub))
+            ok = New frmCustOrderSet4().gHelp("shopee_API", "10001", "示範蝦皮商店", sYN, s據點)
+            Assert.Contains(d.Messages, Function(x) x.Contains("顧客必須存在資料中"))
+        End Using
+        Assert.False(ok)
+        Assert.Equal("B", 查("select C14 from TBA142 where A01='shopee_API' and A02='10001'"))
+    End Sub
+
+    <Fact>
+    Public Sub 庫存輔助_選倉庫後存檔寫回商店設定()
+        Dim sYN As String = "", s據點 As String = ""
+        Dim ok As Boolean
+        Using d As New Dialogs(操作(Of frmCustOrderSet5)(Sub(f)
+                                                            f.ComboC19.SelectedValue = "Y"
+                                                            f.ComboC20.SelectedValue = "01"
+                                                            事件(f.ComboC20, "OnSelectionChangeCommitted", EventArgs.Empty)
+                                                            f.ComboC21.SelectedValue = "A"
+                                                            f.TxtC22.Text = "50"
+                                                            f.btnsave.PerformClick()
+                                                            f.btnClose.PerformClick()
+                                                        End Sub))
+            ok = New frmCustOrderSet5().gHelp("shopee_API", "10001", "示範蝦皮商店", sYN, s據點)
+            Assert.Equal({"庫存輔助更新完成"}, d.Messages)
+        End Using
+        Assert.True(ok)
+        Assert.Equal("Y", sYN)
+        Assert.Equal("Y01A50", 查("select C19+C20+C21+cast(cast(C22 as int) as nvarchar(10)) from TBA142 where A01='shopee_API' and A02='10001'"))
+        執行("update TBA142 set C19='',C21='B',C22=100 where A01='shopee_API' and A02='10001'")
+    End Sub
+
+    <Fact>
+    Public Sub 庫存輔助_百分比超出範圍不存檔()
+        Dim sYN As String = "", s據點 As String = ""
+        Using d As New Dialogs(操作(Of frmCustOrderSet5)(Sub(f)
+                                                            f.TxtC22.Text = "0"
+                                                            f.btnsave.PerformClick()
+                                                            f.btnClose.PerformClick()
+                                                        End Sub))
+            Assert.False(New frmCustOrderSet5().gHelp("shopee_API", "10001", "示範蝦皮商店", sYN, s據點))
+            Assert.Contains(d.Messages, Function(x) x.Contains("1-100"))
+        End Using
+        Assert.Equal("100", 查("select cast(C22 as int) from TBA142 where A01='shopee_API' and A02='10001'"))
+    End Sub
+
+    <Fact>
+    Public Sub 輔助異常紀錄_列出訂單與庫存紀錄_7天內沒有紀錄時告知()
+        Dim notes As New List(Of String)
+        For Each t In {"A", "B"}
+            Dim db As ClassMSDB = Nothing
+            Dim msg As String = ""
+            Assert.True(Fun_Days.OpenDB(db, msg), msg)
+            Using d As New Dialogs(操作(Of sHelpDB)(Sub(f)
+                                                       notes.Add(f.Text & ":" & String.Join(",", f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value & "")))
+                                                       '7天內的處理紀錄轉出：示範紀錄較舊，只有訊息
+                                                       事件(f, "LinksppoeList_LinkClicked", f.LinksppoeList, Nothing)
+                                                       f.Close()
+                                                   End Sub))
+                Call New sHelpDB().gHelp(db, t, If(t = "A", "10001", ""))
+                Assert.Equal({"7天之內無任何紀錄!!可供查看。"}, d.Messages)
+            End Using
+            db.Close()
+        Next
+        Assert.Equal({"訂單輔助讀取異常紀錄:訂單讀取失敗(示範)", "庫存輔助上傳異常紀錄:庫存上傳失敗(示範)"}, notes)
     End Sub
 
 End Class
