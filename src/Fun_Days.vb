@@ -344,8 +344,9 @@ Module Fun_Days
         DB.objCmd.ExecuteNonQuery()
     End Sub
 
-    ''' <summary>下一個單號：rPrefix 加流水號，例如 rPrefix=20261215 得 202612150001。</summary>
+    ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
     Public Function NumberMY(ByRef DB As ClassDB, ByVal rTable As String, ByVal rField As String, ByVal rPrefix As String) As String
+        rPrefix = Trim(rPrefix).Replace("/", "").Replace("-", "")
         Dim s As String = Fun_GetData(DB, String.Format("select max({1}) from {0} where {1} like {2}", rTable, rField, SqlInsert(rPrefix & "%", False)))
         Dim n As Integer = 0
         If s.Length > rPrefix.Length Then n = CInt(Val(s.Substring(rPrefix.Length)))
@@ -572,6 +573,7 @@ Module Fun_Days
         PuWarehouse = Trim(dt.Rows(0)("C33"))
         PuUC06 = Trim(dt.Rows(0)("C06"))
 
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001", dt, False) Then
             With dt.Rows(0)
                 PuC15 = Trim(.Item("C15")) : PuC21 = Trim(.Item("C21")) : PuC26 = Trim(.Item("C26"))
@@ -585,6 +587,7 @@ Module Fun_Days
                 PuC960 = Trim(.Item("C960"))
             End With
         End If
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001WH where A01=" & SqlInsert(PuWarehouse, False), dt, False) Then
             PuC105 = Trim(dt.Rows(0)("C105"))
             PuC137 = Trim(dt.Rows(0)("C137"))

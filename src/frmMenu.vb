@@ -86,4 +86,14 @@ Public Class frmMenu
         db.Close()
     End Sub
 
+    Private Sub btnItemGroup_Click(sender As Object, e As EventArgs) Handles btnItemGroup.Click
+        Call New frmItemGroup().ShowDialog()
+    End Sub
+
+    Private Sub btnCustOrderInput2_Click(sender As Object, e As EventArgs) Handles btnCustOrderInput2.Click
+        Dim f As New frmCustOrderInput2
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
 End Class
