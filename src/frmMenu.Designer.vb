@@ -40,6 +40,8 @@ Partial Class frmMenu
         Me.btnHelpDB = New System.Windows.Forms.Button()
         Me.btnItemGroup = New System.Windows.Forms.Button()
         Me.btnCustOrderInput2 = New System.Windows.Forms.Button()
+        Me.btnMomo = New System.Windows.Forms.Button()
+        Me.btnMomo1 = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -105,6 +107,8 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemGroup)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput2)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo1)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -208,6 +212,22 @@ Partial Class frmMenu
         Me.btnCustOrderInput2.Text = "舊版Excel匯入"
         Me.btnCustOrderInput2.UseVisualStyleBackColor = True
         '
+        'btnMomo
+        '
+        Me.btnMomo.Name = "btnMomo"
+        Me.btnMomo.Size = New System.Drawing.Size(120, 40)
+        Me.btnMomo.TabIndex = 12
+        Me.btnMomo.Text = "momo API 訂單"
+        Me.btnMomo.UseVisualStyleBackColor = True
+        '
+        'btnMomo1
+        '
+        Me.btnMomo1.Name = "btnMomo1"
+        Me.btnMomo1.Size = New System.Drawing.Size(120, 40)
+        Me.btnMomo1.TabIndex = 13
+        Me.btnMomo1.Text = "momo API 對帳訂單"
+        Me.btnMomo1.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -251,5 +271,7 @@ Partial Class frmMenu
     Friend WithEvents btnHelpDB As System.Windows.Forms.Button
     Friend WithEvents btnItemGroup As System.Windows.Forms.Button
     Friend WithEvents btnCustOrderInput2 As System.Windows.Forms.Button
+    Friend WithEvents btnMomo As System.Windows.Forms.Button
+    Friend WithEvents btnMomo1 As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

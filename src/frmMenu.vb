@@ -96,4 +96,16 @@ Public Class frmMenu
         f.ShowDialog()
     End Sub
 
+    Private Sub btnMomo_Click(sender As Object, e As EventArgs) Handles btnMomo.Click
+        Dim f As New frmCustOrderInput_API_momo
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
+    Private Sub btnMomo1_Click(sender As Object, e As EventArgs) Handles btnMomo1.Click
+        Dim f As New frmCustOrderInput_API_momo1
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
 End Class
