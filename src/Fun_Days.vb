@@ -154,10 +154,6 @@ Module Fun_Days
         Return FormatDay(Now, "HH:mm")
     End Function
 
-    ''' <summary>日期文字轉 Unix 秒數(當地時間)</summary>
-    Public Function ToUnixTime(ByVal rDay As Object) As Long
-        Return CLng((CDate(rDay).ToUniversalTime - New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds)
-    End Function
 #End Region
 
 #Region "文字"
@@ -348,8 +344,9 @@ Module Fun_Days
         DB.objCmd.ExecuteNonQuery()
     End Sub
 
-    ''' <summary>下一個單號：rPrefix 加流水號，例如 rPrefix=20261215 得 202612150001。</summary>
+    ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
     Public Function NumberMY(ByRef DB As ClassDB, ByVal rTable As String, ByVal rField As String, ByVal rPrefix As String) As String
+        rPrefix = Trim(rPrefix).Replace("/", "").Replace("-", "")
         Dim s As String = Fun_GetData(DB, String.Format("select max({1}) from {0} where {1} like {2}", rTable, rField, SqlInsert(rPrefix & "%", False)))
         Dim n As Integer = 0
         If s.Length > rPrefix.Length Then n = CInt(Val(s.Substring(rPrefix.Length)))
@@ -495,6 +492,67 @@ Module Fun_Days
     End Sub
 #End Region
 
+#Region "蝦皮商品"
+    '商品代碼會當作圖檔名稱(Image\Item+商品代碼)，不可用的字元
+    Private Const str不可用字元 As String = "\/:*?""<>|"
+
+    ''' <summary>去除代碼中不能當檔名的字元(\ / : * ? " &lt; &gt; |)及頭尾空白。n：1 商品代碼。</summary>
+    Public Function upDatafineName(ByVal rCode As String, ByVal n As Integer) As String
+        Dim s As String = Trim(rCode)
+        For Each c As Char In str不可用字元
+            s = s.Replace(c, "")
+        Next
+        Return s.Trim
+    End Function
+
+    ''' <summary>代碼含有不能當檔名的字元時傳回訊息，沒有問題傳回 ""。n：1 商品代碼。</summary>
+    Public Function ChackDatafineName(ByVal rCode As String, ByVal rColName As String, ByVal n As Integer) As String
+        ChackDatafineName = ""
+        If Trim(rCode).IndexOfAny(str不可用字元.ToCharArray) >= 0 Then
+            ChackDatafineName = "「" & rColName & "」 " & Trim(rCode) & fw(" 不可含有 \ / : * ? "" < > | 等字元") & strNewLine
+        End If
+    End Function
+
+    ''' <summary>
+    ''' 新商品的代碼：已輸入代碼就用輸入的；沒有輸入時，系統自動編碼(PuC15="A")取下一個代碼，
+    ''' 否則傳回 False(rErr 為訊息)。rInput 為畫面上原本輸入的代碼。
+    ''' </summary>
+    Public Function fun_newItem_strCodeGet(ByVal rColName As String, ByRef rCode As String, ByRef rErr As String, ByVal rInput As String) As Boolean
+        rErr = ""
+        If Trim(rCode) <> "" Then Return True
+        If PuC15 = "A" Then
+            Return fun_newItem_strCodeGet_auto(rColName, rCode, rErr, rInput)
+        End If
+        rErr = "「" & rColName & "」 " & Trim(rInput) & fw(" 必須輸入!!")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' 系統自動編碼：今天日期 yyMMdd 加 4 位流水號(TBA011.A01 最大號 + 1)，例如 2612150001。
+    ''' 用 AdoConn1，跟著呼叫者的交易，同一交易中新增的商品也算在內。
+    ''' </summary>
+    Public Function fun_newItem_strCodeGet_auto(ByVal rColName As String, ByRef rCode As String, ByRef rErr As String, ByVal rInput As String) As Boolean
+        rErr = ""
+        Try
+            rCode = NumberMY(AdoConn1, "TBA011", "A01", FormatDay(Now, "yyMMdd"))
+        Catch ex As Exception
+            rCode = ""
+            rErr = "「" & rColName & "」 " & fw("自動編碼失敗!!") & ex.Message
+            Return False
+        End Try
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' 重算商品平均成本(TBA011.C05)。本程式沒有進貨單據，以傳入的成本為平均成本。
+    ''' 用 DB.objCmd，跟著呼叫者的交易；錯誤拋回呼叫者。
+    ''' </summary>
+    Public Sub subTBBCostAvg(ByRef DB As ClassDB, ByVal rItem As String, ByVal rCost As String)
+        DB.objCmd.CommandText = String.Format("update TBA011 set C05={0} where A01={1}", SqlInsert(rCost, True), SqlInsert(rItem, False))
+        DB.objCmd.ExecuteNonQuery()
+    End Sub
+#End Region
+
 #Region "登入"
     ''' <summary>
     ''' 依設定檔開啟 AdoConn1，讀取登入人員(TBA007)、系統參數(TBA001)及倉庫參數(TBA001WH)。
@@ -515,6 +573,7 @@ Module Fun_Days
         PuWarehouse = Trim(dt.Rows(0)("C33"))
         PuUC06 = Trim(dt.Rows(0)("C06"))
 
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001", dt, False) Then
             With dt.Rows(0)
                 PuC15 = Trim(.Item("C15")) : PuC21 = Trim(.Item("C21")) : PuC26 = Trim(.Item("C26"))
@@ -528,6 +587,7 @@ Module Fun_Days
                 PuC960 = Trim(.Item("C960"))
             End With
         End If
+        dt = New DataTable
         If Fun_GetData(AdoConn1, "select * from TBA001WH where A01=" & SqlInsert(PuWarehouse, False), dt, False) Then
             PuC105 = Trim(dt.Rows(0)("C105"))
             PuC137 = Trim(dt.Rows(0)("C137"))
