@@ -229,9 +229,11 @@ Partial Public Class frmCustOrderInput_API
         Application.DoEvents()
 
         strSelectWH = ComboAPID.Text
+        my蝦皮商品轉入 = CheckBox4.Checked  '勾選時可將比對不到的商品新增為商品
         If get_API_蝦皮(False, CLng(ComboAPID.SelectedValue), "") Then
             btnAgain.Visible = True
             btnAdd.Visible = True
+            cmdItemAdd.Visible = my蝦皮商品轉入 : cmdItemAdd2.Visible = my蝦皮商品轉入
         Else
             btnIn.Visible = True
         End If
@@ -308,6 +310,39 @@ Partial Public Class frmCustOrderInput_API
         myfrm.Dispose()
         Call Fun_Days.ComboLists(Me.ComboAPID, "Select A02 as cNo,rtrim(C02) +' '+rtrim(A02) as cText from TBA142 where A01='shopee_API' order by A02", "請選擇", Nothing, Nothing)
         Call Fun_Days.ComboLists(Me.ComboAPIDWHID, "Select C01 as cNo,rtrim(A02) as cText from TBA142 where A01='shopee_API' order by A02", "請選擇", Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' 蝦皮與本系統商品比對(frmItemAddshopee4)：所選的蝦皮商店。
+    ''' </summary>
+    Private Sub lKList_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lKList.LinkClicked
+        If Fun_Days.Trim(ComboAPID.SelectedValue & "") = "" Then
+            MsgBox_fw("請選擇蝦皮商店", MsgBoxStyle.OkOnly, "")
+            Exit Sub
+        End If
+        Dim myfrm As New frmItemAddshopee4
+        myfrm.Owner = Me
+        myfrm.gHelp(CLng(ComboAPID.SelectedValue))
+    End Sub
+
+    ''' <summary>
+    ''' 將無法比對的商品(有蝦皮商品對應碼 TBA171)新增至EzTooL當成新商品(frmItemAddplatform)，有新增時重新取得訂單。
+    ''' </summary>
+    Private Sub cmdItemAdd_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles cmdItemAdd.LinkClicked
+        Dim dtid As New DataTable
+        Dim leedit As Boolean = False
+        dtid.Columns.Add("EZ_platform_id", GetType(String))
+        For Each dr As DataRow In dtP.Select("商品代碼='' and EZ平台商品對應碼<>''")
+            If dtid.Select("EZ_platform_id='" & dr("EZ平台商品對應碼") & "'").Length = 0 Then dtid.Rows.Add(dr("EZ平台商品對應碼"))
+        Next
+        If dtid.Rows.Count = 0 Then Exit Sub
+        Dim myfrm As New frmItemAddplatform
+        myfrm.Owner = Me
+        myfrm.gHelp(dtid, ComboAPID.SelectedValue & "", leedit)
+        If leedit Then
+            btnClear_Click(btnAgain, System.EventArgs.Empty)
+            btnIn_Click(btnIn, System.EventArgs.Empty)
+        End If
     End Sub
 
     Private Sub showmsg1(ByVal step1 As Integer)
@@ -459,15 +494,28 @@ Partial Public Class frmCustOrderInput_API
     End Sub
 
     ''' <summary>
-    ''' 重新讀取商品代碼的前後符號(PuC248、PuC249)，讀取平台商品貨號時用。
+    ''' 讀取「用符號讀取商品代碼」的起訖符號到 PuC248、PuC249：據點(TBA001WH.C248、C249)有設定起始符號時用據點的，
+    ''' 否則用系統參數(TBA001)。(與 frmCustOrderInput 相同)
     ''' </summary>
-    Private Sub set_欄位符號(ByVal by據點 As String)
+    Private Sub set_欄位符號(ByVal by倉庫代號 As Object)
         Dim dt As New DataTable
-        If Fun_Days.Fun_GetData(AdoConn1, "select C248,C249 from TBA001", dt, False) Then
-            PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
-            PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
-        End If
-        dt.Dispose()
+        Dim strSQL As String
+        Try
+            If Fun_GetData(AdoConn1, "select C248,C249 from TBA001", dt, False) = True Then
+                PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
+                PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
+            End If
+            dt.Reset()
+            strSQL = "select C248,C249 from TBA001WH where A01=" & SqlInsert(Fun_Days.Trim(by倉庫代號), False)
+            If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+                If Fun_Days.Trim(dt.Rows(0)("C248")) <> "" Then
+                    PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
+                    PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
+                End If
+            End If
+        Catch ex As Exception
+            MsgBox_fw(Err.Description, MsgBoxStyle.OkOnly, "")
+        End Try
     End Sub
 
     ''' <summary>

@@ -236,6 +236,7 @@ Partial Public Class frmCustOrderInput_API_V2
         Application.DoEvents()
 
         strSelectWH = ComboAPID.Text
+        my蝦皮商品轉入 = CheckBox4.Checked  '勾選時可將比對不到的商品新增為商品
         get_API_蝦皮_V2(False, CLng(ComboAPID.SelectedValue), "")
 
         ini_rw("EZTooL_RpWork", "frmCustOrderInput_API_ComboDown", ComboDown.SelectedValue & "", True)
@@ -248,6 +249,26 @@ Partial Public Class frmCustOrderInput_API_V2
         btnClose.Visible = True
         TL2.Visible = False
         TL2.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' 將無法比對的商品(有蝦皮商品對應碼 TBA171)新增至EzTooL當成新商品(frmItemAddplatform)，有新增時重新取得訂單。
+    ''' </summary>
+    Private Sub cmdItemAdd_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles cmdItemAdd.LinkClicked
+        Dim dtid As New DataTable
+        Dim leedit As Boolean = False
+        dtid.Columns.Add("EZ_platform_id", GetType(String))
+        For Each dr As DataRow In dtP.Select("商品代碼='' and EZ平台商品對應碼<>''")
+            If dtid.Select("EZ_platform_id='" & dr("EZ平台商品對應碼") & "'").Length = 0 Then dtid.Rows.Add(dr("EZ平台商品對應碼"))
+        Next
+        If dtid.Rows.Count = 0 Then Exit Sub
+        Dim myfrm As New frmItemAddplatform
+        myfrm.Owner = Me
+        myfrm.gHelp(dtid, ComboAPID.SelectedValue & "", leedit)
+        If leedit Then
+            btnClear_Click(btnAgain, System.EventArgs.Empty)
+            btnIn_Click(btnIn, System.EventArgs.Empty)
+        End If
     End Sub
 
     '記住產生訂單的日期方式
@@ -416,15 +437,28 @@ Partial Public Class frmCustOrderInput_API_V2
     End Sub
 
     ''' <summary>
-    ''' 重新讀取商品代碼的前後符號(PuC248、PuC249)，讀取平台商品貨號時用。
+    ''' 讀取「用符號讀取商品代碼」的起訖符號到 PuC248、PuC249：據點(TBA001WH.C248、C249)有設定起始符號時用據點的，
+    ''' 否則用系統參數(TBA001)。(與 frmCustOrderInput 相同)
     ''' </summary>
-    Private Sub set_欄位符號(ByVal by據點 As String)
+    Private Sub set_欄位符號(ByVal by倉庫代號 As Object)
         Dim dt As New DataTable
-        If Fun_Days.Fun_GetData(AdoConn1, "select C248,C249 from TBA001", dt, False) Then
-            PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
-            PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
-        End If
-        dt.Dispose()
+        Dim strSQL As String
+        Try
+            If Fun_GetData(AdoConn1, "select C248,C249 from TBA001", dt, False) = True Then
+                PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
+                PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
+            End If
+            dt.Reset()
+            strSQL = "select C248,C249 from TBA001WH where A01=" & SqlInsert(Fun_Days.Trim(by倉庫代號), False)
+            If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+                If Fun_Days.Trim(dt.Rows(0)("C248")) <> "" Then
+                    PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
+                    PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
+                End If
+            End If
+        Catch ex As Exception
+            MsgBox_fw(Err.Description, MsgBoxStyle.OkOnly, "")
+        End Try
     End Sub
 
 #Region "蝦皮V2 讀取訂單"
@@ -450,8 +484,8 @@ Partial Public Class frmCustOrderInput_API_V2
         Dim refstrin As String = ""
         Dim int筆數 As Integer = 0
         Try
-            Dim lng起 As Long = Fun_Days.ToUnixTime(str日期起始)
-            Dim lng迄 As Long = Fun_Days.ToUnixTime(str日期終止)
+            Dim lng起 As Long = ToUnixTime(CDate(str日期起始))
+            Dim lng迄 As Long = ToUnixTime(CDate(str日期終止))
             Do While lng起 <= lng迄
                 Dim lng段迄 As Long = Math.Min(lng起 + 15 * 86400 - 1, lng迄)
                 Dim strCursor As String = ""

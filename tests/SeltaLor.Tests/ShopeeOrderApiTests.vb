@@ -194,6 +194,28 @@ Public Class ShopeeOrderApiTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub V1_蝦皮與本系統商品比對_開啟所選商店()
+        Dim opened As Form = Nothing
+        Using d As New Dialogs(Function(frm)
+                                   If TypeOf frm Is frmCustOrderSet1 OrElse TypeOf frm Is frmCOITooLs2 Then Return False
+                                   opened = frm
+                                   frm.Close()
+                                   Return True
+                               End Function)
+            Dim f As New frmCustOrderInput_API
+            f.Show()
+            Application.DoEvents()
+            Try
+                Assert.Equal("10001", f.ComboAPID.SelectedValue & "")
+                Run(f, "lKList_LinkClicked", f.lKList, New LinkLabelLinkClickedEventArgs(f.lKList.Links(0)))
+                Assert.IsType(Of frmItemAddshopee4)(opened)
+            Finally
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
     ' ---------------------------------------------------------------- API v2
 
     <Fact>
@@ -301,6 +323,34 @@ Public Class ShopeeOrderApiTests
                 Assert.Equal("可能(訂單)重複.", 值(f.gvOrder, 1, "可能重複說明"))
                 Assert.Equal("", 值(f.gvOrder, 0, "可能重複說明"))
                 Assert.True(f.gvOrder.Columns("可能重複說明").Visible)
+            Finally
+                f.Close()
+                清除()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub V2_比對不到的商品_開啟新增商品畫面()
+        清除()
+        Dim n As Integer = -1
+        Using d As New Dialogs(Function(frm)
+                                   Dim p As frmItemAddplatform = TryCast(frm, frmItemAddplatform)
+                                   If p Is Nothing Then Return False
+                                   n = p.DataGridView4.RowCount
+                                   p.btnClose.PerformClick()
+                                   Return True
+                               End Function)
+            Dim f As New frmCustOrderInput_API_V2
+            f.Show()
+            Application.DoEvents()
+            f.CheckBox4.Checked = True      '如果發生比對不到商品，請打勾，再按取得訂單
+            f.Day1.Text = "2026/12/13" : f.Day2.Text = "2026/12/14"
+            f.btnIn.PerformClick()
+            Try
+                Assert.True(f.cmdItemAdd.Visible)
+                Run(f, "cmdItemAdd_LinkClicked", f.cmdItemAdd, New LinkLabelLinkClickedEventArgs(f.cmdItemAdd.Links(0)))
+                Assert.Equal(4, n)      '四個蝦皮商品(規格)都還沒有對應的系統商品
             Finally
                 f.Close()
                 清除()
