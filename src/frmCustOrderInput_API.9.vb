@@ -381,7 +381,7 @@ Partial Public Class frmCustOrderInput_API
         LinkLabel4.Visible = True
         LinkLabel1.Visible = True
         gvOrder.RowHeadersWidth = 45
-        gvP.Columns("EZ平台商品對應碼").Visible = False
+        If gvP.Columns.Contains("EZ平台商品對應碼") Then gvP.Columns("EZ平台商品對應碼").Visible = False
 
         '蝦皮API 只顯示下列欄位
         For ic As Integer = 0 To gvOrder.Columns.Count - 1
