@@ -42,6 +42,8 @@ Partial Class frmMenu
         Me.btnCustOrderInput2 = New System.Windows.Forms.Button()
         Me.btnMomo = New System.Windows.Forms.Button()
         Me.btnMomo1 = New System.Windows.Forms.Button()
+        Me.btnShopeeAPI = New System.Windows.Forms.Button()
+        Me.btnShopeeAPIV2 = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -109,6 +111,8 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput2)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo1)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPI)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPIV2)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -228,6 +232,22 @@ Partial Class frmMenu
         Me.btnMomo1.Text = "momo API 對帳訂單"
         Me.btnMomo1.UseVisualStyleBackColor = True
         '
+        'btnShopeeAPI
+        '
+        Me.btnShopeeAPI.Name = "btnShopeeAPI"
+        Me.btnShopeeAPI.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeAPI.TabIndex = 14
+        Me.btnShopeeAPI.Text = "蝦皮訂單API"
+        Me.btnShopeeAPI.UseVisualStyleBackColor = True
+        '
+        'btnShopeeAPIV2
+        '
+        Me.btnShopeeAPIV2.Name = "btnShopeeAPIV2"
+        Me.btnShopeeAPIV2.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeAPIV2.TabIndex = 15
+        Me.btnShopeeAPIV2.Text = "蝦皮訂單API V2"
+        Me.btnShopeeAPIV2.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -273,5 +293,7 @@ Partial Class frmMenu
     Friend WithEvents btnCustOrderInput2 As System.Windows.Forms.Button
     Friend WithEvents btnMomo As System.Windows.Forms.Button
     Friend WithEvents btnMomo1 As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeAPI As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeAPIV2 As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

@@ -108,4 +108,16 @@ Public Class frmMenu
         f.ShowDialog()
     End Sub
 
+    Private Sub btnShopeeAPI_Click(sender As Object, e As EventArgs) Handles btnShopeeAPI.Click
+        Dim f As New frmCustOrderInput_API
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
+    Private Sub btnShopeeAPIV2_Click(sender As Object, e As EventArgs) Handles btnShopeeAPIV2.Click
+        Dim f As New frmCustOrderInput_API_V2
+        f.Owner = Me
+        f.ShowDialog()
+    End Sub
+
 End Class
