@@ -124,7 +124,7 @@ Partial Class frmCustOrderInput_API_V2
         dtPCol商品名稱 As Object = 4, dtPCol商品數量 As Object = 5, dtPCol商品單價 As Object = 6,
         dtPCol組合商品 As Object = 7, dtPCol平台名稱 As Object = 8, dtPCol比對 As Object = 9,
         dtPCol蝦皮商品代碼 As Object = 10, dtPCol蝦皮商品名稱 As Object = 11, dtPColitem_id As Object = 12,
-        dtPColvariation_id As Object = 13, dtPColEZ平台商品對應碼 As Object = 14, dtPCol商品金額 As Object = 15
+        dtPColvariation_id As Object = 13, dtPColEZ平台商品對應碼 As Object = 15, dtPCol商品金額 As Object = 14
     Dim MaxCol As String = ""
     Dim MaxColMsgErr As String = ""
     Dim sA As String = MaxCol

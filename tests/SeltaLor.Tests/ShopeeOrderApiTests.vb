@@ -233,6 +233,9 @@ Public Class ShopeeOrderApiTests
                 Assert.Equal("1", Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select count(*) from TBA137 where A01='shopee_API' and A02='黑貓宅急便' and C01=''"))
                 Assert.Equal("X", 值(f.gvOrder, 0, "明細"))
                 Assert.True(f.btnAdd.Visible)
+                '明細不顯示 EZ平台商品對應碼
+                f.gvOrder.CurrentCell = f.gvOrder.Rows(0).Cells("明細")
+                Assert.False(f.gvP.Columns("EZ平台商品對應碼").Visible)
             Finally
                 f.Close()
                 清除()
