@@ -116,6 +116,16 @@ Partial Public Class frmItemAddshopee2_V2
         strSQL = "Select rtrim(A02) as cNo,rtrim(C02) +' '+rtrim(A02) as cText from TBA142 where A01='shopee_API' order by A02"
         ComboLists(ComboAPID, strSQL, "請選擇")
 
+        '讀取的蝦皮商品(fun_讀取蝦皮API_V2 依欄位名稱寫入)
+        my_tbitem.Columns.Add("sn", GetType(String))
+        my_tbitem.Columns.Add("item_id", GetType(String))
+        my_tbitem.Columns.Add("item_sku", GetType(String))
+        my_tbitem.Columns.Add("item_name", GetType(String))
+        my_tbitem.Columns.Add("variation_id", GetType(String))
+        my_tbitem.Columns.Add("variation_sku", GetType(String))
+        my_tbitem.Columns.Add("variation_name", GetType(String))
+        my_tbitem.Columns.Add("price", GetType(String))
+
         '上架、下架商品
         Dim mytmpTBCtype(0 To 1) As String
         Dim mytmpTBCtypeName(0 To 1) As String
