@@ -266,11 +266,13 @@ Module Fun_Days
         Return MsgBox(fw(rPrompt & ""), rStyle, fw(t))
     End Function
 
-    Public Sub ShowMsg(ByRef rForm As Form, ByVal ex As Exception, ByVal rErr As ErrObject, Optional ByVal rText As String = "", Optional ByVal leShow As Boolean = True)
+    ''' <summary>錯誤訊息：rText 加上錯誤說明；leErrNo 為 True 時加上錯誤代號。</summary>
+    Public Sub ShowMsg(ByRef rForm As Form, ByVal ex As Exception, ByVal rErr As ErrObject, Optional ByVal rText As String = "", Optional ByVal leErrNo As Boolean = True)
         Dim s As String = rText
         If s <> "" Then s &= strNewLine
-        s &= ex.Message
-        If leShow Then MsgBox_fw(s, MsgBoxStyle.OkOnly, rForm.Text)
+        If leErrNo AndAlso rErr.Number <> 0 Then s &= rErr.Number & ":"
+        s &= If(rErr.Description <> "", rErr.Description, ex.Message)
+        MsgBox_fw(s, MsgBoxStyle.OkOnly, rForm.Text)
     End Sub
 
     ''' <summary>處理中時滑鼠變沙漏。</summary>

@@ -44,6 +44,10 @@ Partial Class frmMenu
         Me.btnMomo1 = New System.Windows.Forms.Button()
         Me.btnShopeeAPI = New System.Windows.Forms.Button()
         Me.btnShopeeAPIV2 = New System.Windows.Forms.Button()
+        Me.btnShopeeItemEz = New System.Windows.Forms.Button()
+        Me.btnItemAddshopee4 = New System.Windows.Forms.Button()
+        Me.btnItemAddplatform = New System.Windows.Forms.Button()
+        Me.btnItemAddshopee2 = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -113,6 +117,10 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo1)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPI)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPIV2)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeItemEz)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee4)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddplatform)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee2)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -248,6 +256,38 @@ Partial Class frmMenu
         Me.btnShopeeAPIV2.Text = "蝦皮訂單API V2"
         Me.btnShopeeAPIV2.UseVisualStyleBackColor = True
         '
+        'btnShopeeItemEz
+        '
+        Me.btnShopeeItemEz.Name = "btnShopeeItemEz"
+        Me.btnShopeeItemEz.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeItemEz.TabIndex = 16
+        Me.btnShopeeItemEz.Text = "蝦皮商品同步"
+        Me.btnShopeeItemEz.UseVisualStyleBackColor = True
+        '
+        'btnItemAddshopee4
+        '
+        Me.btnItemAddshopee4.Name = "btnItemAddshopee4"
+        Me.btnItemAddshopee4.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddshopee4.TabIndex = 17
+        Me.btnItemAddshopee4.Text = "蝦皮商品連結"
+        Me.btnItemAddshopee4.UseVisualStyleBackColor = True
+        '
+        'btnItemAddplatform
+        '
+        Me.btnItemAddplatform.Name = "btnItemAddplatform"
+        Me.btnItemAddplatform.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddplatform.TabIndex = 18
+        Me.btnItemAddplatform.Text = "平台商品建立商品"
+        Me.btnItemAddplatform.UseVisualStyleBackColor = True
+        '
+        'btnItemAddshopee2
+        '
+        Me.btnItemAddshopee2.Name = "btnItemAddshopee2"
+        Me.btnItemAddshopee2.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddshopee2.TabIndex = 19
+        Me.btnItemAddshopee2.Text = "蝦皮商品匯入"
+        Me.btnItemAddshopee2.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -295,5 +335,9 @@ Partial Class frmMenu
     Friend WithEvents btnMomo1 As System.Windows.Forms.Button
     Friend WithEvents btnShopeeAPI As System.Windows.Forms.Button
     Friend WithEvents btnShopeeAPIV2 As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeItemEz As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddshopee4 As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddplatform As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddshopee2 As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

@@ -120,4 +120,35 @@ Public Class frmMenu
         f.ShowDialog()
     End Sub
 
+    '蝦皮商店：選取的商店是 shopee_API 時為商店號碼，否則為 0
+    Private Function pri_蝦皮商店() As Long
+        If pri_商店("A01") <> "shopee_API" Then Return 0
+        Return CLng(Val(pri_商店("A02")))
+    End Function
+
+    Private Sub btnShopeeItemEz_Click(sender As Object, e As EventArgs) Handles btnShopeeItemEz.Click
+        Dim leedit As Boolean = False
+        If pri_蝦皮商店() = 0 Then Exit Sub
+        Call New frmShopeeItemEz_V2().gHelp(pri_蝦皮商店(), leedit)
+    End Sub
+
+    Private Sub btnItemAddshopee4_Click(sender As Object, e As EventArgs) Handles btnItemAddshopee4.Click
+        Call New frmItemAddshopee4().gHelp(pri_蝦皮商店())
+    End Sub
+
+    Private Sub btnItemAddplatform_Click(sender As Object, e As EventArgs) Handles btnItemAddplatform.Click
+        Dim leedit As Boolean = False
+        Dim dt As New DataTable
+        If pri_蝦皮商店() = 0 Then Exit Sub
+        If Not Fun_GetData(AdoConn1, "select A01 as EZ_platform_id from TBA171 where C01='' and C13='shopee' and C14=" & SqlInsert(pri_商店("A02"), False), dt, False) Then
+            LabMsg.Text = fw("沒有未建立商品的平台商品")
+            Exit Sub
+        End If
+        Call New frmItemAddplatform().gHelp(dt, pri_商店("A02"), leedit)
+    End Sub
+
+    Private Sub btnItemAddshopee2_Click(sender As Object, e As EventArgs) Handles btnItemAddshopee2.Click
+        Call New frmItemAddshopee2_V2().ShowDialog()
+    End Sub
+
 End Class
