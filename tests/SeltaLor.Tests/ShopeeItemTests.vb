@@ -291,6 +291,7 @@ Public Class ShopeeItemTests
     '代碼就是範例商店 10001 的貨號的商品(ZZ-NO-MATCH-999 與主貨號 TS-BASIC 沒有商品)
     Private Sub 範例商店的商品()
         For Each a In {"CF-DRIP-01", "MUG-350", "TS-BASIC-WM", "TS-BASIC-BL", "BAG-CANVAS"}
+            執行("delete from TBA011 where A01=" & SeltaLor.Fun_Days.SqlInsert(a))
             執行("insert into TBA011 (A01,C01,C04,C28,C29,C48) values (" & SeltaLor.Fun_Days.SqlInsert(a) & ",'範例 " & a & "','A01','Y','Y','Y')")
         Next
     End Sub

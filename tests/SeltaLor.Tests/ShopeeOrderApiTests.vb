@@ -30,6 +30,8 @@ Public Class ShopeeOrderApiTests
         Sql("delete from TBA138 where A01='shopee_API'")
         Sql("delete from TBA171")
         Sql("delete from TBA172")
+        '範例商店的貨號不對應商品，明細要自己修正
+        Sql("delete from TBA011 where A01 in ('CF-DRIP-01','MUG-350','TS-BASIC-WM','TS-BASIC-BL','BAG-CANVAS')")
     End Sub
 
     Private Shared Function 取得(ByVal f As Form, ByVal day1 As MaskedTextBox, ByVal day2 As MaskedTextBox, ByVal btnIn As Button, ByVal d1 As String, ByVal d2 As String) As Form
