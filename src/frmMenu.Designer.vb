@@ -38,6 +38,16 @@ Partial Class frmMenu
         Me.btnCustOrderSet4 = New System.Windows.Forms.Button()
         Me.btnCustOrderSet5 = New System.Windows.Forms.Button()
         Me.btnHelpDB = New System.Windows.Forms.Button()
+        Me.btnItemGroup = New System.Windows.Forms.Button()
+        Me.btnCustOrderInput2 = New System.Windows.Forms.Button()
+        Me.btnMomo = New System.Windows.Forms.Button()
+        Me.btnMomo1 = New System.Windows.Forms.Button()
+        Me.btnShopeeAPI = New System.Windows.Forms.Button()
+        Me.btnShopeeAPIV2 = New System.Windows.Forms.Button()
+        Me.btnShopeeItemEz = New System.Windows.Forms.Button()
+        Me.btnItemAddshopee4 = New System.Windows.Forms.Button()
+        Me.btnItemAddplatform = New System.Windows.Forms.Button()
+        Me.btnItemAddshopee2 = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -101,6 +111,16 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet4)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet5)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemGroup)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput2)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo1)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPI)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeAPIV2)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnShopeeItemEz)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee4)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddplatform)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee2)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -188,6 +208,86 @@ Partial Class frmMenu
         Me.btnHelpDB.Text = "助手異常紀錄"
         Me.btnHelpDB.UseVisualStyleBackColor = True
         '
+        'btnItemGroup
+        '
+        Me.btnItemGroup.Name = "btnItemGroup"
+        Me.btnItemGroup.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemGroup.TabIndex = 10
+        Me.btnItemGroup.Text = "組合商品"
+        Me.btnItemGroup.UseVisualStyleBackColor = True
+        '
+        'btnCustOrderInput2
+        '
+        Me.btnCustOrderInput2.Name = "btnCustOrderInput2"
+        Me.btnCustOrderInput2.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderInput2.TabIndex = 11
+        Me.btnCustOrderInput2.Text = "舊版Excel匯入"
+        Me.btnCustOrderInput2.UseVisualStyleBackColor = True
+        '
+        'btnMomo
+        '
+        Me.btnMomo.Name = "btnMomo"
+        Me.btnMomo.Size = New System.Drawing.Size(120, 40)
+        Me.btnMomo.TabIndex = 12
+        Me.btnMomo.Text = "momo API 訂單"
+        Me.btnMomo.UseVisualStyleBackColor = True
+        '
+        'btnMomo1
+        '
+        Me.btnMomo1.Name = "btnMomo1"
+        Me.btnMomo1.Size = New System.Drawing.Size(120, 40)
+        Me.btnMomo1.TabIndex = 13
+        Me.btnMomo1.Text = "momo API 對帳訂單"
+        Me.btnMomo1.UseVisualStyleBackColor = True
+        '
+        'btnShopeeAPI
+        '
+        Me.btnShopeeAPI.Name = "btnShopeeAPI"
+        Me.btnShopeeAPI.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeAPI.TabIndex = 14
+        Me.btnShopeeAPI.Text = "蝦皮訂單API"
+        Me.btnShopeeAPI.UseVisualStyleBackColor = True
+        '
+        'btnShopeeAPIV2
+        '
+        Me.btnShopeeAPIV2.Name = "btnShopeeAPIV2"
+        Me.btnShopeeAPIV2.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeAPIV2.TabIndex = 15
+        Me.btnShopeeAPIV2.Text = "蝦皮訂單API V2"
+        Me.btnShopeeAPIV2.UseVisualStyleBackColor = True
+        '
+        'btnShopeeItemEz
+        '
+        Me.btnShopeeItemEz.Name = "btnShopeeItemEz"
+        Me.btnShopeeItemEz.Size = New System.Drawing.Size(120, 40)
+        Me.btnShopeeItemEz.TabIndex = 16
+        Me.btnShopeeItemEz.Text = "蝦皮商品同步"
+        Me.btnShopeeItemEz.UseVisualStyleBackColor = True
+        '
+        'btnItemAddshopee4
+        '
+        Me.btnItemAddshopee4.Name = "btnItemAddshopee4"
+        Me.btnItemAddshopee4.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddshopee4.TabIndex = 17
+        Me.btnItemAddshopee4.Text = "蝦皮商品連結"
+        Me.btnItemAddshopee4.UseVisualStyleBackColor = True
+        '
+        'btnItemAddplatform
+        '
+        Me.btnItemAddplatform.Name = "btnItemAddplatform"
+        Me.btnItemAddplatform.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddplatform.TabIndex = 18
+        Me.btnItemAddplatform.Text = "平台商品建立商品"
+        Me.btnItemAddplatform.UseVisualStyleBackColor = True
+        '
+        'btnItemAddshopee2
+        '
+        Me.btnItemAddshopee2.Name = "btnItemAddshopee2"
+        Me.btnItemAddshopee2.Size = New System.Drawing.Size(120, 40)
+        Me.btnItemAddshopee2.TabIndex = 19
+        Me.btnItemAddshopee2.Text = "蝦皮商品匯入"
+        Me.btnItemAddshopee2.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -229,5 +329,15 @@ Partial Class frmMenu
     Friend WithEvents btnCustOrderSet4 As System.Windows.Forms.Button
     Friend WithEvents btnCustOrderSet5 As System.Windows.Forms.Button
     Friend WithEvents btnHelpDB As System.Windows.Forms.Button
+    Friend WithEvents btnItemGroup As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderInput2 As System.Windows.Forms.Button
+    Friend WithEvents btnMomo As System.Windows.Forms.Button
+    Friend WithEvents btnMomo1 As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeAPI As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeAPIV2 As System.Windows.Forms.Button
+    Friend WithEvents btnShopeeItemEz As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddshopee4 As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddplatform As System.Windows.Forms.Button
+    Friend WithEvents btnItemAddshopee2 As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

@@ -235,6 +235,7 @@ CREATE TABLE TBA011 (
   C66    nvarchar(100)  NULL,
   C67    nvarchar(100)  NULL,
   C68    nvarchar(100)  NULL,
+  C69    nvarchar(500)  NOT NULL DEFAULT '',               -- 庫存圖網址: web address of the item's picture (frmItemGroup TxtHttp)
   PRIMARY KEY (A01)
 );
 
@@ -243,6 +244,18 @@ CREATE TABLE TBA011GRIT (
   A01    nvarchar(30)   NOT NULL,                          -- bundle item code
   C01    nvarchar(30)   NOT NULL,                          -- member item code
   C02    decimal(18,4)  NOT NULL DEFAULT 1,                -- quantity of the member in one bundle. Not read by any code in src, for the missing bundle helpers (fun_chackItemNotGRItem, OrderIn_DtillUpdate_mydt4_ALL_TEST)
+  C03    decimal(18,4)  NOT NULL DEFAULT 0,                -- unit price of the member in the bundle (frmItemGroup grid 1 column C03)
+  C04    decimal(18,4)  NOT NULL DEFAULT 0,                -- amount C02 x C03 (frmItemGroup grid 1 column C04)
+  PRIMARY KEY (A01, C01)
+);
+
+-- TBA011GRSV: services of a bundle (frmItemGroup grid 2: C01, C02, C03, C04 and the service price TBA015.C02 as BC02), same shape as TBA011GRIT
+CREATE TABLE TBA011GRSV (
+  A01    nvarchar(30)   NOT NULL,                          -- bundle item code (TBA011.A01 with C51='Y')
+  C01    nvarchar(20)   NOT NULL,                          -- service code (TBA015.A01)
+  C02    decimal(18,4)  NOT NULL DEFAULT 1,                -- quantity of the service in one bundle
+  C03    decimal(18,4)  NOT NULL DEFAULT 0,                -- unit price in the bundle
+  C04    decimal(18,4)  NOT NULL DEFAULT 0,                -- amount C02 x C03
   PRIMARY KEY (A01, C01)
 );
 
@@ -552,6 +565,9 @@ CREATE TABLE TBA142 (
   A02    nvarchar(30)   NOT NULL,                          -- shop id (text, for Shopee the numeric shop_id)
   C01    nvarchar(10)   NOT NULL DEFAULT '',               -- warehouse for imported orders (TBA106.A01)
   C02    nvarchar(100)  NOT NULL DEFAULT '',               -- shop name (rtrim(C02)+' '+rtrim(A02))
+  C03    nvarchar(30)   NOT NULL DEFAULT '',               -- momo vendor code (廠商編號), read by the momo order screens
+  C04    nvarchar(50)   NOT NULL DEFAULT '',               -- momo password (密碼)
+  C05    nvarchar(3)    NOT NULL DEFAULT '',               -- momo OTP serial, last 3 digits (OTP序號後3碼)
   C06    nvarchar(1)    NOT NULL DEFAULT '',               -- 'Y' once orders were imported (C06<>'Y')
   C07    nvarchar(1)    NOT NULL DEFAULT '',               -- token state 'A' ok / 'B' failed (PuC960 not A/C)
   C08    nvarchar(1)    NOT NULL DEFAULT '',               -- token state 'A' ok / 'B' failed (PuC960 'A'/'C')
@@ -1065,12 +1081,26 @@ INSERT INTO TBA014 (A01, C01, C02, C03) VALUES ('S01', '一般服務', 1, '');
 
 -- two items: A0001 plain, G0001 bundle (C51 = 'Y') made of 2 x A0001 (TBA011GRIT)
 INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('A0001', '示範商品', '', 'A01', 0, 80, '', 100, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '4710000000001', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+-- 範例蝦皮商店 10001 的貨號(stubs/Shopee/sample)：同步時依貨號對應到這些商品
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('CF-DRIP-01', '日式手沖咖啡濾杯（陶瓷白）', '', 'A01', 0, 80, '', 450, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('MUG-350', '北歐風陶瓷馬克杯 350ml', '', 'A01', 0, 80, '', 320, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('TS-BASIC-WM', '純棉素面短袖T恤 白色 M', '', 'A01', 0, 80, '', 390, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('TS-BASIC-BL', '純棉素面短袖T恤 黑色 L', '', 'A01', 0, 80, '', 390, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('BAG-CANVAS', '環保帆布購物袋', '', 'A01', 0, 80, '', 199, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 60, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
 INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('G0001', '示範組合商品', '', 'A01', 0, 150, '', 180, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '4710000000002', '', 0, 0, 120, '2000/01/01', 0, 0, '00:00:00', 'Y', 'Y', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
 INSERT INTO TBA011GRIT (A01, C01, C02) VALUES ('G0001', 'A0001', 2);
 
+-- items of the momo sample store (stubs/MomoSDK/sample): A01 = the momo 商品原廠編號 the order screens match on (ZX-0099 stays unmatched)
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('A1001', '不鏽鋼真空保溫杯500ml(霧面黑)', '', 'A01', 0, 413, '', 590, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 413, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('A1002', '不鏽鋼真空保溫杯500ml(珍珠白)', '', 'A01', 0, 413, '', 590, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 413, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('A2001', '保溫杯專用防燙杯套(煙燻灰)', '', 'A01', 0, 105, '', 150, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 105, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('A2002', '保溫杯專用防燙杯套(奶茶色)', '', 'A01', 0, 105, '', 150, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 105, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('B3001', '竹纖維環保餐具組(四入)', '', 'A01', 0, 279, '', 399, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 279, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+INSERT INTO TBA011 (A01, C01, C03, C04, C05, C06, C07, C09, C10, C17, C22, C23, C24, C25, C27, C28, C29, C30, C31, C32, C33, C34, C35, C36, C37, C41, C48, C51, C54, C55, C56, C57, C58, C59, C60, C61, C62, C63, C64) VALUES ('C4001', '陶瓷手沖咖啡濾杯', '', 'A01', 0, 336, '', 480, 0, '', '2024/01/01', '2024/01/01', 'admin', '', '', 'Y', 'Y', '', '', 0, 0, 336, '2000/01/01', 0, 0, '00:00:00', 'Y', '', 'N', 'N', 'N', 'N', '', 'N', 'N', '2024/01/01 00:00:00', '2024/01/01 00:00:00', 'admin', 'admin');
+
 -- marketplace shops: Shopee shop 10001 (its token row is telbevia shopdata_tb01) and one momo shop (A02 = the vendor tax id)
 INSERT INTO TBA142 (A01, A02, C01, C02, C06, C07, C08, C11, C12, C13, C14, C15, C16, C17, C19, C20, C21, C22, C24) VALUES ('shopee_API', '10001', '01', '示範蝦皮商店', '', 'A', '', '', 'B', 'B', 'B', '', '', 'admin', '', '01', 'B', 100, '');
-INSERT INTO TBA142 (A01, A02, C01, C02, C06, C07, C08, C11, C12, C13, C14, C15, C16, C17, C19, C20, C21, C22, C24) VALUES ('momoshop_API', '12345678', '01', '示範momo商店', '', '', '', '', 'B', 'B', 'B', '', '', 'admin', '', '01', 'B', 100, '');
+INSERT INTO TBA142 (A01, A02, C01, C02, C03, C04, C05, C06, C07, C08, C11, C12, C13, C14, C15, C16, C17, C19, C20, C21, C22, C24) VALUES ('momoshop_API', '12345678', '01', '示範momo商店', 'V0001', 'momo1234', '123', '', '', '', '', 'B', 'B', 'B', '', '', 'admin', '', '01', 'B', 100, '');
 
 -- TBA129: user-defined import layouts (frmCustOrderSet, CheckBox4 "自訂格式" of frmCustOrderInput) for the import types that have one;
 -- C03 starts as the letter of the built-in layout (frmCustOrderInput.欄位定義.vb), C01 = 'Y' for the fields the import cannot do without,
