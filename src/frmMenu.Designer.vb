@@ -48,6 +48,7 @@ Partial Class frmMenu
         Me.btnItemAddshopee4 = New System.Windows.Forms.Button()
         Me.btnItemAddplatform = New System.Windows.Forms.Button()
         Me.btnItemAddshopee2 = New System.Windows.Forms.Button()
+        Me.btnCustOrderInput = New System.Windows.Forms.Button()
         Me.LabMsg = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.FlowLayoutPanel1.SuspendLayout()
@@ -121,6 +122,7 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee4)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddplatform)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemAddshopee2)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput)
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
@@ -288,6 +290,14 @@ Partial Class frmMenu
         Me.btnItemAddshopee2.Text = "蝦皮商品匯入"
         Me.btnItemAddshopee2.UseVisualStyleBackColor = True
         '
+        'btnCustOrderInput
+        '
+        Me.btnCustOrderInput.Name = "btnCustOrderInput"
+        Me.btnCustOrderInput.Size = New System.Drawing.Size(120, 40)
+        Me.btnCustOrderInput.TabIndex = 20
+        Me.btnCustOrderInput.Text = "Excel訂單匯入"
+        Me.btnCustOrderInput.UseVisualStyleBackColor = True
+        '
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -339,5 +349,6 @@ Partial Class frmMenu
     Friend WithEvents btnItemAddshopee4 As System.Windows.Forms.Button
     Friend WithEvents btnItemAddplatform As System.Windows.Forms.Button
     Friend WithEvents btnItemAddshopee2 As System.Windows.Forms.Button
+    Friend WithEvents btnCustOrderInput As System.Windows.Forms.Button
     Friend WithEvents LabMsg As System.Windows.Forms.Label
 End Class

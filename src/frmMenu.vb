@@ -12,7 +12,22 @@ Public Class frmMenu
         ComboShop.DataSource = dt
         ComboShop.DisplayMember = "C02"
         ComboShop.ValueMember = "A02"
-        ComboLists(ComboType, "select distinct A01 as cNo,A01 as cText from TBA129 order by A01", "", Nothing, Nothing)
+        '匯入類型(frmCustOrderInput 的轉入代碼)與平台名稱
+        ComboListsNotDB(ComboType, New String() { _
+            "mallyahoo", "bidyahoo", "ruten", "shopee", "shopee_", "shopee_24h", "shopee_24h(非寄倉)", _
+            "momoshop", "momoshopSB", "momo購物超取", "momoC1105", "Mo店宅配", "Mo店超商", "Mo店宅配(非整合)", "myacg", _
+            "pcstore", "PCStation", "pchomeWH", "citysocial", "books", "Taobao", "pinkoi", "pinkoiFR", _
+            "shopline", "udesign", "market", "lotte", "Friday", "Friday宅配", "Pcone", "Pcone711", "Trplus", _
+            "Crazymike", "lolo", "loloNew", "WIX", "WIXNew", "EHS", "7ELEVENeasy", "meetshop", "superlihi", _
+            "jambo", "91App", "EasyStore", "iplusonego", "1Shop", "Line購物", "JooShop", "購麻吉", "LiteShop", _
+            "iOpenMall", "小樹購", "WACA", "SHOP2000", "i開店", "天天樂活", "Showmore"}, New String() { _
+            "雅虎購物中心", "雅虎拍賣", "露天拍賣", "蝦皮購物(舊版)", "蝦皮購物", "蝦皮超商寄件", "蝦皮24h(非寄倉)", "MOMO購物網", "MOMO超取", _
+            "momo購物超取", "momo購物訂單明細表", "Mo店+宅配", "Mo店+超商", "Mo店+宅配(非整合)", "買動漫", "PChome商店街", "PChome 24h", _
+            "PChome寄倉", "citiesocial", "博客來", "淘寶", "Pinkoi", "Pinkoi(FR)", "SHOPLINE", "udesign", "尚青購", _
+            "樂天市場", "friDay購物", "friDay購物宅配", "松果購物", "松果購物超商", "特力屋", "瘋狂賣客", "樂樂購", "樂樂購(新版)", "WIX(舊版)", _
+            "WIX", "東森購物", "7-11賣貨便", "meepShop", "SuperLiHi", "就醬播", "91APP", "EasyStore", "愛+1", _
+            "1Shop一頁商店", "LINE購物", "JooShop", "購麻吉", "LiteShop", "iOpenMall", "小樹購", "WACA", "SHOP2000", _
+            "i開店", "天天樂活", "Showmore"})
     End Sub
 
     '選取的商店：平台代碼(A01)、商店號碼(A02)、名稱
@@ -149,6 +164,11 @@ Public Class frmMenu
 
     Private Sub btnItemAddshopee2_Click(sender As Object, e As EventArgs) Handles btnItemAddshopee2.Click
         Call New frmItemAddshopee2_V2().ShowDialog()
+    End Sub
+
+    Private Sub btnCustOrderInput_Click(sender As Object, e As EventArgs) Handles btnCustOrderInput.Click
+        If Trim(ComboType.SelectedValue) = "" Then Exit Sub
+        Call New frmCustOrderInput().gHelp(ComboType.SelectedValue, "Excel 訂單匯入", ComboType.Text)
     End Sub
 
 End Class
