@@ -127,7 +127,7 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(0, 64)
         Me.FlowLayoutPanel1.Name = "FlowLayoutPanel1"
         Me.FlowLayoutPanel1.Padding = New System.Windows.Forms.Padding(8)
-        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(560, 274)
+        Me.FlowLayoutPanel1.Size = New System.Drawing.Size(560, 334)
         Me.FlowLayoutPanel1.TabIndex = 1
         '
         'btnItemQuest
@@ -301,7 +301,7 @@ Partial Class frmMenu
         'LabMsg
         '
         Me.LabMsg.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.LabMsg.Location = New System.Drawing.Point(0, 338)
+        Me.LabMsg.Location = New System.Drawing.Point(0, 398)
         Me.LabMsg.Name = "LabMsg"
         Me.LabMsg.Size = New System.Drawing.Size(560, 22)
         Me.LabMsg.TabIndex = 2
@@ -310,7 +310,7 @@ Partial Class frmMenu
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(560, 360)
+        Me.ClientSize = New System.Drawing.Size(560, 420)
         Me.Controls.Add(Me.FlowLayoutPanel1)
         Me.Controls.Add(Me.LabMsg)
         Me.Controls.Add(Me.Panel1)
