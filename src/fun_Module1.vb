@@ -404,7 +404,7 @@ Module fun_Module1
             ElseIf by_來源貨運方式.IndexOf("店到家宅配") >= 0 Then  '店到家宅配
                 ref物流備註2 = by_obj_收件資訊_full_address & ""
                 ref貨運店方式 = "(shopeeShopToUser)"
-            ElseIf by_來源貨運方式.IndexOf("賣家宅配") >= 0 Or by_來源貨運方式.IndexOf("中華郵政") > 0 Then
+            ElseIf by_來源貨運方式.IndexOf("賣家宅配") >= 0 Or by_來源貨運方式.IndexOf("中華郵政") >= 0 Then
                 ref收件人地址 = by_obj_收件資訊_full_address & ""
             ElseIf by_來源貨運方式.IndexOf("黑貓宅急便") >= 0 Then  '黑貓宅急便
                 ref收件人地址 = by_obj_收件資訊_full_address & ""
