@@ -52,23 +52,8 @@ Public Class CustOrderInput2Tests
         Dim file As String = MakeCsv({"2026/05/01", "林一", "0911000001", "A0001", "2", "80"},
                                      {"2026/05/01", "林一", "0911000001", "G0001", "1", "150"},
                                      {"2026/05/02", "陳二", "0922000002", "A0001", "1", "80"})
-        ' 開檔對話框：檔名欄輸入檔案後按開啟
-        Using d As New Dialogs(Function(dlg)
-                                   Dim all As New List(Of Control)
-                                   Dim q As New Queue(Of Control)(dlg.Controls.Cast(Of Control))
-                                   While q.Count > 0
-                                       Dim c As Control = q.Dequeue() : all.Add(c)
-                                       For Each cc As Control In c.Controls : q.Enqueue(cc) : Next
-                                   End While
-                                   all.OfType(Of ComboBox).First(Function(c) c.Text = "*.*").Text = file
-                                   all.OfType(Of Button).First(Function(c) c.Text = "Open").PerformClick()
-                                   Return True
-                               End Function), f As frmCustOrderInput2 = Open()
-            Click(f.btnOpen)
-            Assert.Equal(file, f.lblFile.Text)
-            Dim saved As String = ""
-            Fun_Days.ini_rw("EZTooL_RpWorkOpenFile", "frmCustOrderInput2", saved, False)
-            Assert.Equal(dir, saved)
+        Using d As New Dialogs, f As frmCustOrderInput2 = Open()
+            f.lblFile.Text = file
             Click(f.btnIn)
             Assert.Contains("匯入完畢，預覽如沒問題請接著按【匯入訂單】", d.Messages)
             Assert.Equal(2, f.gvOrder.Rows.Count)

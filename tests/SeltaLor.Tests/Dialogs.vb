@@ -7,6 +7,7 @@ Public Class Dialogs
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private ReadOnly act As Func(Of Form, Boolean)
+    Private ReadOnly waits As New Dictionary(Of Form, Integer)
 
     ''' <param name="rAct">對開啟中的對話框(非訊息框)做的事；傳回 True 表示已處理。</param>
     Public Sub New(Optional ByVal rAct As Func(Of Form, Boolean) = Nothing)
@@ -24,11 +25,27 @@ Public Class Dialogs
                 If msgText IsNot Nothing Then Messages(Messages.Count - 1) = msgText.GetValue(f) & ""
                 f.DialogResult = DialogResult.OK
                 f.Close()
-            ElseIf act IsNot Nothing Then
-                act(f)
+            ElseIf Not Handled(f) Then
+                '沒有人處理的對話框(例如錯誤視窗)約 5 秒後關閉，測試不會停住
+                waits(f) = If(waits.ContainsKey(f), waits(f), 0) + 1
+                If waits(f) > 100 Then
+                    Messages.Add(f.GetType.Name & " " & f.Text)
+                    f.Close()
+                End If
             End If
         Next
     End Sub
+
+    Private Function Handled(ByVal f As Form) As Boolean
+        If act Is Nothing Then Return False
+        Try
+            Return act(f)
+        Catch ex As Exception
+            Messages.Add(ex.Message)
+            f.Close()
+            Return True
+        End Try
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Stop()
