@@ -40,6 +40,9 @@ Public Class frmItemQuest
                           Optional cshowC51 As Boolean = False, Optional ck_txt As String = "",
                           Optional le_功能組合品開啟 As Boolean = False, Optional ByRef ref_le啟動組合品 As Boolean = False) As Boolean
 
+        'Mono 在視窗顯示時會重建已繫結表格的欄位；先建立表格，欄位標題與隱藏設定才會保留
+        Dim hGrid As IntPtr = DataGridView1.Handle
+
         ShowC51 = cshowC51
         ck_txt_x = ck_txt
         my_le啟動組合品 = le_功能組合品開啟

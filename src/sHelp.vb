@@ -14,6 +14,8 @@ Public Class sHelp
     ''' example, UBound(cFname) = 3 captions columns 0 to 2.
     ''' </summary>
     Public Function gHelp(ByVal cHname As String, ByVal rStr As String, ByVal cFname() As String, ByVal rColLen() As String, ByRef aRet() As String) As Boolean
+        'Mono 在視窗顯示時會重建已繫結表格的欄位；先建立表格，欄位標題與隱藏設定才會保留
+        Dim hGrid As IntPtr = DataGridView1.Handle
         lReturn = False
 
         Dim i As Integer

@@ -12,6 +12,8 @@ Public Class sHelpSEL
     End Sub
 
     Function gHelp(ByVal cIn As String, ByVal byFromName As String, ByRef aRet() As String, Optional ByVal cData1 As String = "", Optional ByVal cData2 As String = "", Optional ByVal cData3 As String = "", Optional ByVal cData4 As String = "") As Boolean
+        'Mono 在視窗顯示時會重建已繫結表格的欄位；先建立表格，欄位標題與隱藏設定才會保留
+        Dim hGrid As IntPtr = DataGridView1.Handle
         Dim j As Integer
         Dim myFname() As String = Nothing, myVisible() As Boolean = Nothing
         '----取得要傳入展示的欄位

@@ -36,10 +36,15 @@ Public Class LookupSettingsTests
     <Fact>
     Public Sub 人員查詢_雙擊列傳回員工碼()
         Dim s As String
-        Using d As New Dialogs(操作(Of sHelp)(Sub(f) 事件(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(0, 0))))
+        Dim head As String = ""
+        Using d As New Dialogs(操作(Of sHelp)(Sub(f)
+                                                head = f.DataGridView1.Columns(0).HeaderText
+                                                事件(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(0, 0))
+                                            End Sub))
             s = ShowHelp.GetHelp("1", "COL1")
         End Using
         Assert.Equal("admin", s.Trim)
+        Assert.Equal("員工碼", head)
     End Sub
 
     <Fact>
