@@ -306,44 +306,64 @@ Module Fun_Days
 
 #Region "資料庫"
     ''' <summary>查詢第一列第一欄；沒有資料時傳回 ""。DB 為 ClassDB 或 ClassMSDB。</summary>
-    Public Function Fun_GetData(ByVal DB As Object, ByVal rSql As String) As String
+    Public Function Fun_GetData(ByVal DB As Object, ByVal rSql As String, Optional ByVal rPar() As Object = Nothing) As String
         Dim dt As New DataTable
-        If Not Fun_GetData(DB, rSql, dt, False) Then Return ""
+        If Not Fun_GetData(DB, rSql, dt, False, rPar) Then Return ""
         Return dt.Rows(0)(0).ToString
     End Function
 
-    ''' <summary>查詢填入 rDt，有資料時傳回 True；錯誤時 leMsg 為 True 則顯示訊息。DB 為 ClassDB 或 ClassMSDB。</summary>
-    Public Function Fun_GetData(ByVal DB As Object, ByVal rSql As String, ByRef rDt As DataTable, Optional ByVal leMsg As Boolean = True) As Boolean
+    ''' <summary>查詢填入 rDt，有資料時傳回 True；錯誤時 leMsg 為 True 則顯示訊息。DB 為 ClassDB 或 ClassMSDB。rPar 依序為 SQL 的 @A01、@A02…</summary>
+    Public Function Fun_GetData(ByVal DB As Object, ByVal rSql As String, ByRef rDt As DataTable, Optional ByVal leMsg As Boolean = True, Optional ByVal rPar() As Object = Nothing) As Boolean
         Try
             If rDt Is Nothing Then rDt = New DataTable
+            pri_參數(DB, rPar)
             DB.objCmd.CommandText = rSql
             DB.objAdapt.SelectCommand = DB.objCmd
             DB.objAdapt.Fill(rDt)
         Catch ex As Exception
             If leMsg Then MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
             Return False
+        Finally
+            If rPar IsNot Nothing Then DB.objCmd.Parameters.Clear()
         End Try
         Return rDt.Rows.Count > 0
     End Function
 
-    ''' <summary>執行 SQL；失敗時傳回 False，leMsg 為 True 時顯示訊息。</summary>
-    Public Function Exec_Sql(ByRef DB As ClassDB, ByVal rSql As String, Optional ByRef rCount As Integer = 0, Optional ByVal leMsg As Boolean = True, Optional ByVal rTitle As String = "") As Boolean
+    ''' <summary>執行 SQL；失敗時傳回 False，leMsg 為 True 時顯示訊息。rPar 依序為 SQL 的 @A01、@A02…</summary>
+    Public Function Exec_Sql(ByRef DB As ClassDB, ByVal rSql As String, Optional ByRef rCount As Integer = 0, Optional ByVal leMsg As Boolean = True, Optional ByVal rTitle As String = "", Optional ByVal rPar() As Object = Nothing) As Boolean
         Try
+            pri_參數(DB, rPar)
             DB.objCmd.CommandText = rSql
             rCount = DB.objCmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
             If leMsg Then MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, rTitle)
             Return False
+        Finally
+            If rPar IsNot Nothing Then DB.objCmd.Parameters.Clear()
         End Try
     End Function
 
-    ''' <summary>在呼叫者的交易中，以 DB 的 objCmd 執行多筆 SQL；錯誤拋回呼叫者。</summary>
-    Public Sub Exec_SqlMSAC(ByRef DB As ClassDB, ByVal rSql As Object)
+    ''' <summary>在呼叫者的交易中，以 DB 的 objCmd 執行多筆 SQL；錯誤拋回呼叫者。rPar 依序為 SQL 的 @A01、@A02…</summary>
+    Public Sub Exec_SqlMSAC(ByRef DB As ClassDB, ByVal rSql As Object, Optional ByVal rPar() As Object = Nothing)
         Dim s As String = rSql.ToString
         If s.Trim = "" Then Exit Sub
-        DB.objCmd.CommandText = s
-        DB.objCmd.ExecuteNonQuery()
+        Try
+            pri_參數(DB, rPar)
+            DB.objCmd.CommandText = s
+            DB.objCmd.ExecuteNonQuery()
+        Finally
+            If rPar IsNot Nothing Then DB.objCmd.Parameters.Clear()
+        End Try
+    End Sub
+
+    ''' <summary>rPar 依序設為 objCmd 的參數 @A01、@A02…(Nothing 時不動原有的參數)。</summary>
+    Private Sub pri_參數(ByVal DB As Object, ByVal rPar() As Object)
+        If rPar Is Nothing Then Exit Sub
+        DB.objCmd.Parameters.Clear()
+        For i As Integer = 0 To rPar.Length - 1
+            DB.objCmd.Parameters.AddWithValue("@A" & AddZero(i + 1, 2), If(rPar(i), DBNull.Value))
+        Next
     End Sub
 
     ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
