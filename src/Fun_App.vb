@@ -507,9 +507,9 @@ Partial Module Fun_App
         If Trim(by平台單號) = "" Then Return True
         strExc1 = " select top 1 A01 from TBB009L"
         strExc1 &= " where C45 in('1','3')"
-        strExc1 &= String.Format(" and C89={0}", SqlInsert(by平台單號, False))
+        strExc1 &= " and C89=@A01"
         strExc1 &= " and C89<>''"
-        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+        Return frmGet_doubleTBB009L_S(strExc1, by平台單號, Fun_frmAuto.fw("" &
                 "平台單號:" & by平台單號 & " " &
                 "已有訂單,重覆匯入."), msgx)
     End Function
@@ -523,8 +523,8 @@ Partial Module Fun_App
         If Trim(by平台單號) = "" Then Return True
         strExc1 = " select top 1 A01 from TBB009L"
         strExc1 &= " where C45='3'"
-        strExc1 &= String.Format(" and C89={0}", SqlInsert(by平台單號, False))
-        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+        strExc1 &= " and C89=@A01"
+        Return frmGet_doubleTBB009L_S(strExc1, by平台單號, Fun_frmAuto.fw("" &
                 "平台單號:" & by平台單號 & "" &
                 "已有銷單,重覆匯入."), msgx)
     End Function
@@ -537,20 +537,23 @@ Partial Module Fun_App
         msgx = ""
         If Trim(by平台單號) = "" Then Return True
         strExc1 = " select top 1 A01 from TBB009L"
-        strExc1 &= String.Format(" where C89={0}", SqlInsert(by平台單號, False))
+        strExc1 &= " where C89=@A01"
         strExc1 &= " and C48<>''"
-        Return frmGet_doubleTBB009L_S(strExc1, Fun_frmAuto.fw("" &
+        Return frmGet_doubleTBB009L_S(strExc1, by平台單號, Fun_frmAuto.fw("" &
                 "平台單號:" & by平台單號 & "" &
                 "已有報價單,重覆匯入."), msgx)
     End Function
 
-    '執行重複檢查的查詢：有資料時 msgx = msg1
-    Private Function frmGet_doubleTBB009L_S(ByVal strExc1 As String, ByVal msg1 As String, ByRef msgx As String) As Boolean
+    '執行重複檢查的查詢(平台單號為參數 @A01)：有資料時 msgx = msg1
+    Private Function frmGet_doubleTBB009L_S(ByVal strExc1 As String, ByVal by平台單號 As String, ByVal msg1 As String, ByRef msgx As String) As Boolean
         Dim strErr As String = ""
         Dim dt As DataTable
         msgx = ""
         Try
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", Trim(by平台單號))
             dt = AdoConn1.GetDataTable(AdoConn1, strExc1, strErr)
+            AdoConn1.objCmd.Parameters.Clear()
             If strErr <> "" Then
                 msgx = Fun_frmAuto.fw(strErr)
                 Return False

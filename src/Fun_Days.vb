@@ -369,7 +369,7 @@ Module Fun_Days
     ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
     Public Function NumberMY(ByRef DB As ClassDB, ByVal rTable As String, ByVal rField As String, ByVal rPrefix As String) As String
         rPrefix = Trim(rPrefix).Replace("/", "").Replace("-", "")
-        Dim s As String = Fun_GetData(DB, String.Format("select max({1}) from {0} where {1} like {2}", rTable, rField, SqlInsert(rPrefix & "%", False)))
+        Dim s As String = Fun_GetData(DB, String.Format("select max({1}) from {0} where {1} like @A01", rTable, rField), New Object() {rPrefix & "%"})
         Dim n As Integer = 0
         If s.Length > rPrefix.Length Then n = CInt(Val(s.Substring(rPrefix.Length)))
         Return rPrefix & AddZero(n + 1, 4)
@@ -570,8 +570,7 @@ Module Fun_Days
     ''' 用 DB.objCmd，跟著呼叫者的交易；錯誤拋回呼叫者。
     ''' </summary>
     Public Sub subTBBCostAvg(ByRef DB As ClassDB, ByVal rItem As String, ByVal rCost As String)
-        DB.objCmd.CommandText = String.Format("update TBA011 set C05={0} where A01={1}", SqlInsert(rCost, True), SqlInsert(rItem, False))
-        DB.objCmd.ExecuteNonQuery()
+        Exec_SqlMSAC(DB, "update TBA011 set C05=@A01 where A01=@A02", New Object() {Val(Replace(rCost & "", ",", "")), Trim(rItem)})
     End Sub
 #End Region
 
@@ -586,7 +585,7 @@ Module Fun_Days
         PubLoginID = ini_get("Database", "LoginID", "admin")
 
         Dim dt As New DataTable
-        If Not Fun_GetData(AdoConn1, "select * from TBA007 where A01=" & SqlInsert(PubLoginID, False), dt, False) Then
+        If Not Fun_GetData(AdoConn1, "select * from TBA007 where A01=@A01", dt, False, New Object() {PubLoginID}) Then
             rMsg = fw("找不到登入人員：") & PubLoginID
             Return False
         End If
@@ -610,7 +609,7 @@ Module Fun_Days
             End With
         End If
         dt = New DataTable
-        If Fun_GetData(AdoConn1, "select * from TBA001WH where A01=" & SqlInsert(PuWarehouse, False), dt, False) Then
+        If Fun_GetData(AdoConn1, "select * from TBA001WH where A01=@A01", dt, False, New Object() {PuWarehouse}) Then
             PuC105 = Trim(dt.Rows(0)("C105"))
             PuC137 = Trim(dt.Rows(0)("C137"))
         End If

@@ -17,7 +17,7 @@ Public Class frmSelectWHType
         Try
             Dim dt As New DataTable
             Dim strSql As String = "select rtrim(A02) as A02,rtrim(C02) as C02 from TBA142"
-            strSql &= String.Format(" where A01={0}", Fun_Days.SqlInsert("shopee_API", False))
+            strSql &= " where A01='shopee_API'"
             strSql &= " order by A02"
             Fun_Days.Fun_GetData(Fun_Days.AdoConn1, strSql, dt)
 
