@@ -50,17 +50,20 @@ Public Class ClassDB
     End Function
 
     ''' <summary>
-    ''' 執行查詢並傳回資料表；失敗時 rErr 為錯誤訊息，傳回空的資料表。
+    ''' 執行查詢並傳回資料表；失敗時 rErr 為錯誤訊息，傳回空的資料表。rPar 依序為 SQL 的 @A01、@A02…
     ''' </summary>
-    Public Function GetDataTable(ByRef DB As ClassDB, ByVal rSql As String, ByRef rErr As String) As DataTable
+    Public Function GetDataTable(ByRef DB As ClassDB, ByVal rSql As String, ByRef rErr As String, Optional ByVal rPar() As Object = Nothing) As DataTable
         Dim dt As New DataTable
         Try
+            Fun_Days.Sql參數(DB, rPar)
             DB.objCmd.CommandText = rSql
             DB.objAdapt.SelectCommand = DB.objCmd
             DB.objAdapt.Fill(dt)
             rErr = ""
         Catch ex As Exception
             rErr = ex.Message
+        Finally
+            If rPar IsNot Nothing Then DB.objCmd.Parameters.Clear()
         End Try
         Return dt
     End Function

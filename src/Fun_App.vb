@@ -550,10 +550,7 @@ Partial Module Fun_App
         Dim dt As DataTable
         msgx = ""
         Try
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", Trim(by平台單號))
-            dt = AdoConn1.GetDataTable(AdoConn1, strExc1, strErr)
-            AdoConn1.objCmd.Parameters.Clear()
+            dt = AdoConn1.GetDataTable(AdoConn1, strExc1, strErr, New Object() {Trim(by平台單號)})
             If strErr <> "" Then
                 msgx = Fun_frmAuto.fw(strErr)
                 Return False

@@ -316,7 +316,7 @@ Module Fun_Days
     Public Function Fun_GetData(ByVal DB As Object, ByVal rSql As String, ByRef rDt As DataTable, Optional ByVal leMsg As Boolean = True, Optional ByVal rPar() As Object = Nothing) As Boolean
         Try
             If rDt Is Nothing Then rDt = New DataTable
-            pri_參數(DB, rPar)
+            Sql參數(DB, rPar)
             DB.objCmd.CommandText = rSql
             DB.objAdapt.SelectCommand = DB.objCmd
             DB.objAdapt.Fill(rDt)
@@ -332,7 +332,7 @@ Module Fun_Days
     ''' <summary>執行 SQL；失敗時傳回 False，leMsg 為 True 時顯示訊息。rPar 依序為 SQL 的 @A01、@A02…</summary>
     Public Function Exec_Sql(ByRef DB As ClassDB, ByVal rSql As String, Optional ByRef rCount As Integer = 0, Optional ByVal leMsg As Boolean = True, Optional ByVal rTitle As String = "", Optional ByVal rPar() As Object = Nothing) As Boolean
         Try
-            pri_參數(DB, rPar)
+            Sql參數(DB, rPar)
             DB.objCmd.CommandText = rSql
             rCount = DB.objCmd.ExecuteNonQuery()
             Return True
@@ -349,7 +349,7 @@ Module Fun_Days
         Dim s As String = rSql.ToString
         If s.Trim = "" Then Exit Sub
         Try
-            pri_參數(DB, rPar)
+            Sql參數(DB, rPar)
             DB.objCmd.CommandText = s
             DB.objCmd.ExecuteNonQuery()
         Finally
@@ -358,13 +358,18 @@ Module Fun_Days
     End Sub
 
     ''' <summary>rPar 依序設為 objCmd 的參數 @A01、@A02…(Nothing 時不動原有的參數)。</summary>
-    Private Sub pri_參數(ByVal DB As Object, ByVal rPar() As Object)
+    Public Sub Sql參數(ByVal DB As Object, ByVal rPar() As Object)
         If rPar Is Nothing Then Exit Sub
         DB.objCmd.Parameters.Clear()
         For i As Integer = 0 To rPar.Length - 1
             DB.objCmd.Parameters.AddWithValue("@A" & AddZero(i + 1, 2), If(rPar(i), DBNull.Value))
         Next
     End Sub
+
+    ''' <summary>n 個參數名稱 @A01,@A02…(in 清單用)。</summary>
+    Public Function SqlPar(ByVal n As Integer) As String
+        Return String.Join(",", Enumerable.Range(1, n).Select(Function(i) "@A" & AddZero(i, 2)))
+    End Function
 
     ''' <summary>下一個單號：日期(去掉 / 與 -)加 4 位流水號，例如 2026/12/15 得 202612150001。</summary>
     Public Function NumberMY(ByRef DB As ClassDB, ByVal rTable As String, ByVal rField As String, ByVal rPrefix As String) As String

@@ -26,7 +26,7 @@ Partial Public Class frmCustOrderInput
         If PID <> "" Then
             '已知系統商品代碼(平台商品對應)
             Dim dt As New DataTable
-            If Fun_GetData(AdoConn1, "select A01,C01,C51 from TBA011 where A01=" & SqlInsert(PID, False), dt, False) = True Then
+            If Fun_GetData(AdoConn1, "select A01,C01,C51 from TBA011 where A01=@A01", dt, False, New Object() {PID}) = True Then
                 PName = dt.Rows(0)("C01") & ""
                 P組合品 = Fun_Days.Trim(dt.Rows(0)("C51"))
             Else
@@ -103,12 +103,12 @@ Partial Public Class frmCustOrderInput
         Dim str對應碼 As String = ""
         Dim str商品代碼 As String = ""
         strSQL = "select top 1 A01,C01 from TBA171 where C13='shopee' and C01<>''"
-        strSQL &= " and C07=" & SqlInsert(Fun_Days.Trim(by商品), False)
-        strSQL &= " and " & Ft_IIF_Isnull("C10", "''") & "=" & SqlInsert(Fun_Days.Trim(by選項), False)
+        strSQL &= " and C07=@A01"
+        strSQL &= " and " & Ft_IIF_Isnull("C10", "''") & "=@A02"
         If Fun_Days.Trim(ComboAPID.SelectedValue) <> "" Then
-            strSQL &= " and C14=" & SqlInsert(Fun_Days.Trim(ComboAPID.SelectedValue), False)
+            strSQL &= " and C14=@A03"
         End If
-        If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+        If Fun_GetData(AdoConn1, strSQL, dt, False, New Object() {Fun_Days.Trim(by商品), Fun_Days.Trim(by選項), Fun_Days.Trim(ComboAPID.SelectedValue)}) = True Then
             str對應碼 = Fun_Days.Trim(dt.Rows(0)("A01"))
             str商品代碼 = Fun_Days.Trim(dt.Rows(0)("C01"))
         End If

@@ -15,8 +15,8 @@ Partial Public Class frmCustOrderInput
                 PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
             End If
             dt.Reset()
-            strSQL = "select C248,C249 from TBA001WH where A01=" & SqlInsert(Fun_Days.Trim(by倉庫代號), False)
-            If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+            strSQL = "select C248,C249 from TBA001WH where A01=@A01"
+            If Fun_GetData(AdoConn1, strSQL, dt, False, New Object() {Fun_Days.Trim(by倉庫代號)}) = True Then
                 If Fun_Days.Trim(dt.Rows(0)("C248")) <> "" Then
                     PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
                     PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))

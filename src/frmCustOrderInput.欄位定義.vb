@@ -833,8 +833,8 @@ Partial Public Class frmCustOrderInput
 
         Call setCol_初始化()
         refMsg = ""
-        strSQL = "select A02,C01,C02,rtrim(C03) as C03 from TBA129 where A01=" & SqlInsert(by轉入類型) & " order by C04"
-        If Fun_GetData(AdoConn1, strSQL, dt, False) = False Then
+        strSQL = "select A02,C01,C02,rtrim(C03) as C03 from TBA129 where A01=@A01 order by C04"
+        If Fun_GetData(AdoConn1, strSQL, dt, False, New Object() {Trim(by轉入類型)}) = False Then
             refMsg = "尚未設定自訂格式，請先按【自訂欄位順序】設定Excel欄位"
             Return False
         End If

@@ -506,8 +506,8 @@ Partial Public Class frmCustOrderInput_API
                 PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
             End If
             dt.Reset()
-            strSQL = "select C248,C249 from TBA001WH where A01=" & SqlInsert(Fun_Days.Trim(by倉庫代號), False)
-            If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+            strSQL = "select C248,C249 from TBA001WH where A01=@A01"
+            If Fun_GetData(AdoConn1, strSQL, dt, False, New Object() {Fun_Days.Trim(by倉庫代號)}) = True Then
                 If Fun_Days.Trim(dt.Rows(0)("C248")) <> "" Then
                     PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
                     PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
@@ -537,11 +537,8 @@ Partial Public Class frmCustOrderInput_API
 
         '已對應過的商品(TBA171)
         strSQL = " select a.A01,a.C01,b.C01 as ItemName,b.C51 from TBA171 a left join TBA011 b on a.C01=b.A01"
-        strSQL = strSQL & String.Format(" where a.C02={0}", SqlInsert(tmpitem_id, False))
-        strSQL = strSQL & String.Format(" and a.C03={0}", SqlInsert(tmpvariation_id, False))
-        strSQL = strSQL & String.Format(" and a.C13={0}", SqlInsert("shopee", False))
-        strSQL = strSQL & String.Format(" and a.C14={0}", SqlInsert(long平台帳號.ToString, False))
-        Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg)
+        strSQL = strSQL & " where a.C02=@A01 and a.C03=@A02 and a.C13='shopee' and a.C14=@A03"
+        Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg, New Object() {tmpitem_id, tmpvariation_id, long平台帳號.ToString})
         If dt171.Rows.Count > 0 Then
             str對應碼 = Fun_Days.Trim(dt171.Rows(0)("A01"))
             If Fun_Days.Trim(dt171.Rows(0)("ItemName")) <> "" Then

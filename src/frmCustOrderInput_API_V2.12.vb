@@ -449,8 +449,8 @@ Partial Public Class frmCustOrderInput_API_V2
                 PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
             End If
             dt.Reset()
-            strSQL = "select C248,C249 from TBA001WH where A01=" & SqlInsert(Fun_Days.Trim(by倉庫代號), False)
-            If Fun_GetData(AdoConn1, strSQL, dt, False) = True Then
+            strSQL = "select C248,C249 from TBA001WH where A01=@A01"
+            If Fun_GetData(AdoConn1, strSQL, dt, False, New Object() {Fun_Days.Trim(by倉庫代號)}) = True Then
                 If Fun_Days.Trim(dt.Rows(0)("C248")) <> "" Then
                     PuC248 = Fun_Days.Trim(dt.Rows(0)("C248"))
                     PuC249 = Fun_Days.Trim(dt.Rows(0)("C249"))
@@ -481,7 +481,7 @@ Partial Public Class frmCustOrderInput_API_V2
     Private Function pri_fun_讀取蝦皮單子_V2(ByVal by狀態 As String, ByRef refdt As DataTable, ByRef reftb09 As DataTable, ByRef client As ShopeeSdkV2.Client,
                                         ByVal str日期起始 As String, ByVal str日期終止 As String, ByRef referrmsg As String) As Boolean
         Dim strSql As String = ""
-        Dim refstrin As String = ""
+        Dim lst單號 As New List(Of Object)
         Dim int筆數 As Integer = 0
         Try
             Dim lng起 As Long = ToUnixTime(CDate(str日期起始))
@@ -506,7 +506,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             dr("dateend") = str日期終止
                             dr("sno") = int筆數.ToString
                             refdt.Rows.Add(dr)
-                            refstrin &= String.Format("{0},", SqlInsert(Trim(o.order_sn), False))
+                            lst單號.Add(Trim(o.order_sn))
                         End If
                     Next
                     If Not rv.response.more Then Exit Do
@@ -516,13 +516,13 @@ Partial Public Class frmCustOrderInput_API_V2
             Loop
 
             '已轉入EZ的訂單
-            If refstrin.Trim <> "" Then
+            If lst單號.Count > 0 Then
                 Dim strError As String = ""
-                strSql = " select A01,C89 from TBB009L where C89 in(" & refstrin.Substring(0, refstrin.Length - 1) & ")"
+                strSql = " select A01,C89 from TBB009L where C89 in(" & SqlPar(lst單號.Count) & ")"
                 strSql &= Ft_Like("And(", "C86", "shopee")
                 strSql &= Ft_Like("or", "C86", "shopee_")
                 strSql &= Ft_Like("or", "C86", "shopee_API") & ") "
-                Dim dt As DataTable = AdoConn1.GetDataTable(AdoConn1, strSql, strError)
+                Dim dt As DataTable = AdoConn1.GetDataTable(AdoConn1, strSql, strError, lst單號.ToArray)
                 If strError.Trim <> "" Then
                     Err.Description = strError
                     Err.Raise(1)
@@ -556,11 +556,8 @@ Partial Public Class frmCustOrderInput_API_V2
 
         '已對應過的商品(TBA171)
         strSQL = " select a.A01,a.C01,b.C01 as ItemName,b.C51 from TBA171 a left join TBA011 b on a.C01=b.A01"
-        strSQL = strSQL & String.Format(" where a.C02={0}", SqlInsert(tmpitem_id, False))
-        strSQL = strSQL & String.Format(" and a.C03={0}", SqlInsert(tmpmodel_id, False))
-        strSQL = strSQL & String.Format(" and a.C13={0}", SqlInsert("shopee", False))
-        strSQL = strSQL & String.Format(" and a.C14={0}", SqlInsert(long平台帳號.ToString, False))
-        Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg)
+        strSQL = strSQL & " where a.C02=@A01 and a.C03=@A02 and a.C13='shopee' and a.C14=@A03"
+        Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg, New Object() {tmpitem_id, tmpmodel_id, long平台帳號.ToString})
         If dt171.Rows.Count > 0 Then
             If Fun_Days.Trim(dt171.Rows(0)("ItemName")) <> "" Then
                 strEZA01 = Fun_Days.Trim(dt171.Rows(0)("C01"))
