@@ -79,23 +79,23 @@ Partial Public Class frmCustOrderInput
         End If
 
         '檢查商品是否都存在
-        Dim str商品代碼In As String = ""
+        Dim lst商品代碼 As New List(Of Object)
         Dim sql As String
         For Each drO As DataRow In dtO.Rows
             If wk訂單單號.Trim.Substring(0, 1) = "A" OrElse Trim(drO("DL") & "") = "V" Then
                 For Each drP As DataRow In dtP.Select("編號=" & SqlInsert(drO("編號") & "", False))
-                    str商品代碼In = str商品代碼In & SqlInsert(drP("商品代碼") & "", False) & ","
+                    lst商品代碼.Add(Trim(drP("商品代碼") & ""))
                 Next
             End If
         Next
-        If str商品代碼In.Trim = "" Then
+        If lst商品代碼.Count = 0 Then
             MsgBox_fw("無任何明細，可供轉檔!!", MsgBoxStyle.OkOnly, "")
             Exit Sub
         End If
         Dim dt As New DataTable
         Dim sqlErrMsg As String = ""
-        sql = " select A01,C51 from TBA011 where A01 in(" & str商品代碼In.Substring(0, str商品代碼In.Length - 1) & ")"
-        dt = AdoConn1.GetDataTable(AdoConn1, sql, sqlErrMsg)
+        sql = " select A01,C51 from TBA011 where A01 in(" & SqlPar(lst商品代碼.Count) & ")"
+        dt = AdoConn1.GetDataTable(AdoConn1, sql, sqlErrMsg, lst商品代碼.ToArray)
         If sqlErrMsg.Trim <> "" Then
             MsgBox_fw(sqlErrMsg, MsgBoxStyle.OkOnly, "")
             Exit Sub
@@ -153,8 +153,8 @@ Partial Public Class frmCustOrderInput
             '商品是否為贈品(C59)
             Dim dtx As New DataTable
             Dim msgerr$ = ""
-            sql = " select A01,C59 as free from TBA011 where A01 in(" & str商品代碼In.Substring(0, str商品代碼In.Length - 1) & ")"
-            dtx = AdoConn1.GetDataTable(AdoConn1, sql, msgerr)
+            sql = " select A01,C59 as free from TBA011 where A01 in(" & SqlPar(lst商品代碼.Count) & ")"
+            dtx = AdoConn1.GetDataTable(AdoConn1, sql, msgerr, lst商品代碼.ToArray)
             If msgerr.Trim <> "" Then
                 Err.Description = msgerr
                 Err.Raise(1)
@@ -225,9 +225,8 @@ Partial Public Class frmCustOrderInput
                     Dim sql2 As String
                     Dim ctemp2 As String
                     sql2 = "select a.C02 from TBA104 a "
-                    sql2 = sql2 & " where a.A01=" & SqlInsert(TxtC59.Text, False)
-                    sql2 = sql2 & " and a.A02=" & SqlInsert(TxtC62.Text, False)
-                    ctemp2 = Fun_Days.Fun_GetData(AdoConn1, sql2)
+                    sql2 = sql2 & " where a.A01=@A01 and a.A02=@A02"
+                    ctemp2 = Fun_Days.Fun_GetData(AdoConn1, sql2, New Object() {Trim(TxtC59.Text), Trim(TxtC62.Text)})
                     TxtC77.Text = IIf(ctemp2 = "", "0", ctemp2)
 
                     '取得商品

@@ -15,7 +15,7 @@ Partial Public Class frmCustOrderInput_API
             Dim str時間起始 As String = ""
             Dim str時間終止 As String = ""
             Dim int筆數 As Integer = 0
-            Dim refstrin As String = ""
+            Dim lst單號 As New List(Of Object)
 
             ' Both tables are cleared first, so on failure the caller sees partial or empty
             ' results, never rows from an earlier read.
@@ -120,10 +120,10 @@ Partial Public Class frmCustOrderInput_API
                                                         dr("dateend") = str時間終止
                                                         dr("sno") = int筆數.ToString
 
-                                                        ' Collects quoted order numbers, each followed by a
-                                                        ' comma, for the IN list below. Order numbers are
-                                                        ' trimmed here but not in the ordersn column.
-                                                        refstrin &= String.Format("{0},", SqlInsert(Trim(shopesp.orders.Item(ii).ordersn.ToString), False))
+                                                        ' Collects the order numbers for the IN list below.
+                                                        ' Order numbers are trimmed here but not in the
+                                                        ' ordersn column.
+                                                        lst單號.Add(Trim(shopesp.orders.Item(ii).ordersn.ToString))
                                                         refdt.Rows.Add(dr)
                                                     End If
 
@@ -144,7 +144,7 @@ Partial Public Class frmCustOrderInput_API
                                             dr("dateend") = str時間終止
                                             dr("sno") = int筆數.ToString
 
-                                            refstrin &= String.Format("{0},", SqlInsert(Trim(shopesp.orders.Item(ii).ordersn.ToString), False))
+                                            lst單號.Add(Trim(shopesp.orders.Item(ii).ordersn.ToString))
                                             refdt.Rows.Add(dr)
                                         End If
 
@@ -167,7 +167,7 @@ Partial Public Class frmCustOrderInput_API
                                 dr("dateend") = str時間終止
                                 dr("sno") = int筆數.ToString
 
-                                refstrin &= String.Format("{0},", SqlInsert(Trim(shopesp.orders.Item(ii).ordersn.ToString), False))
+                                lst單號.Add(Trim(shopesp.orders.Item(ii).ordersn.ToString))
                                 refdt.Rows.Add(dr)
                             End If
                         Next
@@ -179,16 +179,16 @@ Partial Public Class frmCustOrderInput_API
             Next
 
             ' With no orders, no query runs and reftb09 stays as the empty table cleared above.
-            If refstrin.Trim <> "" Then
+            If lst單號.Count > 0 Then
                 Dim strError As String = ""
 
-                ' Substring drops the trailing comma. The "And(" opened here is closed by ") "
+                ' The "And(" opened here is closed by ") "
                 ' after the third C86 condition, so the ORs stay grouped.
-                strSql = " select A01,C89 from TBB009L where C89 in(" & refstrin.Substring(0, refstrin.Length - 1) & ")"
+                strSql = " select A01,C89 from TBB009L where C89 in(" & SqlPar(lst單號.Count) & ")"
                 strSql &= Ft_Like("And(", "C86", "shopee")
                 strSql &= Ft_Like("or", "C86", "shopee_")
                 strSql &= Ft_Like("or", "C86", "shopee_API") & ") "
-                reftb09 = AdoConn1.GetDataTable(AdoConn1, strSql, strError)
+                reftb09 = AdoConn1.GetDataTable(AdoConn1, strSql, strError, lst單號.ToArray)
                 If strError.Trim <> "" Then
                     Err.Description = strError
                     Err.Raise(1)
