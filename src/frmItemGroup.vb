@@ -117,9 +117,8 @@ Partial Public Class frmItemGroup
         CSelect.Visible = False
         Try
             '權限：新增、修改、刪除、查詢
-            strSQL = "Select * from TBA003 where A01={0} and A03={1}"
-            strSQL = String.Format(strSQL, SqlInsert(PubLoginID), SqlInsert(myFromID))
-            If Fun_GetData(AdoConn1, strSQL, da, False) Then
+            strSQL = "Select * from TBA003 where A01=@A01 and A03=@A02"
+            If Fun_GetData(AdoConn1, strSQL, da, False, {Trim(PubLoginID), Trim(myFromID)}) Then
                 If da.Rows(0).Item("C05") <> "Y" Then cmdAdd.Enabled = False
                 If da.Rows(0).Item("C06") <> "Y" Then cmdEdit.Enabled = False
                 If da.Rows(0).Item("C07") <> "Y" Then cmdDelete.Enabled = False
@@ -245,7 +244,7 @@ Partial Public Class frmItemGroup
         '有對應的蝦皮商品時，組合代碼可連到蝦皮賣家中心
         Dim strItemid As String = ""
         If strA01 <> "" Then
-            strItemid = Fun_GetData(AdoConn1, "select C02 from TBA171 where C13='shopee' and C01=" & SqlInsert(strA01, False) & " order by A01")
+            strItemid = Fun_GetData(AdoConn1, "select C02 from TBA171 where C13='shopee' and C01=@A01 order by A01", {strA01})
         End If
         LinkLabelitemid.Tag = strItemid.Trim
         LinkLabelitemid.Visible = (strItemid.Trim <> "")
@@ -279,21 +278,24 @@ Partial Public Class frmItemGroup
 
         strSQL = "select 'DL' as G1D,a.C01,b.C01 as C01Name,a.C02,a.C03,a.C04,b.C09 as BC09"
         strSQL += " from TBA011GRIT a left join TBA011 b on a.C01=b.A01"
-        strSQL += " where a.A01=" & SqlInsert(strA01, False)
+        strSQL += " where a.A01=@A01"
         strSQL += " order by a.C01"
         mydt2 = New System.Data.DataTable
+        AdoConn1.objCmd.Parameters.Clear()
+        AdoConn1.objCmd.Parameters.AddWithValue("@A01", strA01)
         AdoConn1.objCmd.CommandText = strSQL
         AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
         AdoConn1.objAdapt.Fill(mydt2)
 
         strSQL = "select 'DL' as G2D,a.C01,b.C01 as C01Name,a.C02,a.C03,a.C04,b.C02 as BC02"
         strSQL += " from TBA011GRSV a left join TBA015 b on a.C01=b.A01"
-        strSQL += " where a.A01=" & SqlInsert(strA01, False)
+        strSQL += " where a.A01=@A01"
         strSQL += " order by a.C01"
         mydt3 = New System.Data.DataTable
         AdoConn1.objCmd.CommandText = strSQL
         AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd
         AdoConn1.objAdapt.Fill(mydt3)
+        AdoConn1.objCmd.Parameters.Clear()
 
         '編輯中，最後留一列空白列供選擇新的明細
         If myDataFlag <> 0 Then
@@ -578,6 +580,10 @@ Partial Public Class frmItemGroup
         Else
             strC07 = TxtC07.Text.Trim
         End If
+        '存檔的參數：@A01 組合代碼，@A02~@A17 依序為 C01,C04,C07,C09,C22/C23,C24,C27,C30,C38,C39,C41,C52,C53,C61/C62,C63/C64,C69
+        Dim objPar() As Object = {strA01, TxtC01.Text.Trim, Trim(ComboC04.SelectedValue), strC07, DEC_X(FormatRound(TxtC09.Text.Trim, False)),
+                                  Cdays, strUserName, IIf(CheckC27.Checked, "Y", ""), TxtC30.Text.Trim, txtC38.Text.Trim, txtC39.Text.Trim,
+                                  ctime3(), TxtC52.Text.Trim, TxtC53.Text.Trim, dayHms(), Trim(PubLoginID), TxtHttp.Text.Trim}
 
         AA03.Text = AA03Name
         AA03.Visible = True
@@ -587,8 +593,8 @@ Partial Public Class frmItemGroup
             If myDataFlag = 1 Then
                 '代碼不可重複(一般商品、組合商品共用 TBA011)
                 strSQL = " select A01 from TBA011 "
-                strSQL += String.Format(" where A01={0}", SqlInsert(strA01, False))
-                If AdoConn1.GetData(AdoConn1, strSQL, False).Trim <> "" Then
+                strSQL += " where A01=@A01"
+                If Fun_GetData(AdoConn1, strSQL, objPar).Trim <> "" Then
                     Err.Description = "組合代碼 " & strA01 & " 已存在，請重新輸入。"
                     Err.Raise(1)
                 End If
@@ -603,102 +609,98 @@ Partial Public Class frmItemGroup
                 strFil31 += ",C58,C59,C60,C61,C62,C63,C64,C65,C66,C67,C68,C69"
 
                 strSQL = " insert into TBA011 (" & strFil31 & ") values ("
-                strSQL += SqlInsert(strA01, False) & ","            'A01
-                strSQL += SqlInsert(TxtC01.Text.Trim, False) & ","          'C01
-                strSQL += SqlInsert("", False) & ","          'C03
-                strSQL += SqlInsert(ComboC04.SelectedValue, False) & ","         'C04
-                strSQL += SqlInsert("0", True) & ","            'C05
-                strSQL += SqlInsert("0", True) & ","            'C06
-                strSQL += SqlInsert(strC07, False) & ","          'C07
-                strSQL += SqlInsert(FormatRound(TxtC09.Text.Trim, False), True) & ","          'C09
-                strSQL += SqlInsert("", True) & ","            'C10
-                strSQL += SqlInsert("", False) & ","           'C17
-                strSQL += SqlInsert(Cdays, False) & ","         'C22
-                strSQL += SqlInsert(Cdays, False) & ","         'C23
-                strSQL += SqlInsert(strUserName, False) & ","          'C24
-                strSQL += SqlInsert("", False) & ","          'C25
-                strSQL += SqlInsert(IIf(CheckC27.Checked, "Y", ""), False) & ","          'C27
-                strSQL += SqlInsert("Y", False) & ","            'C28
-                strSQL += SqlInsert("Y", False) & ","            'C29
-                strSQL += SqlInsert(TxtC30.Text.Trim, False) & ","          'C30
-                strSQL += SqlInsert("", False) & ","          'C31
-                strSQL += SqlInsert("0", True) & ","      'C32
-                strSQL += SqlInsert("0", True) & ","      'C33
-                strSQL += SqlInsert("0", True) & ","      'C34
-                strSQL += SqlInsert("2000/01/01", False) & ","       'C35
-                strSQL += SqlInsert(FormatRound("0", False), True) & ","    'C36
-                strSQL += SqlInsert(FormatRound("0", False), True) & ","    'C37
-                strSQL += SqlInsert(txtC38.Text.Trim, False) & ","       'C38
-                strSQL += SqlInsert(txtC39.Text.Trim, False) & ","          'C39
-                strSQL += SqlInsert("", False) & ","          'C40
-                strSQL += SqlInsert(ctime3(), False) & ","    'C41
-                strSQL += SqlInsert("", False) & ","          'C42
-                strSQL += SqlInsert("", False) & ","          'C43
-                strSQL += SqlInsert("", False) & ","          'C44
-                strSQL += String.Format("{0},", SqlInsert("0", True))          'C45
-                strSQL += String.Format("{0},", SqlInsert("0", True))          'C46
-                strSQL += String.Format("{0},", SqlInsert("0", True))          'C47
-                strSQL += String.Format("{0},", SqlInsert("Y", False))         'C48
-                strSQL += String.Format("{0},", SqlInsert("0", True))          'C49
-                strSQL += String.Format("{0},", SqlInsert("0", True))          'C50
-                strSQL += String.Format("{0},", SqlInsert("Y", False))         'C51 組合品
-                strSQL += String.Format("{0},", SqlInsert(TxtC52.Text.Trim, False))         'C52
-                strSQL += String.Format("{0},", SqlInsert(TxtC53.Text.Trim, False))         'C53
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C54
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C55
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C56
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C57
-                strSQL += String.Format("{0},", SqlInsert("", False))          'C58
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C59
-                strSQL += String.Format("{0},", SqlInsert("N", False))         'C60
-                strSQL += String.Format("{0},", SqlInsert(dayHms, False))      'C61
-                strSQL += String.Format("{0},", SqlInsert(dayHms, False))      'C62
-                strSQL += String.Format("{0},", SqlInsert(PubLoginID, False))  'C63
-                strSQL += String.Format("{0},", SqlInsert(PubLoginID, False))  'C64
-                strSQL += String.Format("{0},", SqlInsert("", False))          'C65
-                strSQL += String.Format("{0},", SqlInsert("", False))          'C66
-                strSQL += String.Format("{0},", SqlInsert("", False))          'C67
-                strSQL += String.Format("{0},", SqlInsert("", False))          'C68
-                strSQL += String.Format("{0})", SqlInsert(TxtHttp.Text.Trim, False))        'C69
-                AdoConn1.objCmd.CommandText = strSQL
-                AdoConn1.objCmd.ExecuteNonQuery()
+                strSQL += "@A01,"            'A01
+                strSQL += "@A02,"          'C01
+                strSQL += "'',"          'C03
+                strSQL += "@A03,"         'C04
+                strSQL += "0,"            'C05
+                strSQL += "0,"            'C06
+                strSQL += "@A04,"          'C07
+                strSQL += "@A05,"          'C09
+                strSQL += "0,"            'C10
+                strSQL += "'',"           'C17
+                strSQL += "@A06,"         'C22
+                strSQL += "@A06,"         'C23
+                strSQL += "@A07,"          'C24
+                strSQL += "'',"          'C25
+                strSQL += "@A08,"          'C27
+                strSQL += "'Y',"            'C28
+                strSQL += "'Y',"            'C29
+                strSQL += "@A09,"          'C30
+                strSQL += "'',"          'C31
+                strSQL += "0,"      'C32
+                strSQL += "0,"      'C33
+                strSQL += "0,"      'C34
+                strSQL += "'2000/01/01',"       'C35
+                strSQL += "0,"    'C36
+                strSQL += "0,"    'C37
+                strSQL += "@A10,"       'C38
+                strSQL += "@A11,"          'C39
+                strSQL += "'',"          'C40
+                strSQL += "@A12,"    'C41
+                strSQL += "'',"          'C42
+                strSQL += "'',"          'C43
+                strSQL += "'',"          'C44
+                strSQL += "0,"          'C45
+                strSQL += "0,"          'C46
+                strSQL += "0,"          'C47
+                strSQL += "'Y',"         'C48
+                strSQL += "0,"          'C49
+                strSQL += "0,"          'C50
+                strSQL += "'Y',"         'C51 組合品
+                strSQL += "@A13,"         'C52
+                strSQL += "@A14,"         'C53
+                strSQL += "'N',"         'C54
+                strSQL += "'N',"         'C55
+                strSQL += "'N',"         'C56
+                strSQL += "'N',"         'C57
+                strSQL += "'',"          'C58
+                strSQL += "'N',"         'C59
+                strSQL += "'N',"         'C60
+                strSQL += "@A15,"      'C61
+                strSQL += "@A15,"      'C62
+                strSQL += "@A16,"  'C63
+                strSQL += "@A16,"  'C64
+                strSQL += "'',"          'C65
+                strSQL += "'',"          'C66
+                strSQL += "'',"          'C67
+                strSQL += "'',"          'C68
+                strSQL += "@A17)"        'C69
+                Exec_SqlMSAC(AdoConn1, strSQL, objPar)
             Else
                 strSQL = " update TBA011 set "
-                strSQL += "C01=" & SqlInsert(TxtC01.Text.Trim, False)
-                strSQL += ",C04=" & SqlInsert(ComboC04.SelectedValue, False)
-                strSQL += ",C07=" & SqlInsert(strC07, False)
-                strSQL += ",C09=" & SqlInsert(FormatRound(TxtC09.Text.Trim, False), True)
-                strSQL += ",C27=" & SqlInsert(IIf(CheckC27.Checked, "Y", ""), False)
-                strSQL += ",C30=" & SqlInsert(TxtC30.Text.Trim, False)
-                strSQL += ",C38=" & SqlInsert(txtC38.Text.Trim, False)
-                strSQL += ",C39=" & SqlInsert(txtC39.Text.Trim, False)
-                strSQL += ",C52=" & SqlInsert(TxtC52.Text.Trim, False)
-                strSQL += ",C53=" & SqlInsert(TxtC53.Text.Trim, False)
-                strSQL += ",C69=" & SqlInsert(TxtHttp.Text.Trim, False)
-                strSQL += ",C62=" & SqlInsert(dayHms, False)
-                strSQL += ",C64=" & SqlInsert(PubLoginID, False)
-                strSQL += " where A01=" & SqlInsert(strA01, False) & " and C51='Y'"
-                AdoConn1.objCmd.CommandText = strSQL
-                AdoConn1.objCmd.ExecuteNonQuery()
+                strSQL += "C01=@A02"
+                strSQL += ",C04=@A03"
+                strSQL += ",C07=@A04"
+                strSQL += ",C09=@A05"
+                strSQL += ",C27=@A08"
+                strSQL += ",C30=@A09"
+                strSQL += ",C38=@A10"
+                strSQL += ",C39=@A11"
+                strSQL += ",C52=@A13"
+                strSQL += ",C53=@A14"
+                strSQL += ",C69=@A17"
+                strSQL += ",C62=@A15"
+                strSQL += ",C64=@A16"
+                strSQL += " where A01=@A01 and C51='Y'"
+                Exec_SqlMSAC(AdoConn1, strSQL, objPar)
             End If
 
             '組合明細：先刪除再依畫面新增
             Dim sb As New System.Text.StringBuilder
-            sb.AppendLine(" Delete From TBA011GRIT where A01=" & SqlInsert(strA01, False))
-            sb.AppendLine(" Delete From TBA011GRSV where A01=" & SqlInsert(strA01, False))
+            sb.AppendLine(" Delete From TBA011GRIT where A01=@A01")
+            sb.AppendLine(" Delete From TBA011GRSV where A01=@A01")
+            Exec_SqlMSAC(AdoConn1, sb, objPar)
             For Each dr As DataRow In mydt2.Rows
                 If Trim(dr("C01")) = "" Then Continue For
-                sb.AppendLine(String.Format(" insert into TBA011GRIT (A01,C01,C02,C03,C04) values ({0},{1},{2},{3},{4})",
-                                            SqlInsert(strA01, False), SqlInsert(dr("C01"), False), SqlInsert(dr("C02"), True),
-                                            SqlInsert(dr("C03"), True), SqlInsert(dr("C04"), True)))
+                Exec_SqlMSAC(AdoConn1, " insert into TBA011GRIT (A01,C01,C02,C03,C04) values (@A01,@A02,@A03,@A04,@A05)",
+                             New Object() {strA01, Trim(dr("C01")), DEC_X(dr("C02")), DEC_X(dr("C03")), DEC_X(dr("C04"))})
             Next
             For Each dr As DataRow In mydt3.Rows
                 If Trim(dr("C01")) = "" Then Continue For
-                sb.AppendLine(String.Format(" insert into TBA011GRSV (A01,C01,C02,C03,C04) values ({0},{1},{2},{3},{4})",
-                                            SqlInsert(strA01, False), SqlInsert(dr("C01"), False), SqlInsert(dr("C02"), True),
-                                            SqlInsert(dr("C03"), True), SqlInsert(dr("C04"), True)))
+                Exec_SqlMSAC(AdoConn1, " insert into TBA011GRSV (A01,C01,C02,C03,C04) values (@A01,@A02,@A03,@A04,@A05)",
+                             New Object() {strA01, Trim(dr("C01")), DEC_X(dr("C02")), DEC_X(dr("C03")), DEC_X(dr("C04"))})
             Next
-            Exec_SqlMSAC(AdoConn1, sb)
 
             AdoConn1.objCmd.Transaction.Commit()
         Catch ex As Exception
@@ -779,10 +781,10 @@ Partial Public Class frmItemGroup
         AdoConn1.objCmd.Transaction = AdoConn1.Cn.BeginTransaction
         Try
             Dim sb As New System.Text.StringBuilder
-            sb.AppendLine(" Delete From TBA011GRIT where A01=" & SqlInsert(strA01, False))
-            sb.AppendLine(" Delete From TBA011GRSV where A01=" & SqlInsert(strA01, False))
-            sb.AppendLine(" Delete From TBA011 where A01=" & SqlInsert(strA01, False) & " and C51='Y'")
-            Exec_SqlMSAC(AdoConn1, sb)
+            sb.AppendLine(" Delete From TBA011GRIT where A01=@A01")
+            sb.AppendLine(" Delete From TBA011GRSV where A01=@A01")
+            sb.AppendLine(" Delete From TBA011 where A01=@A01 and C51='Y'")
+            Exec_SqlMSAC(AdoConn1, sb, {strA01})
             AdoConn1.objCmd.Transaction.Commit()
         Catch ex As Exception
             AdoConn1.objCmd.Transaction.Rollback()
@@ -853,7 +855,7 @@ Partial Public Class frmItemGroup
                 If decC02 = 0 Then decC02 = 1
 
                 Dim dtItem As New System.Data.DataTable
-                If Not Fun_GetData(AdoConn1, "select A01,C01,C09 from TBA011 where C51='' and C17='' and A01=" & SqlInsert(strC01, False), dtItem, False) Then
+                If Not Fun_GetData(AdoConn1, "select A01,C01,C09 from TBA011 where C51='' and C17='' and A01=@A01", dtItem, False, {strC01}) Then
                     sbErr.AppendLine(strC01)
                     Continue For
                 End If
@@ -973,10 +975,10 @@ Partial Public Class frmItemGroup
             Dim dtGR As New System.Data.DataTable
             Dim dtStock As New System.Data.DataTable
             Fun_GetData(AdoConn1, "select A01,C01 from TBA106 where C08<>'Y' order by C12,A01", dtWH, False)
-            Fun_GetData(AdoConn1, "select C01,C02 from TBA011GRIT where A01=" & SqlInsert(strA01, False), dtGR, False)
+            Fun_GetData(AdoConn1, "select C01,C02 from TBA011GRIT where A01=@A01", dtGR, False, {strA01})
             strSQL = "select a.A01,a.A03,a.C01 from TBB005 a inner join TBA011GRIT b on a.A01=b.C01"
-            strSQL += " where b.A01=" & SqlInsert(strA01, False)
-            Fun_GetData(AdoConn1, strSQL, dtStock, False)
+            strSQL += " where b.A01=@A01"
+            Fun_GetData(AdoConn1, strSQL, dtStock, False, {strA01})
 
             Dim sb As New System.Text.StringBuilder
             For Each drWH As DataRow In dtWH.Rows
@@ -1058,7 +1060,7 @@ Partial Public Class frmItemGroup
                         dr("G1D") = "DL"
                         dr("C01") = strC01
                         dr("C01Name") = Trim(sAry(2))
-                        dr("BC09") = DEC_X(Fun_GetData(AdoConn1, "select C09 from TBA011 where A01=" & SqlInsert(strC01, False)))
+                        dr("BC09") = DEC_X(Fun_GetData(AdoConn1, "select C09 from TBA011 where A01=@A01", {strC01}))
                         If DEC_X(dr("C02")) = 0 Then dr("C02") = 1
                         dr("C03") = dr("BC09")
                         dr("C04") = DEC_X(dr("C02")) * DEC_X(dr("C03"))
@@ -1096,7 +1098,7 @@ Partial Public Class frmItemGroup
                     dr("G2D") = "DL"
                     dr("C01") = strC01
                     dr("C01Name") = Trim(sAry(1))
-                    dr("BC02") = DEC_X(Fun_GetData(AdoConn1, "select C02 from TBA015 where A01=" & SqlInsert(strC01, False)))
+                    dr("BC02") = DEC_X(Fun_GetData(AdoConn1, "select C02 from TBA015 where A01=@A01", {strC01}))
                     If DEC_X(dr("C02")) = 0 Then dr("C02") = 1
                     dr("C03") = dr("BC02")
                     dr("C04") = DEC_X(dr("C02")) * DEC_X(dr("C03"))
