@@ -24,7 +24,9 @@ Public Class ItemGroupTests
 
     '測試資料不留給其他測試
     Public Sub Dispose() Implements IDisposable.Dispose
-        Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "delete from TBA011GRIT where A01 like 'TG%'" & vbLf & "delete from TBA011 where A01 like 'TG%'", 0, False)
+        Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "delete from TBA011GRIT where A01 like 'TG%'" & vbLf & "delete from TBA011 where A01 like 'TG%'" & vbLf &
+                          "delete from TBA011GRSV where A01 like 'TG%'" & vbLf & "delete from TBA015 where A01 like 'TG%'" & vbLf & "delete from TBB005 where A01 like 'TG%'" & vbLf &
+                          "delete from TBA171 where C01 like 'TG%'" & vbLf & "delete from TBA003 where A03='1004'", 0, False)
     End Sub
 
     Private Shared Function Q(ByVal sql As String) As String
@@ -184,6 +186,47 @@ Public Class ItemGroupTests
         End Using
         Assert.Equal("測試組合一", Q("select C01 from TBA011 where A01='TGB1'"))
         Assert.Equal("TGA1,TGA2", QL("select C01 from TBA011GRIT where A01='TGB1' order by C01"))
+    End Sub
+
+    <Fact>
+    Public Sub 開啟時依權限停用新增並連結對應的蝦皮商品()
+        Assert.True(Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "insert into TBA003 (A01,A03,C05) values ('admin','1004','N')" & vbLf &
+                                      "insert into TBA171 (A01,C01,C02,C13) values ('TG0001','TGB1','123456','shopee')", 0, False))
+        Using f = Open("TGB1")
+            Assert.False(f.cmdAdd.Enabled)
+            Assert.True(f.LinkLabelitemid.Visible)
+            Assert.Equal("123456", f.LinkLabelitemid.Tag)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 據點顯示各倉庫可組成的數量()
+        Assert.True(Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "insert into TBB005 (A01,A03,C01) values ('TGA1','01',5)" & vbLf &
+                                      "insert into TBB005 (A01,A03,C01) values ('TGA2','01',3)", 0, False))
+        Using f = Open("TGB1"), d As New Dialogs()
+            Raise(f, "LinkLabel1_LinkClicked", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Contains("01 主倉庫：3", d.Messages.Single)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 編輯時加入服務明細後存檔()
+        Assert.True(Fun_Days.Exec_Sql(Fun_Days.AdoConn1, "insert into TBA015 (A01,C01,C02) values ('TGS1','測試服務',50)", 0, False))
+        Dim pick As Func(Of Form, Boolean) = Function(h)
+                                                 Dim q = TryCast(h, sHelp)
+                                                 If q Is Nothing Then Return False
+                                                 Dim row = q.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) Trim(r.Cells(0).Value & "") = "TGS1")
+                                                 Raise(q, "DataGridView1_CellDoubleClick", q.DataGridView1, New DataGridViewCellEventArgs(0, row.Index))
+                                                 Return True
+                                             End Function
+        Using f = Open("TGB1"), d As New Dialogs(pick)
+            f.cmdEdit.PerformClick()
+            Raise(f, "DataGridView2_CellDoubleClick", f.DataGridView2, New DataGridViewCellEventArgs(1, 0))
+            Assert.Equal(50D, CDec(f.DataGridView2.Rows(0).Cells("BC02").Value))
+            f.cmdUpdate.PerformClick()
+            Assert.Empty(d.Messages)
+        End Using
+        Assert.Equal(50D, CDec(Q("select C04 from TBA011GRSV where A01='TGB1' and C01='TGS1'")))
     End Sub
 
 End Class
