@@ -133,10 +133,13 @@ Partial Public Class frmCustOrderInput_API_momo1
     'momo 商店清單(TBA142 A01=momoshop_API，A02 統一編號、C01 出貨倉庫)
     Private Sub pri_momo商店清單()
         Dim tSql As String
-        tSql = "Select A02 as cNo,rtrim(C02) +' '+rtrim(A02) as cText from TBA142 where A01=" & SqlInsert(myInfileFlag, False) & " order by A02"
+        tSql = "Select A02 as cNo,rtrim(C02) +' '+rtrim(A02) as cText from TBA142 where A01=@A01 order by A02"
+        AdoConn1.objCmd.Parameters.Clear()
+        AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
         Call Fun_Days.ComboLists(Me.ComboAPID, tSql, "請選擇", Nothing, Nothing)
-        tSql = "Select C01 as cNo,rtrim(A02) as cText from TBA142 where A01=" & SqlInsert(myInfileFlag, False) & " order by A02"
+        tSql = "Select C01 as cNo,rtrim(A02) as cText from TBA142 where A01=@A01 order by A02"
         Call Fun_Days.ComboLists(Me.ComboAPIDWHID, tSql, "請選擇", Nothing, Nothing)
+        AdoConn1.objCmd.Parameters.Clear()
     End Sub
 
     Private Sub frmCustOrderInput_API_momo1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -182,9 +185,9 @@ Partial Public Class frmCustOrderInput_API_momo1
         Dim dt As New DataTable
         Dim str商店 As String = Fun_Days.Trim(ComboAPID.SelectedValue & "")
         Dim strSql As String = "select A01 as EZ_platform_id from TBA171 where C01=''"
-        strSql &= String.Format(" and C13={0}", SqlInsert("momoshop", False))
-        strSql &= String.Format(" and C14={0}", SqlInsert(str商店, False))
-        If Fun_GetData(AdoConn1, strSql, dt) = False Then
+        strSql &= " and C13='momoshop'"
+        strSql &= " and C14=@A01"
+        If Fun_GetData(AdoConn1, strSql, dt, , {str商店}) = False Then
             MsgBox_fw("目前沒有無法比對的商品。", MsgBoxStyle.OkOnly, "")
             Exit Sub
         End If
@@ -648,9 +651,9 @@ Partial Public Class frmCustOrderInput_API_momo1
 
             '商店的 momo 登入資料
             Dim strSql As String = "select rtrim(C03) as C03,rtrim(C04) as C04,rtrim(C05) as C05 from TBA142"
-            strSql &= String.Format(" where A01={0}", SqlInsert(myInfileFlag, False))
-            strSql &= String.Format(" and A02={0}", SqlInsert(str統一編號, False))
-            If Fun_GetData(AdoConn1, strSql, dt商店, False) = False Then
+            strSql &= " where A01=@A01"
+            strSql &= " and A02=@A02"
+            If Fun_GetData(AdoConn1, strSql, dt商店, False, {myInfileFlag, str統一編號}) = False Then
                 Err.Description = fw("查無此商店的momo設定：") & str統一編號
                 Err.Raise(1)
             End If
@@ -719,11 +722,16 @@ Partial Public Class frmCustOrderInput_API_momo1
 
             'TBA171 已對應的商品優先
             strSQL = " select a.A01,a.C01,b.C01 as ItemName,b.C51 from TBA171 a left join TBA011 b on a.C01=b.A01"
-            strSQL &= String.Format(" where a.C02={0}", SqlInsert(str商品編號, False))
-            strSQL &= String.Format(" and a.C03={0}", SqlInsert(str單品編號, False))
-            strSQL &= String.Format(" and a.C13={0}", SqlInsert("momoshop", False))
-            strSQL &= String.Format(" and a.C14={0}", SqlInsert(str統一編號, False))
+            strSQL &= " where a.C02=@A01"
+            strSQL &= " and a.C03=@A02"
+            strSQL &= " and a.C13='momoshop'"
+            strSQL &= " and a.C14=@A03"
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", str商品編號)
+            AdoConn1.objCmd.Parameters.AddWithValue("@A02", str單品編號)
+            AdoConn1.objCmd.Parameters.AddWithValue("@A03", str統一編號)
             Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg)
+            AdoConn1.objCmd.Parameters.Clear()
             If ErrMsg.Trim <> "" Then
                 Err.Description = ErrMsg
                 Err.Raise(1)
@@ -748,22 +756,10 @@ Partial Public Class frmCustOrderInput_API_momo1
                     Err.Description = ErrMsg
                     Err.Raise(1)
                 End If
-                strSQL = "insert into TBA171 (A01,C01,C02,C03,C07,C08,C09,C10,C11,C12,C13,C14,C17) values("
-                strSQL &= SqlInsert(str產生編號, False)
-                strSQL &= "," & SqlInsert(strEZA01, False)
-                strSQL &= "," & SqlInsert(str商品編號, False)
-                strSQL &= "," & SqlInsert(str單品編號, False)
-                strSQL &= "," & SqlInsert(Strings.Left(str商品名稱, 255), False)
-                strSQL &= "," & SqlInsert(Strings.Left(str原廠編號, 255), False)
-                strSQL &= "," & SqlInsert(Strings.Left(str單品編號, 255), False)
-                strSQL &= "," & SqlInsert(Strings.Left(str單品詳細, 255), False)
-                strSQL &= "," & SqlInsert(Strings.Left(str商品名稱 & IIf(str單品詳細 = "", "", "_" & str單品詳細), 255), False)
-                strSQL &= "," & SqlInsert(DEC_X(dr("售價")), True)
-                strSQL &= "," & SqlInsert("momoshop", False)
-                strSQL &= "," & SqlInsert(str統一編號, False)
-                strSQL &= "," & SqlInsert(FormatDay(Now, "yyyy/MM/dd HH:mm:ss"), False) & ")"
-                AdoConn1.objCmd.CommandText = strSQL
-                AdoConn1.objCmd.ExecuteNonQuery()
+                strSQL = "insert into TBA171 (A01,C01,C02,C03,C07,C08,C09,C10,C11,C12,C13,C14,C17) values(@A01,@A02,@A03,@A04,@A05,@A06,@A07,@A08,@A09,@A10,'momoshop',@A11,@A12)"
+                Exec_SqlMSAC(AdoConn1, strSQL, New Object() {str產生編號, Fun_Days.Trim(strEZA01), str商品編號, str單品編號,
+                    Strings.Left(str商品名稱, 255), Strings.Left(str原廠編號, 255), Strings.Left(str單品編號, 255), Strings.Left(str單品詳細, 255),
+                    Strings.Left(str商品名稱 & IIf(str單品詳細 = "", "", "_" & str單品詳細), 255), DEC_X(dr("售價")), str統一編號, FormatDay(Now, "yyyy/MM/dd HH:mm:ss")})
             End If
             dt171.Clear()
 
@@ -817,9 +813,13 @@ Partial Public Class frmCustOrderInput_API_momo1
 
         Try
             strSql = " select * from TBA138 "
-            strSql &= String.Format(" where A01={0}", SqlInsert(myInfileFlag, False))
-            strSql &= String.Format(" and A02={0}", SqlInsert(by_momo付款方式, False))
+            strSql &= " where A01=@A01"
+            strSql &= " and A02=@A02"
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
+            AdoConn1.objCmd.Parameters.AddWithValue("@A02", by_momo付款方式)
             dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult)
+            AdoConn1.objCmd.Parameters.Clear()
 
             If objResult.Trim <> "" Then
                 Err.Description = objResult
@@ -831,15 +831,14 @@ Partial Public Class frmCustOrderInput_API_momo1
 
                 sbATxt.Clear()
                 sbATxt.AppendLine("insert into TBA138 (A01,A02,C01,C02,C03,C04,C05) values (")
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert(myInfileFlag, False)))
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert(by_momo付款方式, False)))
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert("00003", False)))
+                sbATxt.AppendLine("@A01,")
+                sbATxt.AppendLine("@A02,")
+                sbATxt.AppendLine("'00003',")
                 sbATxt.AppendLine("'',")
                 sbATxt.AppendLine("'',")
                 sbATxt.AppendLine("0,")
                 sbATxt.AppendLine("0)")
-                AdoConn1.objCmd.CommandText = sbATxt.ToString()
-                AdoConn1.objCmd.ExecuteNonQuery()
+                Exec_SqlMSAC(AdoConn1, sbATxt.ToString(), {myInfileFlag, by_momo付款方式})
 
                 '顯示最新付款方式集合
                 If pri_get付款方式(ref_dt付款方式, objResult) = False Then
@@ -878,9 +877,13 @@ Partial Public Class frmCustOrderInput_API_momo1
 
         Try
             strSql = " select * from TBA137  "
-            strSql &= String.Format(" where A01={0}", SqlInsert(myInfileFlag, False))
-            strSql &= String.Format(" and A02={0}", SqlInsert(by_momo貨運方式, False))
+            strSql &= " where A01=@A01"
+            strSql &= " and A02=@A02"
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
+            AdoConn1.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(by_momo貨運方式))
             dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult)
+            AdoConn1.objCmd.Parameters.Clear()
 
             If objResult.Trim <> "" Then
                 Err.Description = objResult
@@ -891,15 +894,14 @@ Partial Public Class frmCustOrderInput_API_momo1
             If dt.Rows.Count <= 0 Then
                 sbATxt.Clear()
                 sbATxt.AppendLine("insert into TBA137 (A01,A02,C01,C02,C03,C04,C05) values (")
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert(myInfileFlag, False)))
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert(by_momo貨運方式, False)))
-                sbATxt.AppendLine(String.Format("{0},", SqlInsert("", False)))
+                sbATxt.AppendLine("@A01,")
+                sbATxt.AppendLine("@A02,")
+                sbATxt.AppendLine("'',")
                 sbATxt.AppendLine("'',")
                 sbATxt.AppendLine("'',")
                 sbATxt.AppendLine("0,")
                 sbATxt.AppendLine("0)")
-                AdoConn1.objCmd.CommandText = sbATxt.ToString
-                AdoConn1.objCmd.ExecuteNonQuery()
+                Exec_SqlMSAC(AdoConn1, sbATxt.ToString, {myInfileFlag, Fun_Days.Trim(by_momo貨運方式)})
 
                 '顯示最新貨運方向集合
                 If pri_get貨運方式(ref_dt貨運方式, objResult) = False Then
@@ -932,8 +934,11 @@ Partial Public Class frmCustOrderInput_API_momo1
         Try
             ref_dt付款方式.Clear()
             strSql = " select a.A01 as KA01,a.A02 as KA02,b.A01,b.C01 from TBA138 as a left join TBB009AC as b on a.C01=b.A01 "
-            strSql &= String.Format(" where a.A01={0}", SqlInsert(myInfileFlag, False))
+            strSql &= " where a.A01=@A01"
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
             ref_dt付款方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError)
+            AdoConn1.objCmd.Parameters.Clear()
 
             If objError.Trim <> "" Then
                 Err.Description = objError
@@ -957,8 +962,11 @@ Partial Public Class frmCustOrderInput_API_momo1
             strSql = " select b.A01 as KA01,b.A02 as KA02,a.A01,a.A02,rtrim(a.C01) as C01,rtrim(c.C01) as C01M from ((TBA137 b "
             strSql = strSql & " left join TBA104 a on a.A02=b.C01)"
             strSql = strSql & " left join TBA103 c on a.A01=c.A01)"
-            strSql &= String.Format(" where b.A01={0}", SqlInsert(myInfileFlag, False))
+            strSql &= " where b.A01=@A01"
+            AdoConn1.objCmd.Parameters.Clear()
+            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
             ref_dt貨運方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError)
+            AdoConn1.objCmd.Parameters.Clear()
 
             If objError.Trim <> "" Then
                 Err.Description = objError

@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' momo 訂單匯入(API)：frmCustOrderInput_API_momo 讀取未出貨的宅配與超商訂單、frmCustOrderInput_API_momo1 讀取對帳訂單，
-''' 預覽、修正比對不到的明細後存成訂單(TBB009L/TBB011L)；勾選自動執行時由計時器匯入；沒有訂單時的訊息。
+''' 預覽、修正比對不到的明細後存成訂單(TBB009L/TBB011L)；勾選自動執行時由計時器匯入；沒有訂單時的訊息；API相關設定與新增商品畫面。
 ''' 範例廠商 V0001(統一編號 12345678，2026/12/01~02 共 7 張訂單，20261201142207 的 ZX-0099 比對不到商品)
 ''' 在 StandIn.DataFolder/momo/V0001；每個測試結束時刪除它新增的資料。
 ''' </summary>
@@ -139,8 +139,37 @@ Public Class MomoOrderTests
         End Using
     End Sub
 
-    Private Shared Sub Raise(ByVal rGrid As DataGridView, ByVal rName As String, ByVal e As EventArgs)
-        GetType(DataGridView).GetMethod(rName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rGrid, {e})
+    'API相關設定帶入商店名稱；讀取訂單後，比對不到的 momo 商品(ZX-0099)開啟新增商品畫面
+    <Fact>
+    Public Sub API相關設定帶入商店名稱_比對不到的商品開啟新增商品畫面()
+        Dim s名稱 As String = "", n As Integer = -1
+        Using d As New Dialogs(Function(w)
+                                   If TypeOf w Is SeltaLor.frmCustOrderSet4 Then
+                                       s名稱 = DirectCast(w, SeltaLor.frmCustOrderSet4).TxtC02.Text
+                                   ElseIf TypeOf w Is SeltaLor.frmItemAddplatform Then
+                                       n = DirectCast(w, SeltaLor.frmItemAddplatform).DataGridView4.RowCount
+                                   Else
+                                       Return False
+                                   End If
+                                   w.Close()
+                                   Return True
+                               End Function)
+            Using f As New SeltaLor.frmCustOrderInput_API_momo
+                f.Show()
+                Application.DoEvents()
+                Raise(f.LinkLabel6, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel6.Links(0)))
+                Assert.Equal("示範momo商店", s名稱)
+                f.Day1.Text = "2026/12/01"
+                f.Day2.Text = "2026/12/01"
+                f.btnIn.PerformClick()
+                Raise(f.cmdItemAdd, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.cmdItemAdd.Links(0)))
+                Assert.Equal(1, n)
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Sub Raise(ByVal rControl As Control, ByVal rName As String, ByVal e As EventArgs)
+        rControl.GetType.GetMethod(rName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rControl, {e})
     End Sub
 
     Private Shared Function 取值(ByVal rSql As String) As String
