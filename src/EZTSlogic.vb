@@ -6,7 +6,6 @@
 '   pu_twcn         繁體中文轉簡體中文(系統參數 PuC153="A" 時 fw() 使用)
 ' 所有資料庫動作都用呼叫者傳入的 DB(objCmd)，因此會在呼叫者已開啟的交易之內執行。
 ' =====================================================================================
-Imports System.Globalization
 Imports System.Text
 Imports SeltaLor
 
@@ -71,9 +70,11 @@ Namespace Global.EZTSlogic
                 End If
 
                 '單頭：倉庫與狀態；找不到單頭或不是要過帳的狀態就不用過帳
+                DB.objCmd.Parameters.Clear()
+                DB.objCmd.Parameters.AddWithValue("@A01", Fun_Days.Trim(str單號))
+                DB.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(str店號))
                 strSQL = "select " & str倉庫欄 & "," & str狀態欄 & " from " & str頭檔
-                strSQL &= " where A01=" & Fun_Days.SqlInsert(str單號, False)
-                strSQL &= " and A02=" & Fun_Days.SqlInsert(str店號, False)
+                strSQL &= " where A01=@A01 and A02=@A02"
                 dt = DB.GetDataTable(DB, strSQL, strErr)
                 If strErr <> "" Then Throw New Exception(strErr)
                 If dt.Rows.Count = 0 Then Return True
@@ -83,8 +84,7 @@ Namespace Global.EZTSlogic
                 '單據明細：同一商品合併數量，只取一般商品(非組合品)
                 strSQL = "select a.C01," & MLogin.Ft_IIF_ISnull_Sum("a.C02") & " as C02"
                 strSQL &= " from " & strTable.Trim & " a inner join TBA011 b on a.C01=b.A01"
-                strSQL &= " where a.A01=" & Fun_Days.SqlInsert(str單號, False)
-                strSQL &= " and a.A02=" & Fun_Days.SqlInsert(str店號, False)
+                strSQL &= " where a.A01=@A01 and a.A02=@A02"
                 strSQL &= " and " & MLogin.Ft_IIF_Isnull("b.C51", "''") & "=''"
                 strSQL &= " group by a.C01"
                 dtLine = DB.GetDataTable(DB, strSQL, strErr)
@@ -99,7 +99,8 @@ Namespace Global.EZTSlogic
                 End If
 
                 '檢查倉庫代號
-                strSQL = "select count(*) from TBA106 where A01=" & Fun_Days.SqlInsert(str倉庫, False)
+                DB.objCmd.Parameters.AddWithValue("@A03", str倉庫)
+                strSQL = "select count(*) from TBA106 where A01=@A03"
                 dt = DB.GetDataTable(DB, strSQL, strErr)
                 If strErr <> "" Then Throw New Exception(strErr)
                 If dt.Rows.Count = 0 OrElse Val(dt.Rows(0)(0) & "") = 0 Then
@@ -113,10 +114,13 @@ Namespace Global.EZTSlogic
                     dec數量 = dec數量 * intpn * intSign
                     If str商品 = "" OrElse dec數量 = 0 Then Continue For
 
-                    Dim str數量 As String = Fun_Days.SqlInsert(dec數量.ToString(CultureInfo.InvariantCulture), True)
+                    Dim str數量 As String = "@A05"   '數量的參數
+                    DB.objCmd.Parameters.Clear()
+                    DB.objCmd.Parameters.AddWithValue("@A03", str倉庫)
+                    DB.objCmd.Parameters.AddWithValue("@A04", str商品)
+                    DB.objCmd.Parameters.AddWithValue("@A05", dec數量)
                     strSQL = "update TBB005 set " & str庫存欄 & "=" & MLogin.Ft_IIF_Isnull(str庫存欄, "0") & "+(" & str數量 & ")"
-                    strSQL &= " where A01=" & Fun_Days.SqlInsert(str商品, False)
-                    strSQL &= " and A03=" & Fun_Days.SqlInsert(str倉庫, False)
+                    strSQL &= " where A01=@A04 and A03=@A03"
                     DB.objCmd.CommandText = strSQL
                     If DB.objCmd.ExecuteNonQuery() = 0 Then
                         If Not leInto Then
@@ -124,8 +128,7 @@ Namespace Global.EZTSlogic
                         End If
                         '新增該商品在此倉庫的庫存資料
                         strSQL = "insert into TBB005 (A01,A03,C01,C03,C04) values ("
-                        strSQL &= Fun_Days.SqlInsert(str商品, False) & ","
-                        strSQL &= Fun_Days.SqlInsert(str倉庫, False) & ","
+                        strSQL &= "@A04,@A03,"
                         strSQL &= If(str庫存欄 = "C01", str數量, "0") & ","
                         strSQL &= If(str庫存欄 = "C03", str數量, "0") & ","
                         strSQL &= If(str庫存欄 = "C04", str數量, "0") & ")"
@@ -136,6 +139,8 @@ Namespace Global.EZTSlogic
             Catch ex As Exception
                 ErrMessage = ex.Message
                 Return False
+            Finally
+                DB.objCmd.Parameters.Clear()
             End Try
             Return True
         End Function
@@ -157,9 +162,13 @@ Namespace Global.EZTSlogic
                 strSQL &= " where b.A01=TBB012.A01 and b.A02=TBB012.A02),"
                 strSQL &= " C18=(select " & MLogin.Ft_IIF_ISnull_Sum("b.C03") & " from TBB013 b"
                 strSQL &= " where b.A01=TBB012.A01 and b.A02=TBB012.A02 and b.C05='Y'),"
-                strSQL &= " C21=" & Fun_Days.SqlInsert(Fun_App10.dayHms, False) & ","
-                strSQL &= " C23=" & Fun_Days.SqlInsert(Fun_Days.PubLoginID, False)
-                strSQL &= " where A01=" & Fun_Days.SqlInsert(byTB12_A01, False)
+                strSQL &= " C21=@A01,"
+                strSQL &= " C23=@A02"
+                strSQL &= " where A01=@A03"
+                DB.objCmd.Parameters.Clear()
+                DB.objCmd.Parameters.AddWithValue("@A01", Fun_Days.Trim(Fun_App10.dayHms))
+                DB.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(Fun_Days.PubLoginID))
+                DB.objCmd.Parameters.AddWithValue("@A03", Fun_Days.Trim(byTB12_A01))
                 DB.objCmd.CommandText = strSQL
                 If DB.objCmd.ExecuteNonQuery() = 0 Then
                     Throw New Exception("單號:" & byTB12_A01 & " 不存在，無法更新合計!!")
@@ -167,6 +176,8 @@ Namespace Global.EZTSlogic
             Catch ex As Exception
                 errText = ex.Message
                 Return False
+            Finally
+                DB.objCmd.Parameters.Clear()
             End Try
             Return True
         End Function
@@ -184,12 +195,14 @@ Namespace Global.EZTSlogic
                 If (by類型 & "").Trim = "" Then Throw New Exception("參數送入錯誤。")
                 If (by單號 & "").Trim = "" Then Return True
 
-                strWhere = " where A02=" & Fun_Days.SqlInsert(by店號, False)
-                strWhere &= " and C10=" & Fun_Days.SqlInsert(by類型, False)
-                strWhere &= " and C11=" & Fun_Days.SqlInsert(by單號, False)
+                strWhere = " where A02=@A01 and C10=@A02 and C11=@A03"
+                DB.objCmd.Parameters.Clear()
+                DB.objCmd.Parameters.AddWithValue("@A01", Fun_Days.Trim(by店號))
+                DB.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(by類型))
+                DB.objCmd.Parameters.AddWithValue("@A03", Fun_Days.Trim(by單號))
 
                 '先刪單身，再刪單頭
-                strSQL = " delete from TBB013 where A02=" & Fun_Days.SqlInsert(by店號, False)
+                strSQL = " delete from TBB013 where A02=@A01"
                 strSQL &= " and A01 in (select A01 from TBB012 " & strWhere & ")"
                 DB.objCmd.CommandText = strSQL
                 DB.objCmd.ExecuteNonQuery()
@@ -200,6 +213,8 @@ Namespace Global.EZTSlogic
             Catch ex As Exception
                 ErrMsg = ex.Message
                 Return False
+            Finally
+                DB.objCmd.Parameters.Clear()
             End Try
             Return True
         End Function

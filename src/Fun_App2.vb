@@ -593,8 +593,13 @@ Partial Module Fun_App2
             If lstItem.Count = 0 Then Return ""
 
             strSQL = " select A01," & Ft_IIF_Isnull("C51", "''") & " as C51 from TBA011"
-            strSQL &= " where A01 in(" & String.Join(",", lstItem.Select(Function(x) SqlInsert(x, False))) & ")"
+            strSQL &= " where A01 in(" & String.Join(",", lstItem.Select(Function(x, k) "@A" & AddZero(k + 1, 2))) & ")"
+            DB.objCmd.Parameters.Clear()
+            For k As Integer = 0 To lstItem.Count - 1
+                DB.objCmd.Parameters.AddWithValue("@A" & AddZero(k + 1, 2), lstItem(k))
+            Next
             dt = DB.GetDataTable(DB, strSQL, strErr)
+            DB.objCmd.Parameters.Clear()
             If strErr <> "" Then Return strErr
             For Each dr As DataRow In dt.Rows
                 dicItem(Trim(dr("A01"))) = Trim(dr("C51"))
@@ -624,7 +629,7 @@ Partial Module Fun_App2
 
     ''' <summary>
     ''' 組合商品(mydt4：mydt3 中 C17 有值的列，C01 組合品代碼、C02 數量、C03 單價、C04 金額、C05 人員、C06 折扣、C13、C18 G2Flag、C22)
-    ''' 寫入暫存表的 SQL 加到 sbSQL(由呼叫者執行，跟著同一批交易)：
+    ''' 寫入暫存表(先執行呼叫者已加入 sbSQL 的 SQL，再以 AdoConn1 逐筆以參數 insert，跟著呼叫者的交易)：
     ''' 1. 每個組合品一列寫入 Ft_TableTemp("TBB011" &amp; by組合表 &amp; "Temp")，欄位 LangTBHand("TBB011" &amp; by組合表)，序號 A03 由 1 起算；
     ''' 2. 組合明細(TBA011GRIT：A01 組合品、C01 商品、C02 每組數量)展開成一般商品列寫入 Ft_TableTemp("TBB011" &amp; by商品表 &amp; "Temp")，
     '''    序號接著 j1，數量 = 組合品數量 × 每組數量，金額依商品原價(TBA011.C09)比例分攤組合品金額(原價都是 0 時依數量)，尾差放最後一項，
@@ -660,14 +665,21 @@ Partial Module Fun_App2
         '組合明細(商品原價用來分攤金額)
         strSQL = " select a.A01,a.C01," & Ft_IIF_Isnull("a.C02", "1") & " as C02,b.A01 as ItemA01," & Ft_IIF_Isnull("b.C09", "0") & " as C09"
         strSQL &= " from TBA011GRIT a left join TBA011 b on a.C01=b.A01"
-        strSQL &= " where a.A01 in(" & String.Join(",", lst組合品.Select(Function(x) SqlInsert(x, False))) & ")"
+        strSQL &= " where a.A01 in(" & String.Join(",", lst組合品.Select(Function(x, k) "@A" & AddZero(k + 1, 2))) & ")"
         strSQL &= " order by a.A01,a.C01"
+        AdoConn1.objCmd.Parameters.Clear()
+        For k As Integer = 0 To lst組合品.Count - 1
+            AdoConn1.objCmd.Parameters.AddWithValue("@A" & AddZero(k + 1, 2), lst組合品(k))
+        Next
         dtGR = AdoConn1.GetDataTable(AdoConn1, strSQL, strErr)
+        AdoConn1.objCmd.Parameters.Clear()
         If strErr <> "" Then
             Err.Description = strErr
             Err.Raise(1)
         End If
 
+        '呼叫者已加入 sbSQL 的 SQL 先執行，寫入的順序不變
+        Exec_SqlMSAC(AdoConn1, sbSQL) : sbSQL.Clear()
         For i As Integer = mydt4.Rows.Count - 1 To 0 Step -1
             Dim dr As DataRow = mydt4.Rows(i)
             Dim str組合品 As String = Trim(dr("C01"))
@@ -691,8 +703,8 @@ Partial Module Fun_App2
             Next
 
             '組合品本身
-            sbSQL.AppendLine(fun_TBB011Insert(strGR表, strGR欄, byA01, byA02, intGR, str組合品, dr("C02") & "", dr("C03") & "", dr("C04") & "",
-                                              dr("C05") & "", dr("C06") & "", "", dr("C13") & "", "", dr("C18") & "", strC22))
+            fun_TBB011Insert(strGR表, strGR欄, byA01, byA02, intGR, str組合品, dr("C02") & "", dr("C03") & "", dr("C04") & "",
+                                              dr("C05") & "", dr("C06") & "", "", dr("C13") & "", "", dr("C18") & "", strC22)
 
             '組合明細：數量與分攤金額
             Dim dec每組() As Decimal = drItems.Select(Function(x) DEC_X(x("C02"))).ToArray
@@ -714,12 +726,12 @@ Partial Module Fun_App2
                 Dim decPrice As Decimal = 0
                 If decQty <> 0 Then decPrice = Math.Round(decAmt / decQty, 4, MidpointRounding.AwayFromZero)
 
-                sbSQL.AppendLine(fun_TBB011Insert(strL表, strL欄, byA01, byA02, j1, Trim(drItems(k)("C01")),
+                fun_TBB011Insert(strL表, strL欄, byA01, byA02, j1, Trim(drItems(k)("C01")),
                                                   decQty.ToString(Globalization.CultureInfo.InvariantCulture),
                                                   decPrice.ToString(Globalization.CultureInfo.InvariantCulture),
                                                   decAmt.ToString(Globalization.CultureInfo.InvariantCulture),
                                                   dr("C05") & "", "100", "【" & fw("組合品") & ":" & str組合品 & "】", dr("C13") & "",
-                                                  intGR.ToString, dr("C18") & "", ""))
+                                                  intGR.ToString, dr("C18") & "", "")
                 j1 = j1 + 1
             Next
 
@@ -728,42 +740,17 @@ Partial Module Fun_App2
         Next
     End Sub
 
-    '訂單商品/組合品明細暫存表的 insert，值的順序依 LangTBHand("TBB011L")：
+    '訂單商品/組合品明細暫存表的 insert(以 AdoConn1 在呼叫者的交易中執行)，值的順序依 LangTBHand("TBB011L")：
     'A01,A02,A03,C01,C02,C03,C04,C05,C06,C07,C08,C10,C11,C12,C13,C14,C15,C16,C17,C18,C19,C20,C21,C22,C23,C24,C25
-    Private Function fun_TBB011Insert(ByVal strTable As String, ByVal strCols As String, ByVal byA01 As String, ByVal byA02 As String,
+    Private Sub fun_TBB011Insert(ByVal strTable As String, ByVal strCols As String, ByVal byA01 As String, ByVal byA02 As String,
                                       ByVal intA03 As Integer, ByVal strC01 As String, ByVal strC02 As String, ByVal strC03 As String,
                                       ByVal strC04 As String, ByVal strC05 As String, ByVal strC06 As String, ByVal strC11 As String,
-                                      ByVal strC13 As String, ByVal strC17 As String, ByVal strC18 As String, ByVal strC22 As String) As String
+                                      ByVal strC13 As String, ByVal strC17 As String, ByVal strC18 As String, ByVal strC22 As String)
         Dim SqlStr As String
         SqlStr = " insert into " & strTable & " (" & strCols & ") values ("
-        SqlStr = SqlStr & SqlInsert(byA01, False) & ","
-        SqlStr = SqlStr & SqlInsert(byA02, False) & ","
-        SqlStr = SqlStr & SqlInsert(intA03, True) & ","
-        SqlStr = SqlStr & SqlInsert(strC01, False) & ","
-        SqlStr = SqlStr & SqlInsert(strC02, True) & ","
-        SqlStr = SqlStr & SqlInsert(strC03, True) & ","
-        SqlStr = SqlStr & SqlInsert(strC04, True) & ","
-        SqlStr = SqlStr & SqlInsert(strC05, False) & ","
-        SqlStr = SqlStr & SqlInsert(strC06, True) & ","
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C07
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C08
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C10
-        SqlStr = SqlStr & SqlInsert(strC11, False) & ","
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C12
-        SqlStr = SqlStr & SqlInsert(strC13, False) & ","
-        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C14
-        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C15
-        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C16
-        SqlStr = SqlStr & SqlInsert(strC17, False) & ","
-        SqlStr = SqlStr & SqlInsert(strC18, False) & ","   'G2Flag
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C19
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C20
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C21
-        SqlStr = SqlStr & SqlInsert(strC22, False) & ","
-        SqlStr = SqlStr & SqlInsert("", False) & ","       'C23
-        SqlStr = SqlStr & SqlInsert("0", True) & ","       'C24
-        SqlStr = SqlStr & SqlInsert("0", True) & ")"       'C25
-        Return SqlStr
-    End Function
+        SqlStr = SqlStr & "@A01,@A02,@A03,@A04,@A05,@A06,@A07,@A08,@A09,'','','',@A10,'',@A11,0,0,0,@A12,@A13,'','','',@A14,'',0,0)"
+        Exec_SqlMSAC(AdoConn1, SqlStr, New Object() {Trim(byA01), Trim(byA02), intA03, Trim(strC01), DEC_X(strC02), DEC_X(strC03), DEC_X(strC04),
+                                                    Trim(strC05), DEC_X(strC06), Trim(strC11), Trim(strC13), Trim(strC17), Trim(strC18), Trim(strC22)})
+    End Sub
 #End Region
 End Module

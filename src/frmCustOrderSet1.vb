@@ -84,13 +84,17 @@ Public Class frmCustOrderSet1
     '付款方式：排除多種支付、儲值抵扣(與訂單畫面選收款方式相同)；預設為已存在的對應，沒有時找名稱相同的付款方式
     Private Sub pri_付款方式Show()
         Dim strSql As String = "select A01 as cNo,rtrim(A01)+' '+rtrim(C01) as cText from TBB009AC"
-        strSql &= String.Format(" where A01 not in({0},{1}) order by A01", Fun_Days.SqlInsert(Fun_Days.PubAR多種支付), Fun_Days.SqlInsert(Fun_Days.PubAR儲值抵扣))
+        strSql &= " where A01 not in(@A01,@A02) order by A01"
+        Fun_Days.AdoConn1.objCmd.Parameters.Clear()
+        Fun_Days.AdoConn1.objCmd.Parameters.AddWithValue("@A01", Fun_Days.Trim(Fun_Days.PubAR多種支付))
+        Fun_Days.AdoConn1.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(Fun_Days.PubAR儲值抵扣))
         Fun_Days.ComboLists(ComboC01, strSql, "請選擇", Nothing, Nothing)
+        Fun_Days.AdoConn1.objCmd.Parameters.Clear()
 
-        Dim sCode As String = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select C01 from TBA138 where A01={0} and A02={1}",
-                                                   Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text)))
+        Dim sCode As String = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select C01 from TBA138 where A01=@A01 and A02=@A02",
+                                                   {myInfileFlag, Fun_Days.Trim(TxtA02.Text)})
         If Fun_Days.Trim(sCode) = "" AndAlso TxtA02.Text.Trim <> "" Then
-            sCode = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select A01 from TBB009AC where C01={0}", Fun_Days.SqlInsert(TxtA02.Text)))
+            sCode = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select A01 from TBB009AC where C01=@A01", {Fun_Days.Trim(TxtA02.Text)})
         End If
         ComboC01.SelectedValue = Fun_Days.Trim(sCode)
         If ComboC01.SelectedIndex < 0 AndAlso ComboC01.Items.Count > 0 Then ComboC01.SelectedIndex = 0
@@ -101,13 +105,13 @@ Public Class frmCustOrderSet1
         Fun_Days.ComboLists(ComboC01, "select A01 as cNo,rtrim(A01)+' '+rtrim(C01) as cText from TBA103 where C10='' order by A01", "請選擇", Nothing, Nothing)
 
         ' TBA137.C01 只存貨運方式碼(TBA104.A02)，物流商由 TBA104 反查
-        Dim sCode As String = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select C01 from TBA137 where A01={0} and A02={1}",
-                                                   Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text)))
+        Dim sCode As String = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select C01 from TBA137 where A01=@A01 and A02=@A02",
+                                                   {myInfileFlag, Fun_Days.Trim(TxtA02.Text)})
         Dim dt As New DataTable
         If Fun_Days.Trim(sCode) <> "" Then
-            Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select A01,A02 from TBA104 where A02={0}", Fun_Days.SqlInsert(sCode)), dt)
+            Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select A01,A02 from TBA104 where A02=@A01", dt, True, {Fun_Days.Trim(sCode)})
         ElseIf TxtA02.Text.Trim <> "" Then
-            Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select A01,A02 from TBA104 where C06<>'Y' and C01={0} order by A01,A02", Fun_Days.SqlInsert(TxtA02.Text)), dt)
+            Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select A01,A02 from TBA104 where C06<>'Y' and C01=@A01 order by A01,A02", dt, True, {Fun_Days.Trim(TxtA02.Text)})
         End If
         If dt.Rows.Count > 0 Then
             ComboC01.SelectedValue = Fun_Days.Trim(dt.Rows(0)("A01"))
@@ -122,8 +126,11 @@ Public Class frmCustOrderSet1
 
     Private Sub pri_貨運方式List()
         Dim strSql As String = "select A02 as cNo,rtrim(A02)+' '+rtrim(C01) as cText from TBA104"
-        strSql &= String.Format(" where A01={0} and C06<>'Y' order by A02", Fun_Days.SqlInsert(ComboC01.SelectedValue & ""))
+        strSql &= " where A01=@A01 and C06<>'Y' order by A02"
+        Fun_Days.AdoConn1.objCmd.Parameters.Clear()
+        Fun_Days.AdoConn1.objCmd.Parameters.AddWithValue("@A01", Fun_Days.Trim(ComboC01.SelectedValue & ""))
         Fun_Days.ComboLists(ComboC01B, strSql, "請選擇", Nothing, Nothing)
+        Fun_Days.AdoConn1.objCmd.Parameters.Clear()
         If ComboC01B.Items.Count > 0 Then ComboC01B.SelectedIndex = 0
     End Sub
 
@@ -134,8 +141,8 @@ Public Class frmCustOrderSet1
     '平台商店：帶出已存在的商店名稱
     Private Sub pri_商店Show()
         If TxtA02.Text.Trim = "" Then Exit Sub
-        TxtC02.Text = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, String.Format("select rtrim(C02) from TBA142 where A01={0} and A02={1}",
-                                           Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text)))
+        TxtC02.Text = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select rtrim(C02) from TBA142 where A01=@A01 and A02=@A02",
+                                           {myInfileFlag, Fun_Days.Trim(TxtA02.Text)})
     End Sub
 
     Private Sub TxtA02_Leave(sender As Object, e As EventArgs) Handles TxtA02.Leave
@@ -145,7 +152,7 @@ Public Class frmCustOrderSet1
     Private Sub btnsave_Click(sender As Object, e As EventArgs) Handles btnsave.Click
         Dim strSql As String = ""
         Dim sTable As String = ""
-        Dim sWhere As String = String.Format(" where A01={0} and A02={1}", Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text))
+        Dim sWhere As String = " where A01=@A01 and A02=@A02"
         Dim sCode As String = ""
         Try
             Select Case myKind
@@ -171,21 +178,19 @@ Public Class frmCustOrderSet1
                     End If
             End Select
             ' 已有資料(例如匯入時先建立的空白對應)就更新，否則新增
-            Dim leFound As Boolean = Val(Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select count(*) from " & sTable & sWhere)) > 0
+            Dim leFound As Boolean = Val(Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select count(*) from " & sTable & sWhere, {myInfileFlag, Fun_Days.Trim(TxtA02.Text)})) > 0
             If myKind = 2 Then
                 If leFound Then
-                    strSql = String.Format("update TBA142 set C02={0}", Fun_Days.SqlInsert(TxtC02.Text)) & sWhere
+                    strSql = "update TBA142 set C02=@A03" & sWhere
                 Else
-                    strSql = String.Format("insert into TBA142 (A01,A02,C02) values ({0},{1},{2})",
-                                           Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text), Fun_Days.SqlInsert(TxtC02.Text))
+                    strSql = "insert into TBA142 (A01,A02,C02) values (@A01,@A02,@A03)"
                 End If
             ElseIf leFound Then
-                strSql = String.Format("update {0} set C01={1}", sTable, Fun_Days.SqlInsert(sCode)) & sWhere
+                strSql = String.Format("update {0} set C01=@A03", sTable) & sWhere
             Else
-                strSql = String.Format("insert into {0} (A01,A02,C01,C02,C03,C04,C05) values ({1},{2},{3},'','',0,0)",
-                                       sTable, Fun_Days.SqlInsert(myInfileFlag), Fun_Days.SqlInsert(TxtA02.Text), Fun_Days.SqlInsert(sCode))
+                strSql = String.Format("insert into {0} (A01,A02,C01,C02,C03,C04,C05) values (@A01,@A02,@A03,'','',0,0)", sTable)
             End If
-            If Fun_Days.Exec_Sql(Fun_Days.AdoConn1, strSql, 0, True, Me.Text) = False Then Exit Sub
+            If Fun_Days.Exec_Sql(Fun_Days.AdoConn1, strSql, 0, True, Me.Text, {myInfileFlag, Fun_Days.Trim(TxtA02.Text), If(myKind = 2, Fun_Days.Trim(TxtC02.Text), sCode)}) = False Then Exit Sub
             lReturn = True
             Me.Close()
         Catch ex As Exception
