@@ -593,7 +593,7 @@ Partial Module Fun_App2
             If lstItem.Count = 0 Then Return ""
 
             strSQL = " select A01," & Ft_IIF_Isnull("C51", "''") & " as C51 from TBA011"
-            strSQL &= " where A01 in(" & String.Join(",", lstItem.Select(Function(x, k) "@A" & AddZero(k + 1, 2))) & ")"
+            strSQL &= " where A01 in(" & SqlPar(lstItem.Count) & ")"
             DB.objCmd.Parameters.Clear()
             For k As Integer = 0 To lstItem.Count - 1
                 DB.objCmd.Parameters.AddWithValue("@A" & AddZero(k + 1, 2), lstItem(k))
@@ -665,7 +665,7 @@ Partial Module Fun_App2
         '組合明細(商品原價用來分攤金額)
         strSQL = " select a.A01,a.C01," & Ft_IIF_Isnull("a.C02", "1") & " as C02,b.A01 as ItemA01," & Ft_IIF_Isnull("b.C09", "0") & " as C09"
         strSQL &= " from TBA011GRIT a left join TBA011 b on a.C01=b.A01"
-        strSQL &= " where a.A01 in(" & String.Join(",", lst組合品.Select(Function(x, k) "@A" & AddZero(k + 1, 2))) & ")"
+        strSQL &= " where a.A01 in(" & SqlPar(lst組合品.Count) & ")"
         strSQL &= " order by a.A01,a.C01"
         AdoConn1.objCmd.Parameters.Clear()
         For k As Integer = 0 To lst組合品.Count - 1
