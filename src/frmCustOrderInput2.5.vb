@@ -55,9 +55,9 @@ Partial Public Class frmCustOrderInput2
     End Sub
 
     ''' <summary>
-    ''' 本畫面讀取的 EXCEL 格式：第 1 列標題，第 2 列起一列一個商品，A~Z 欄依序為
+    ''' 本畫面讀取的 EXCEL 格式：第 1 列標題，第 2 列起一列一個商品或服務(或兩者)，A~Z 欄依序為
     ''' 訂購日期、訂購人、訂購人行動電話、訂購人電話、收件人、收件人行動電話、收件人電話、郵遞區號、收件地址、服務員、
-    ''' 訂金、運費、折扣、訂單備註、商品代碼、商品數量、商品單價、(R~T 不使用)、物流方式、統一編號、發票抬頭、
+    ''' 訂金、運費、折扣、訂單備註、商品代碼、商品數量、商品單價、服務代碼、服務單價、服務數量、物流方式、統一編號、發票抬頭、
     ''' 付款方式、收件人EMail、預計出貨日。檢查結果寫在最後一欄之後。
     ''' </summary>
     Private Sub setCol_標準()
@@ -69,7 +69,7 @@ Partial Public Class frmCustOrderInput2
 
     ''' <summary>
     ''' 逐列檢查 EXCEL，錯誤寫回 EXCEL 的檢查結果欄及 List2；正確的列依訂購人、收件人及電話(C122=A 時再加訂購日期)
-    ''' 合併成訂單寫入 dtO，商品寫入 dtP。整個檔讀完 END1 = True。
+    ''' 合併成訂單寫入 dtO，商品寫入 dtP，服務寫入 dtS。整個檔讀完 END1 = True。
     ''' </summary>
     Private Sub checkExl(ByVal filename As String)
         Dim sqlstr As String
@@ -162,19 +162,34 @@ Partial Public Class frmCustOrderInput2
                             strErrRow &= "運費必須大於 0" & ChrW(12288)
                         End If
 
-                        '商品
+                        '商品、服務(一列至少一項)
                         Dim strK1 As String = Trim(.Range(sO & Y).Value & "").Replace("'", "")     '商品代碼
                         Dim strK5 As String = Trim(.Range(sP & Y).Value & "").Replace("'", "")     '商品數量
                         Dim strK6 As String = Trim(.Range(sQ & Y).Value & "").Replace("'", "").Replace("NT$", "")      '商品單價
-                        If strK1 = "" Then
-                            strErrRow &= "訂購商品 請輸入!!" & ChrW(12288)
+                        Dim strS1 As String = Trim(.Range(sR & Y).Value & "").Replace("'", "")     '服務代碼
+                        Dim strS2 As String = Trim(.Range(sS & Y).Value & "").Replace("'", "").Replace("NT$", "")      '服務單價
+                        Dim strS3 As String = Trim(.Range(sT & Y).Value & "").Replace("'", "")     '服務數量
+                        If strK1 = "" And strS1 = "" Then
+                            strErrRow &= "訂購商品或訂購服務 請至少輸入一項!!" & ChrW(12288)
                         End If
-                        If strK5 = "" Then strK5 = "1"
-                        If Not IsNumeric_X(strK5) Then
-                            strErrRow &= "商品數量 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                        If strK1 <> "" Then
+                            If strK5 = "" Then strK5 = "1"
+                            If Not IsNumeric_X(strK5) Then
+                                strErrRow &= "商品數量 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                            End If
+                            If Not IsNumeric_X(strK6) Then
+                                strErrRow &= "商品單價 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                            End If
                         End If
-                        If Not IsNumeric_X(strK6) Then
-                            strErrRow &= "商品單價 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                        If strS1 <> "" Then
+                            If Not IsNumeric_X(strS2) Then
+                                strErrRow &= "服務單價 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                            End If
+                            If Not IsNumeric_X(strS3) Then
+                                strErrRow &= "服務數量 請輸入數值，勿輸入全形字體。" & ChrW(12288)
+                            ElseIf strS3 = "0" Then
+                                strErrRow &= "服務數量 不得為0" & ChrW(12288)
+                            End If
                         End If
 
                         '預計出貨日
@@ -240,7 +255,7 @@ Partial Public Class frmCustOrderInput2
                             DRR("服務員") = strOP1
                             DRR("訂金") = CDBL_X(strJ1)
                             DRR("運費") = CDBL_X(strJ3)
-                            DRR("折扣") = CDBL_X(strJ2)
+                            DRR("折扣") = CDBL_X(strJ2) * -1     '做反向成減項
                             DRR("訂單備註") = Trim(.Range(sN & Y).Value & "").Replace("'", "")
                             DRR("物流商") = strGet物流商
                             DRR("物流方式") = strGet物流方式
@@ -255,7 +270,16 @@ Partial Public Class frmCustOrderInput2
                             dtO.Rows.Add(DRR)
                         End If
 
-                        mydt2Add_正常(TG销售FN, strK1, strK5, strK6)
+                        If strK1 <> "" Then mydt2Add_正常(TG销售FN, strK1, strK5, strK6)
+                        If strS1 <> "" Then
+                            Dim drS As DataRow = dtS.NewRow
+                            drS("編號") = TG销售FN
+                            drS("序號") = dtS.Select("編號='" & TG销售FN & "'").Length + 1
+                            drS("服務代碼") = strS1
+                            drS("服務數量") = DEC_X(strS3)
+                            drS("服務單價") = DEC_X(strS2)
+                            dtS.Rows.Add(drS)
+                        End If
 
                         intRight += 1
                         showmsg1(3)
@@ -347,13 +371,13 @@ Partial Public Class frmCustOrderInput2
     End Sub
 
     ''' <summary>
-    ''' 檢查每張訂單的明細：有商品代碼比對失敗(或沒有明細)的訂單，明細欄標 str明細缺 並以紅字顯示，全部比對成功則清除。
+    ''' 檢查每張訂單的明細：有商品代碼比對失敗(或沒有商品也沒有服務)的訂單，明細欄標 str明細缺 並以紅字顯示，全部比對成功則清除。
     ''' </summary>
     Private Sub CheckDetailData()
         For Each dr As DataRow In dtO.Rows
             Dim bol缺 As Boolean = False
             Dim drs() As DataRow = dtP.Select("編號='" & dr("編號") & "'")
-            If drs.Length = 0 Then bol缺 = True
+            If drs.Length = 0 AndAlso dtS.Select("編號='" & dr("編號") & "'").Length = 0 Then bol缺 = True
             For Each drp As DataRow In drs
                 If Trim(drp("商品代碼")) = "" OrElse drp("比對") & "" <> fw("比對成功") Then bol缺 = True
             Next

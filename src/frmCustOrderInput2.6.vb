@@ -252,6 +252,9 @@ Partial Public Class frmCustOrderInput2
                     For Each r As DataRow In dtP.Select("編號='" & dtO.Rows(idata).Item("編號") & "'")
                         dtP.Rows.Remove(r)
                     Next
+                    For Each r As DataRow In dtS.Select("編號='" & dtO.Rows(idata).Item("編號") & "'")
+                        dtS.Rows.Remove(r)
+                    Next
                     dtO.Rows.RemoveAt(idata)
                 End If
             Next

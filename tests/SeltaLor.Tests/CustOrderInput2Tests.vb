@@ -16,7 +16,7 @@ Public Class CustOrderInput2Tests
         Directory.CreateDirectory(dir)
     End Sub
 
-    ''' <summary>A~Z 欄的 CSV：每列 (訂購日期, 訂購人, 手機, 商品代碼, 數量, 單價)，其餘欄空白，物流方式 U 欄填「宅配」。</summary>
+    ''' <summary>A~Z 欄的 CSV：每列 (訂購日期, 訂購人, 手機, 商品代碼, 數量, 單價[, 運費, 折扣, 服務代碼, 服務單價, 服務數量])，其餘欄空白，物流方式 U 欄填「宅配」。</summary>
     Private Function MakeCsv(ParamArray rows As String()()) As String
         Dim f As String = Path.Combine(dir, "orders" & Guid.NewGuid.ToString("N").Substring(0, 6) & ".csv")
         Dim sb As New StringBuilder
@@ -25,6 +25,7 @@ Public Class CustOrderInput2Tests
             Dim c(25) As String
             c(0) = r(0) : c(1) = r(1) : c(2) = r(2) : c(8) = "台北市中正區一號"
             c(14) = r(3) : c(15) = r(4) : c(16) = r(5) : c(20) = "宅配"
+            If r.Length > 6 Then c(11) = r(6) : c(12) = r(7) : c(17) = r(8) : c(18) = r(9) : c(19) = r(10)
             sb.AppendLine(String.Join(",", c))
         Next
         File.WriteAllText(f, sb.ToString, New UTF8Encoding(True))
@@ -41,6 +42,10 @@ Public Class CustOrderInput2Tests
     Private Shared Sub Click(ByVal b As Button)
         b.PerformClick()
         Application.DoEvents()
+    End Sub
+
+    Private Shared Sub ClickLink(ByVal l As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l, {New LinkLabelLinkClickedEventArgs(Nothing)})
     End Sub
 
     Private Shared Function Count(ByVal sql As String) As Integer
@@ -97,6 +102,29 @@ Public Class CustOrderInput2Tests
                          "select C01+'|'+cast(cast(C02 as int) as varchar)+'|'+cast(cast(C03 as int) as varchar)+'|'+cast(cast(C04 as int) as varchar) from TBB011L where A01=" & Fun_Days.SqlInsert(a01)))
             Assert.Equal(0, f.gvOrder.Rows.Count)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub 折扣減去_只有服務的列存成服務明細_全選後存檔()
+        ' 商品 2×300 + 1×220、運費 80、折扣 10，另一列只有服務 150×2：總計 820 + 80 - 10 + 300
+        Dim file As String = MakeCsv({"2026/08/01", "孫六", "0955000005", "A0001", "2", "300", "80", "10", "", "", ""},
+                                     {"2026/08/01", "孫六", "0955000005", "A0001", "1", "220"},
+                                     {"2026/08/01", "孫六", "0955000005", "", "", "", "", "", "S01", "150", "2"})
+        Using d As New Dialogs, f As frmCustOrderInput2 = Open()
+            f.lblFile.Text = file
+            Click(f.btnIn)
+            Assert.Equal("3", f.lblRt.Text)
+            ' 取消後按全選，訂單再勾選
+            ClickLink(f.LinkLabel1)
+            ClickLink(f.LinkLabel4)
+            Assert.Equal("V", f.gvOrder.Item("DL", 0).Value)
+            Click(f.btnAdd)
+            Assert.Contains(d.Messages, Function(m) m.StartsWith("匯入成功，共產生 1 張訂單"))
+        End Using
+        Dim a01 As String = Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select A01 from TBB009L where C49='孫六'")
+        Assert.Equal(1190, CInt(Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select C15 from TBB009L where A01=@A01", {a01})))
+        Assert.Equal("S01|150|300|2", Fun_Days.Fun_GetData(Fun_Days.AdoConn1,
+                     "select C01+'|'+cast(cast(C02 as int) as varchar)+'|'+cast(cast(C03 as int) as varchar)+'|'+cast(cast(C22 as int) as varchar) from TBB010L where A01=@A01", {a01}))
     End Sub
 
     <Fact>
