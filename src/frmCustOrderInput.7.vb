@@ -87,7 +87,7 @@ Partial Public Class frmCustOrderInput
                 Dim strNo客戶編號 As String = ""
 
                 Dim strDay As String = Trim(.Range(sA & intRowY).Value & "")
-                Dim myI As String = "0", myTJ As String = "", bAddtmp As Boolean = False, 是否為第一筆 As Boolean = True
+                Dim myI As String = "0", myTJ As String = "", myT0 As String = "", bAddtmp As Boolean = False, 是否為第一筆 As Boolean = True
                 Dim correct1 As Boolean = False
                 For myY As Object = 2 To X1.Worksheets(1).UsedRange.Rows.count
 
@@ -108,7 +108,7 @@ Partial Public Class frmCustOrderInput
                         Dim a01Str As String = "", myTA As String = "", myTB As String = "", myTC As String = "",
                             myTD As String = "", myTT As String = "", myTX As String = "", myTS As String = "",
                             myTM As String = "", myTN As String = "", myTQ As String = "", myTR As String = "",
-                            myTY As String = "", myT2 As String = "", myT8 As String = "", myT0 As String = "",
+                            myTY As String = "", myT2 As String = "", myT8 As String = "",
                             myT4 As String = "", strGet3 As String = "", myT5 As String = "", strDecMoney As String = "",
                             strFlag_Type As String = ""
                         Dim decTN As Decimal = 0

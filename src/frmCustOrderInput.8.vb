@@ -71,6 +71,7 @@ Partial Public Class frmCustOrderInput
                 strLastKeep1 = Trim(.Range(sA & intRowY).Value & "")
                 Dim strLastKeep8 As String = "0"
                 Dim strLastKeep9 As String = ""
+                Dim strLastKeep9Flag As String = ""
                 Dim blnNew As Boolean = False
                 Dim blnFirst As Boolean = True
                 Dim blnFlagNo As Boolean = False
@@ -107,7 +108,6 @@ Partial Public Class frmCustOrderInput
                         Dim setG5_D10_txt As String = ""
                         Dim setH5_D10_txt As String = ""
                         Dim txt物流商簡稱 As String = ""
-                        Dim strLastKeep9Flag As String = ""
                         Dim txt出貨單號 As String = ""
                         Dim txt兩碼備註 As String = ""
                         Dim txtPlatform As String = ""

@@ -247,6 +247,39 @@ Public Class frmCustOrderInputTests
         Assert.Equal(240D, CDec(dt.Rows(0)("C04")))
     End Sub
 
+    ''' <summary>rFlag 的檔案中兩列同一平台單號：預覽一張訂單，存成一張訂單兩個商品。</summary>
+    Private Shared Sub 同單號兩列存成一張訂單(ByVal rFlag As String, ByVal r單號 As String, ByVal ParamArray rows As String()())
+        Dim fn As String = 建立檔案(".xlsx", rows)
+        Dim n訂單 As Integer = 0
+        開啟(rFlag, rFlag, Sub(f)
+                             f.lblFile.Text = fn
+                             f.btnIn.PerformClick()
+                             n訂單 = f.gvOrder.Rows.Count
+                             f.btnAdd.PerformClick()
+                         End Sub, 對話框("A"))
+        Assert.Equal(1, n訂單)
+        Dim dt As DataTable = 查詢("select A01 from TBB009L where C89='" & r單號 & "'")
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(2, 查詢("select C01 from TBB011L where A01='" & dt.Rows(0)("A01") & "'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub 松果超商_同訂單編號兩列存成一張訂單()
+        同單號兩列存成一張訂單("Pcone711", "PC001",
+            列("A", "訂單日期", "B", "訂單編號", "C", "訂購人", "D", "訂購人手機", "H", "商品名稱", "J", "商品貨號", "K", "數量", "L", "售價"),
+            列("A", 今天, "B", "PC001", "C", "周七", "D", "0966000007", "E", "周七", "G", "松果門市", "H", "杯", "J", "A0001", "K", "1", "L", "100"),
+            列("A", 今天, "B", "PC001", "C", "周七", "D", "0966000007", "E", "周七", "G", "松果門市", "H", "杯", "J", "A0001", "K", "2", "L", "90"))
+    End Sub
+
+    <Fact>
+    Public Sub 買動漫_同訂單編號兩列存成一張訂單()
+        '第一列為報表名稱，第二列為標題
+        同單號兩列存成一張訂單("myacg", "MA001", 列("A", "買動漫訂單"),
+            列("A", "訂購日期", "B", "訂單編號", "D", "訂購人", "E", "訂購人手機", "M", "賣家商品編號", "N", "商品名稱", "P", "數量", "Q", "單價"),
+            列("A", 今天, "B", "MA001", "D", "吳八", "E", "0977000008", "F", "吳八", "I", "新北市板橋區1號", "M", "A0001", "N", "杯", "P", "1", "Q", "100"),
+            列("A", 今天, "B", "MA001", "D", "吳八", "E", "0977000008", "F", "吳八", "I", "新北市板橋區1號", "M", "A0001", "N", "杯", "P", "2", "Q", "90"))
+    End Sub
+
     <Fact>
     Public Sub 標題不符_顯示錯誤不產生預覽()
         Dim fn As String = 建立檔案(".xlsx", 蝦皮標題("下單時間"), 蝦皮列("SP900", "示範商品", "1", "100"))
