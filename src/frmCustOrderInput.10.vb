@@ -111,6 +111,8 @@ Partial Public Class frmCustOrderInput
         ini_rw("EZTooL_RpWork", "frmCustOrderInput_ComboCUS", ComboCUS.SelectedValue & "", True)
 
         endshow1()
+        '預覽出來後，背景再檢查明細的商品代碼是否仍在系統中
+        If END1 = True AndAlso intErr = 0 Then BackgroundWorkerBKCk.RunWorkerAsync(dtP.Copy)
 
         CheckOPEN.Visible = True
         CheckBox1.Visible = True

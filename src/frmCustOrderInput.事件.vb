@@ -269,13 +269,31 @@ Partial Public Class frmCustOrderInput
         Dim dtIn As DataTable = TryCast(e.Argument, DataTable)
         Dim lst As New List(Of String)
         If dtIn Is Nothing Then Exit Sub
+        '背景執行緒用自己的連線(AdoConn1 同時由畫面使用)
+        Dim db As New ClassDB(pub_連線字串(PuSQL_DBSER))
+        If db.Open("") = False Then Exit Sub
         For Each dr As DataRow In dtIn.Rows
             Dim str代碼 As String = Fun_Days.Trim(dr("商品代碼"))
             If str代碼 <> "" AndAlso lst.Contains(str代碼) = False Then
-                If Fun_GetData(AdoConn1, "select A01 from TBA011 where A01=" & SqlInsert(str代碼, False)) = "" Then lst.Add(str代碼)
+                If Fun_GetData(db, "select A01 from TBA011 where A01=@A01", {str代碼}) = "" Then lst.Add(str代碼)
             End If
         Next
+        db.Close()
         e.Result = lst
+    End Sub
+
+    ''' <summary>
+    ''' 背景檢查完成：系統中已不存在的商品代碼，該明細改為對應不到(商品代碼空白)，訂單以紅字標出，存檔時擋下。
+    ''' </summary>
+    Private Sub BackgroundWorkerBKCk_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerBKCk.RunWorkerCompleted
+        If e.Error IsNot Nothing OrElse e.Result Is Nothing Then Exit Sub
+        For Each str代碼 As String In CType(e.Result, List(Of String))
+            For Each dr As DataRow In dtP.Select("商品代碼=" & SqlInsert(str代碼, False))
+                dr("商品代碼") = ""
+                dr("比對") = fw("失敗")
+            Next
+        Next
+        CheckDetailData(0, True)
     End Sub
 #End Region
 

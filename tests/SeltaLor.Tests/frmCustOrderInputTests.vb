@@ -281,6 +281,25 @@ Public Class frmCustOrderInputTests
     End Sub
 
     <Fact>
+    Public Sub 匯入後背景檢查_已不在系統的商品改為對應不到()
+        SeltaLor.Fun_Days.Exec_Sql(SeltaLor.Fun_Days.AdoConn1, "insert into TBA011 (A01,C01,C04,C09,C51) values ('BK001','背景檢查商品','A01',10,'')")
+        Dim fn As String = 建立檔案(".xlsx", 蝦皮標題(), 蝦皮列("SP300", "背景檢查商品", "1", "10"))
+        開啟("shopee_", "蝦皮購物", Sub(f)
+                                    '檢查時商品還在，預覽顯示時已從系統刪除
+                                    AddHandler f.gvOrder.DataSourceChanged, Sub() SeltaLor.Fun_Days.Exec_Sql(SeltaLor.Fun_Days.AdoConn1, "delete from TBA011 where A01='BK001'")
+                                    f.lblFile.Text = fn
+                                    f.btnIn.PerformClick()
+                                    Assert.Equal("BK001", f.gvP.Item(3, 0).Value)
+                                    Dim t0 As Date = Now
+                                    Do While f.BackgroundWorkerBKCk.IsBusy AndAlso (Now - t0).TotalSeconds < 10
+                                        Application.DoEvents()
+                                    Loop
+                                    Assert.Equal("", f.gvP.Item(3, 0).Value)
+                                    Assert.Equal("X", f.gvOrder.Item("明細", 0).Value)
+                                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub 標題不符_顯示錯誤不產生預覽()
         Dim fn As String = 建立檔案(".xlsx", 蝦皮標題("下單時間"), 蝦皮列("SP900", "示範商品", "1", "100"))
         Dim msgs = 開啟("shopee_", "蝦皮購物", Sub(f)
