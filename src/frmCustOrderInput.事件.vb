@@ -160,8 +160,8 @@ Partial Public Class frmCustOrderInput
             If str起 <> "" Then
                 str迄 = InputBox(fw("商品代碼後面的符號："), fw(lKList.Text.Replace(vbCr, "").Replace(vbLf, " ")), PuC249).Trim
             End If
-            If Fun_GetData(AdoConn1, "select A01 from TBA001WH where A01=" & SqlInsert(strWH, False)) = "" Then
-                Exec_Sql(AdoConn1, "insert into TBA001WH (A01) values (" & SqlInsert(strWH, False) & ")")
+            If Fun_GetData(AdoConn1, "select A01 from TBA001WH where A01=@A01", {Trim(strWH)}) = "" Then
+                Exec_Sql(AdoConn1, "insert into TBA001WH (A01) values (@A01)", rPar:={Trim(strWH)})
             End If
             Fun_App2.UpTBA001WH("C248", str起, False, strWH)
             Fun_App2.UpTBA001WH("C249", str迄, False, strWH)

@@ -141,11 +141,9 @@ Partial Public Class frmCustOrderInput2
                         '檢查服務員是否有效。
                         Dim strOP1 As String = ""
                         If Trim(.Range(sJ & Y).Value & "").Replace("'", "") <> "" Then
-                            sqlstr = "select top 1 A01 from TBA007 where C02 =" & SqlInsert(Trim(.Range(sJ & Y).Value & ""))
-                            sqlstr &= " or A01 =" & SqlInsert(Trim(.Range(sJ & Y).Value & ""))
-                            sqlstr &= " or C03 =" & SqlInsert(Trim(.Range(sJ & Y).Value & ""))
+                            sqlstr = "select top 1 A01 from TBA007 where C02 =@A01 or A01 =@A01 or C03 =@A01"
 
-                            strOP1 = Fun_GetData(AdoConn1, sqlstr)
+                            strOP1 = Fun_GetData(AdoConn1, sqlstr, {Trim(.Range(sJ & Y).Value & "")})
                             If strOP1 = "" Then
                                 strErrRow &= "系統內並無建立該服務員: " & Trim(.Range(sJ & Y).Value & "") & "!!" & ChrW(12288)
                             End If
@@ -329,7 +327,7 @@ Partial Public Class frmCustOrderInput2
         drP("商品單價") = DEC_X(str單價)
         drP("平台名稱") = str商品代碼
 
-        If Fun_GetData(AdoConn1, "select A01,C01,C51 from TBA011 where A01=" & SqlInsert(str商品代碼), dt, False) AndAlso dt.Rows.Count > 0 Then
+        If Fun_GetData(AdoConn1, "select A01,C01,C51 from TBA011 where A01=@A01", dt, False, {Trim(str商品代碼)}) AndAlso dt.Rows.Count > 0 Then
             drP("商品代碼") = dt.Rows(0)("A01") & ""
             drP("商品名稱") = dt.Rows(0)("C01") & ""
             drP("比對") = fw("比對成功")

@@ -104,9 +104,8 @@ Partial Public Class frmCustOrderInput2
 
                 '取得運費
                 Dim sql2 As String = "select a.C02 from TBA104 a "
-                sql2 = sql2 & " where a.A01=" & SqlInsert(TxtC59.Text, False)
-                sql2 = sql2 & " and a.A02=" & SqlInsert(TxtC62.Text, False)
-                Dim ctemp2 As String = Fun_Days.Fun_GetData(AdoConn1, sql2)
+                sql2 = sql2 & " where a.A01=@A01 and a.A02=@A02"
+                Dim ctemp2 As String = Fun_Days.Fun_GetData(AdoConn1, sql2, {Trim(TxtC59.Text), Trim(TxtC62.Text)})
                 If ctemp2 = "" Then
                     TxtC77.Text = "0"
                 Else
@@ -120,14 +119,13 @@ Partial Public Class frmCustOrderInput2
                 dtLine = dtP.DefaultView.ToTable
                 dtP.DefaultView.RowFilter = ""
 
-                Dim sql_in As String = ""
+                Dim lst商品代碼 As New List(Of Object)
                 For idata2 As Integer = 0 To dtLine.Rows.Count - 1
-                    sql_in = sql_in & SqlInsert(dtLine.Rows(idata2).Item("商品代碼") & "", False) & ","
+                    lst商品代碼.Add(Trim(dtLine.Rows(idata2).Item("商品代碼") & ""))
                 Next
-                If sql_in.Trim <> "" Then
-                    sql_in = Strings.Left(sql_in, sql_in.Length - 1)
-                    sql = " select A01,C59 as free,C51 from TBA011 where A01 in(" & sql_in & ")"
-                    dtx = AdoConn1.GetDataTable(AdoConn1, sql, errMsg)
+                If lst商品代碼.Count > 0 Then
+                    sql = " select A01,C59 as free,C51 from TBA011 where A01 in(" & SqlPar(lst商品代碼.Count) & ")"
+                    dtx = AdoConn1.GetDataTable(AdoConn1, sql, errMsg, lst商品代碼.ToArray)
                     If errMsg.Trim <> "" Then
                         Err.Description = errMsg
                         Err.Raise(1)
