@@ -607,6 +607,7 @@ Module Fun_Days
                 PuC704 = Trim(.Item("C704")) : PuC708 = Trim(.Item("C708")) : PuC730 = Trim(.Item("C730"))
                 PuC748 = CInt(Val(.Item("C748") & "")) : PuC873 = Trim(.Item("C873")) : PuC879 = Trim(.Item("C879"))
                 PuC960 = Trim(.Item("C960"))
+                pub_decDBNo = CDec(.Item("DBNo"))
             End With
         End If
         dt = New DataTable

@@ -42,7 +42,8 @@ CREATE TABLE TBA001 (
   C748   nvarchar(10)   NOT NULL DEFAULT '2',              -- decimals kept when prices are divided by an exchange rate (Fun_App.2.vb:319, Fun_App.4.vb:151), numeric text
   C873   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = disabled items (TBA011.C27='Y') excluded from item lookups (Fun_Appdef.vb:361, frmItemAddshopee2_V2.6.vb:46, frmShopeeItemEz_V2.vb:1080)
   C879   nvarchar(10)   NOT NULL DEFAULT 'B',              -- price check on save: 'A'/'D' = not below staff price, 'C'/'E' = not below cost, other = no check (Fun_Appdef.vb:591,654)
-  C960   nvarchar(10)   NOT NULL DEFAULT 'B'               -- Shopee partner: 'A'/'C' = each shop has its own partner_id/appKey in shopdata_tb01 and its token state is TBA142.C08, other = the program partner, token state in TBA142.C07 (fun_Module1.vb:207,281,328)
+  C960   nvarchar(10)   NOT NULL DEFAULT 'B',              -- Shopee partner: 'A'/'C' = each shop has its own partner_id/appKey in shopdata_tb01 and its token state is TBA142.C08, other = the program partner, token state in TBA142.C07 (fun_Module1.vb:207,281,328)
+  DBNo   int            NOT NULL DEFAULT 10785,            -- database version, loaded into pub_decDBNo at login (Fun_Days.fun_登入): this schema has the columns of the versions the code tests for (>= 10596 TBA171.C01 written back after an order save, >= 10720 buyer account in the TBB009L.C86 key, Fun_Appdef.vb, > 10784 TBA142.C24, frmCustOrderSet5.vb)
 );
 
 -- TBA001M: more company settings. Only Fun_App2.7.vb UpTBA001M writes it ("Update TBA001M Set <StrN>=... where 1=1"), with the column name supplied by a caller, no caller exists, so no setting column is known. Add the column with the setting when a caller appears.

@@ -300,8 +300,8 @@ Public Class ShopeeOrderApiTests
                 Dim dt = 已存訂單(單1)
                 Assert.Equal(2, dt.Rows.Count)
                 Assert.All(dt.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("A0001", r("C01") & ""))
-                '蝦皮商品與本系統商品的對應(TBA171)
-                Assert.Equal("2", Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select count(*) from TBA171 where C13='shopee' and C14='10001' and C02 in ('100001','100002')"))
+                '蝦皮商品與本系統商品的對應(TBA171)，修正的商品代碼寫回對應
+                Assert.Equal("2", Fun_Days.Fun_GetData(Fun_Days.AdoConn1, "select count(*) from TBA171 where C13='shopee' and C14='10001' and C02 in ('100001','100002') and C01='A0001'"))
                 Assert.Equal({單3, 單4}, 單號(f.gvOrder))
             Finally
                 f.Close()
