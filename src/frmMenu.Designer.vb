@@ -38,6 +38,7 @@ Partial Class frmMenu
         Me.btnCustOrderSet4 = New System.Windows.Forms.Button()
         Me.btnCustOrderSet5 = New System.Windows.Forms.Button()
         Me.btnHelpDB = New System.Windows.Forms.Button()
+        Me.btnHelpDBB = New System.Windows.Forms.Button()
         Me.btnItemGroup = New System.Windows.Forms.Button()
         Me.btnCustOrderInput2 = New System.Windows.Forms.Button()
         Me.btnMomo = New System.Windows.Forms.Button()
@@ -112,6 +113,7 @@ Partial Class frmMenu
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet4)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderSet5)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDB)
+        Me.FlowLayoutPanel1.Controls.Add(Me.btnHelpDBB)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnItemGroup)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnCustOrderInput2)
         Me.FlowLayoutPanel1.Controls.Add(Me.btnMomo)
@@ -143,7 +145,7 @@ Partial Class frmMenu
         Me.btnPhraseTBA014.Name = "btnPhraseTBA014"
         Me.btnPhraseTBA014.Size = New System.Drawing.Size(120, 40)
         Me.btnPhraseTBA014.TabIndex = 1
-        Me.btnPhraseTBA014.Text = "服務類別"
+        Me.btnPhraseTBA014.Text = "商品分類"
         Me.btnPhraseTBA014.UseVisualStyleBackColor = True
         '
         'btnPhraseTBB009AC
@@ -207,8 +209,16 @@ Partial Class frmMenu
         Me.btnHelpDB.Name = "btnHelpDB"
         Me.btnHelpDB.Size = New System.Drawing.Size(120, 40)
         Me.btnHelpDB.TabIndex = 9
-        Me.btnHelpDB.Text = "助手異常紀錄"
+        Me.btnHelpDB.Text = "訂單助手異常紀錄"
         Me.btnHelpDB.UseVisualStyleBackColor = True
+        '
+        'btnHelpDBB
+        '
+        Me.btnHelpDBB.Name = "btnHelpDBB"
+        Me.btnHelpDBB.Size = New System.Drawing.Size(120, 40)
+        Me.btnHelpDBB.TabIndex = 21
+        Me.btnHelpDBB.Text = "庫存助手異常紀錄"
+        Me.btnHelpDBB.UseVisualStyleBackColor = True
         '
         'btnItemGroup
         '
@@ -339,6 +349,7 @@ Partial Class frmMenu
     Friend WithEvents btnCustOrderSet4 As System.Windows.Forms.Button
     Friend WithEvents btnCustOrderSet5 As System.Windows.Forms.Button
     Friend WithEvents btnHelpDB As System.Windows.Forms.Button
+    Friend WithEvents btnHelpDBB As System.Windows.Forms.Button
     Friend WithEvents btnItemGroup As System.Windows.Forms.Button
     Friend WithEvents btnCustOrderInput2 As System.Windows.Forms.Button
     Friend WithEvents btnMomo As System.Windows.Forms.Button

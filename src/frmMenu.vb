@@ -8,9 +8,9 @@ Public Class frmMenu
         Me.Text = "SeltaLor " & strUserName
 
         Dim dt As New DataTable
-        Fun_GetData(AdoConn1, "select A01,A02,rtrim(A01)+' '+rtrim(A02)+' '+rtrim(C02) as C02 from TBA142 order by A01,A02", dt, False)
+        Fun_GetData(AdoConn1, "select A01,A02,C02,rtrim(A01)+' '+rtrim(A02)+' '+rtrim(C02) as 顯示 from TBA142 order by A01,A02", dt, False)
         ComboShop.DataSource = dt
-        ComboShop.DisplayMember = "C02"
+        ComboShop.DisplayMember = "顯示"
         ComboShop.ValueMember = "A02"
         '匯入類型(frmCustOrderInput 的轉入代碼)與平台名稱
         ComboListsNotDB(ComboType, New String() { _
@@ -37,8 +37,8 @@ Public Class frmMenu
     End Function
 
     Private Sub btnItemQuest_Click(sender As Object, e As EventArgs) Handles btnItemQuest.Click
-        Dim aRet() As String = Nothing
-        Dim aSelFlag() As String = Nothing
+        Dim aRet(6) As String
+        Dim aSelFlag(4) As String
         Dim tb As New DataTable
         Dim tx1 As String = "", tx2 As String = ""
         If New frmItemQuest().gHelp(aRet, aSelFlag, tb, tx1, tx2) Then
@@ -90,14 +90,15 @@ Public Class frmMenu
         If New frmCustOrderSet5().gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
     End Sub
 
-    Private Sub btnHelpDB_Click(sender As Object, e As EventArgs) Handles btnHelpDB.Click
+    '訂單助手(A)或庫存助手(B)的異常紀錄
+    Private Sub btnHelpDB_Click(sender As Object, e As EventArgs) Handles btnHelpDB.Click, btnHelpDBB.Click
         Dim db As ClassMSDB = Nothing
         Dim msg As String = ""
         If Not OpenDB(db, msg) Then
             MsgBox_fw(msg)
             Exit Sub
         End If
-        Call New sHelpDB().gHelp(db, "A", pri_商店("A02"))
+        Call New sHelpDB().gHelp(db, If(sender Is btnHelpDBB, "B", "A"), pri_商店("A02"))
         db.Close()
     End Sub
 

@@ -112,6 +112,37 @@ Public Class LookupSettingsTests
         Assert.Equal(1, tb.Rows.Count)  '組合商品不列出
     End Sub
 
+    <Fact>
+    Public Sub 主選單_商品查詢_訂單助手設定_庫存助手異常紀錄()
+        Dim shop As String = "", title As String = ""
+        Using f As New frmMenu
+            f.Show()
+            Application.DoEvents()
+            f.ComboShop.SelectedIndex = 1   'shopee_API 10001
+            Using d As New Dialogs(操作(Of frmItemQuest)(Sub(q)
+                                                            q.TxtC01.Text = "示範"
+                                                            事件(q, "DataGridView1_CellDoubleClick", q.DataGridView1, New DataGridViewCellEventArgs(1, 0))
+                                                        End Sub))
+                f.btnItemQuest.PerformClick()
+            End Using
+            Assert.Equal("A0001 示範商品", f.LabMsg.Text)
+            Using d As New Dialogs(操作(Of frmCustOrderSet4)(Sub(q)
+                                                                shop = q.TxtC02.Text
+                                                                q.btnClose.PerformClick()
+                                                            End Sub))
+                f.btnCustOrderSet4.PerformClick()
+            End Using
+            Using d As New Dialogs(操作(Of sHelpDB)(Sub(q)
+                                                       title = q.Text
+                                                       q.Close()
+                                                   End Sub))
+                f.btnHelpDBB.PerformClick()
+            End Using
+        End Using
+        Assert.Equal("示範蝦皮商店", shop)
+        Assert.Equal("庫存輔助上傳異常紀錄", title)
+    End Sub
+
     '商品分類檔：進入修改、在表格加入/改動資料列、存檔；傳回存檔時的訊息
     Private Shared Function 摘要存檔(ByVal rTable As String, ByVal rEdit As Action(Of DataTable)) As List(Of String)
         Dim owner As New Form
