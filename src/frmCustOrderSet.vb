@@ -112,6 +112,8 @@ Public Class frmCustOrderSet
             .Columns(ColA02).Visible = False
             .Columns(ColC01).Visible = True
             .Columns(ColC02).ReadOnly = True
+            'Mono 解除表格唯讀時不會解除設計工具設為唯讀的欄位，Excel欄位要自己解除才能輸入
+            .Columns(ColC03).ReadOnly = False
             .Columns(ColC03).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             .Columns(ColC01).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         End With

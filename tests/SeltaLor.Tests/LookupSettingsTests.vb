@@ -240,13 +240,17 @@ Public Class LookupSettingsTests
         執行("insert into TBA129 (A01,A02,C01,C02,C03,C04) values ('TESTTYPE','C20','','備註','',3)")
     End Sub
 
-    '開啟自訂欄位順序，依序填入每組 Excel 欄位並存檔；傳回每次存檔的訊息與重開時的欄位
+    '開啟自訂欄位順序，依序輸入每組 Excel 欄位並存檔；傳回每次存檔的訊息與重開時的欄位
     Private Shared Function 自訂欄位存檔(ByVal ParamArray rSets()() As String) As List(Of String)
         Dim m As New List(Of String)
         Using d As New Dialogs(操作(Of frmCustOrderSet)(Sub(f)
                                                            For Each cols In rSets
                                                                For i As Integer = 0 To cols.Length - 1
-                                                                   f.DataGridView1.Rows(i).Cells(2).Value = cols(i)
+                                                                   '在 Excel欄位 輸入字母
+                                                                   f.DataGridView1.CurrentCell = f.DataGridView1.Rows(i).Cells(2)
+                                                                   f.DataGridView1.BeginEdit(True)
+                                                                   f.DataGridView1.EditingControl.Text = cols(i)
+                                                                   f.DataGridView1.EndEdit()
                                                                Next
                                                                f.Button1.PerformClick()
                                                            Next
