@@ -257,6 +257,13 @@ Public Class frmPhraseAll
         End If
     End Sub
 
+    '修改中，最後的空白列輸入代碼後，再加一列空白列供下一個新代碼
+    Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+        If myDataFlag = 2 AndAlso e.ColumnIndex = 0 AndAlso e.RowIndex = DataGridView1.RowCount - 1 AndAlso Trim(DataGridView1(0, e.RowIndex).Value & "") <> "" Then
+            CType(DataGridView1.DataSource, DataTable).Rows.Add()
+        End If
+    End Sub
+
     ''' <summary>
     ''' Browse mode: the grid is read-only with no new-row line, and the table list is enabled
     ''' again.
@@ -273,7 +280,7 @@ Public Class frmPhraseAll
     ''' <summary>
     ''' Edit mode disables the list so the table being saved stays the one that was loaded, because
     ''' cmdUpdate picks its branch from ListBox1.SelectedIndex. The code column becomes editable,
-    ''' and new rows are allowed, only for indices in the Case list.
+    ''' and a blank row for a new code is added, only for indices in the Case list.
     ''' </summary>
     Private Sub UnLocks()
         ListBox1.Enabled = False
@@ -283,7 +290,8 @@ Public Class frmPhraseAll
         DataGridView1.Columns(0).ReadOnly = True
         Select Case ListBox1.SelectedIndex
             Case int0, int1, int4, int5, int6, int7, int8, int9, int10, int11
-                DataGridView1.AllowUserToAddRows = True
+                'Mono 的表格新增列(AllowUserToAddRows)會加入空列或當掉，改在資料表加一列空白列輸入新代碼；代碼空白的列存檔時略過
+                CType(DataGridView1.DataSource, DataTable).Rows.Add()
                 DataGridView1.Columns(0).ReadOnly = False
         End Select
     End Sub
@@ -464,7 +472,7 @@ Public Class frmPhraseAll
     ''' <summary>
     ''' bVal True is browse mode, with Edit and Close visible; False is edit mode, with Cancel and
     ''' Update visible. Navigation buttons are always disabled and Add and Delete are always hidden.
-    ''' Rows are added through the grid's new-row line and deleted by clearing the code. CSelect and
+    ''' Rows are added in the blank last row and deleted by clearing the code. CSelect and
     ''' Cquest show only when asked for, and only in browse mode.
     ''' </summary>
     Private Sub SetButtons2(ByVal bVal As Boolean, _
@@ -561,8 +569,8 @@ Public Class frmPhraseAll
             DataGridView1.Columns(0).Visible = True
             ' Moving the selection to the first cell of the last row and then calling EndEdit
             ' commits the cell still being typed. Its value then reaches the DataTable before the
-            ' rows are read. In edit mode the last row is the new-row line, so a row is always
-            ' there.
+            ' rows are read. In edit mode the last row is the blank row for a new code, so a row is
+            ' always there.
             DataGridView1(0, DataGridView1.RowCount - 1).Selected = True
             DataGridView1.EndEdit()
             Try

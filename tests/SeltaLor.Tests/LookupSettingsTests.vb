@@ -143,12 +143,26 @@ Public Class LookupSettingsTests
         Assert.Equal("庫存輔助上傳異常紀錄", title)
     End Sub
 
-    '商品分類檔：進入修改、在表格加入/改動資料列、存檔；傳回存檔時的訊息
-    Private Shared Function 摘要存檔(ByVal rTable As String, ByVal rEdit As Action(Of DataTable)) As List(Of String)
+    '在表格第 rRow 列從第一欄起依序輸入(像使用者打字，最後一格不離開，由存檔確認)
+    Private Shared Sub 輸入(ByVal g As DataGridView, ByVal rRow As Integer, ByVal ParamArray rTexts() As String)
+        For i As Integer = 0 To rTexts.Length - 1
+            g.CurrentCell = g(i, rRow)
+            g.BeginEdit(True)
+            g.EditingControl.Text = rTexts(i)
+        Next
+    End Sub
+
+    '表格中代碼所在的列
+    Private Shared Function 列(ByVal g As DataGridView, ByVal rCode As String) As Integer
+        Return g.Rows.Cast(Of DataGridViewRow).First(Function(r) Trim(r.Cells(0).Value & "") = rCode).Index
+    End Function
+
+    '摘要檔：進入修改、在表格輸入、存檔；傳回存檔時的訊息
+    Private Shared Function 摘要存檔(ByVal rTable As String, ByVal rEdit As Action(Of DataGridView)) As List(Of String)
         Dim owner As New Form
         Using d As New Dialogs(操作(Of frmPhraseAll)(Sub(f)
                                                         f.cmdEdit.PerformClick()
-                                                        rEdit(CType(f.DataGridView1.DataSource, DataTable))
+                                                        rEdit(f.DataGridView1)
                                                         f.cmdUpdate.PerformClick()
                                                         f.cmdClose.PerformClick()
                                                     End Sub))
@@ -180,7 +194,7 @@ Public Class LookupSettingsTests
 
     <Fact>
     Public Sub 商品分類_新增存檔後重開看得到()
-        Dim m = 摘要存檔("TBA014", Sub(t) t.Rows.Add("B02", "配件", 2, ""))
+        Dim m = 摘要存檔("TBA014", Sub(g) 輸入(g, g.RowCount - 1, "B02", "配件", "2"))
         Assert.Empty(m)
         Assert.Equal("配件", 查("select C01 from TBA013 where A01='B02'"))
         Assert.Contains("B02", 摘要代碼("TBA014"))
@@ -189,26 +203,31 @@ Public Class LookupSettingsTests
 
     <Fact>
     Public Sub 商品分類_名稱空白或代碼已被商品使用_不存檔()
-        Dim m = 摘要存檔("TBA014", Sub(t) t.Rows.Add("B03", "", 3, ""))
+        Dim m = 摘要存檔("TBA014", Sub(g) 輸入(g, g.RowCount - 1, "B03", "", "3"))
         Assert.Contains(m, Function(x) x.Contains("必需輸入商品分類名稱"))
         Assert.Equal("", 查("select A01 from TBA013 where A01='B03'"))
-        m = 摘要存檔("TBA014", Sub(t) t.Rows(0)("A01") = "")
+        m = 摘要存檔("TBA014", Sub(g) 輸入(g, 0, ""))
         Assert.Contains(m, Function(x) x.Contains("已被【商品】"))
         Assert.Equal("一般商品", 查("select C01 from TBA013 where A01='A01'"))
     End Sub
 
     <Fact>
-    Public Sub 收款方式_新增存檔_已被銷售單使用的代碼不可刪()
-        Dim m = 摘要存檔("TBB009AC", Sub(t) t.Rows.Add("00005", "轉帳", "n", ""))
+    Public Sub 收款方式_新增兩筆_改名存檔_已被銷售單使用的代碼不可刪()
+        Dim m = 摘要存檔("TBB009AC", Sub(g)
+                                       輸入(g, g.RowCount - 1, "00005", "轉帳", "n")
+                                       輸入(g, g.RowCount - 1, "00006", "匯款", "N")
+                                   End Sub)
         Assert.Empty(m)
-        Assert.Equal("N", 查("select C02 from TBB009AC where A01='00005'"))
+        Assert.Equal("NN", 查("select C02 from TBB009AC where A01='00005'") & 查("select C02 from TBB009AC where A01='00006'"))
+        m = 摘要存檔("TBB009AC", Sub(g) 輸入(g, 列(g, "00006"), "00006", "ATM"))
+        Assert.Equal("ATM", 查("select C01 from TBB009AC where A01='00006'"))
         Assert.Contains("00005", 摘要代碼("TBB009AC"))
         執行("insert into TBB009 (A01,A02,C46) values ('S0001','001','00005')")
-        m = 摘要存檔("TBB009AC", Sub(t) t.Select("A01='00005'")(0)("A01") = "")
+        m = 摘要存檔("TBB009AC", Sub(g) 輸入(g, 列(g, "00005"), ""))
         Assert.Contains(m, Function(x) x.Contains("已被【銷售單】"))
         Assert.Equal("轉帳", 查("select C01 from TBB009AC where A01='00005'"))
         執行("delete from TBB009 where A01='S0001'")
-        執行("delete from TBB009AC where A01='00005'")
+        執行("delete from TBB009AC where A01 in ('00005','00006')")
     End Sub
 
     <Fact>
