@@ -1,8 +1,10 @@
 #!/usr/bin/env bash
 # 啟動程式：建置程式與 SQL Server 替身，啟動替身(第一次時依 src/Database 建立資料庫，並複製平台替身的範例資料)，
 # 再開啟程式；程式結束時一併結束替身。設定檔 src/SeltaLor.ini 指向本機 127.0.0.1,14330。
+# 字型依 fonts.conf(表單的中文字用 fonts-arphic-uming 的 AR PL UMing)。
 set -e
 cd "$(dirname "$0")"
+export FONTCONFIG_FILE="$PWD/fonts.conf"
 dotnet build src -nologo -v q
 dotnet build stubs/SqlServerStandIn -nologo -v q
 out=src/bin/Debug/net48

@@ -158,6 +158,8 @@ Module Fun_frmAuto
                     If CType(c, Label).BorderStyle = BorderStyle.None And CType(c, Label).ForeColor = Color.FromArgb(30, 30, 30) And CType(c, Label).BackColor <> Color.LightGoldenrodYellow Then
                         CType(c, Label).BackColor = Color.Transparent '避免透明色是白色的
                     End If
+                    'Mono 的 LinkLabel 只在靠上靠左時把連結畫在文字處；其他對齊畫在標籤外或被切掉，看不到也點不到
+                    If TypeOf c Is LinkLabel Then CType(c, Label).TextAlign = ContentAlignment.TopLeft
                 ElseIf TypeOf c Is LinkLabel Then
                     c.Text = fw(c.Text)
                 ElseIf TypeOf c Is RadioButton Then
