@@ -78,6 +78,8 @@ Public Class MomoOrderTests
         Assert.Equal("7", 取值("select count(*) from TBB009L where C86 like '%(momoshop_API)%'"))
         Assert.Equal("1330", 取值("select cast(C10 as int) from TBB009L where C89='20261201083015'"))
         Assert.Equal("A0001", 取值("select b.C01 from TBB009L a inner join TBB011L b on a.A01=b.A01 where a.C89='20261201142207'"))
+        '修正的商品代碼寫回 momo 商品對應(TBA171)，下次就比對得到
+        Assert.Equal("A0001", 取值("select C01 from TBA171 where C13='momoshop' and C08='ZX-0099'"))
         Assert.Equal("8", 取值("select count(*) from TBB011L where A01 in (select A01 from TBB009L where C86 like '%(momoshop_API)%')"))
     End Sub
 
