@@ -156,7 +156,7 @@ Public Class frmMenu
         Dim leedit As Boolean = False
         Dim dt As New DataTable
         If pri_蝦皮商店() = 0 Then Exit Sub
-        If Not Fun_GetData(AdoConn1, "select A01 as EZ_platform_id from TBA171 where C01='' and C13='shopee' and C14=" & SqlInsert(pri_商店("A02"), False), dt, False) Then
+        If Not Fun_GetData(AdoConn1, "select A01 as EZ_platform_id from TBA171 where C01='' and C13='shopee' and C14=@A01", dt, False, {pri_商店("A02")}) Then
             LabMsg.Text = fw("沒有未建立商品的平台商品")
             Exit Sub
         End If
