@@ -18,7 +18,9 @@ Partial Public Class frmItemAddshopee2_V2
             ' even if the loop throws.
             DataGridView4.Visible = False
             Application.DoEvents()
-
+            '先結束目前儲存格的編輯並確認目前列，下面打的勾才會寫入 mydt 的目前值(CK=1 篩選看得到)
+            DataGridView4.EndEdit()
+            BindingContext(mydt).EndCurrentEdit()
 
             For i = 0 To mydt.Rows.Count - 1
                 ' Row i of mydt is styled through row i of DataGridView4, so both must list rows
