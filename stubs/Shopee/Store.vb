@@ -27,11 +27,11 @@ Namespace Global.ShopeeStandIn
             Return models IsNot Nothing AndAlso models.Count > 0
         End Function
 
-        ''' <summary>Status as API v2 spells it; "DELETED" (v1) is SELLER_DELETE.</summary>
+        ''' <summary>Status as SeltaLor's library spells it; "SELLER_DELETE" is DELETED.</summary>
         Friend Function Status() As String
             Dim s As String = If(item_status, "NORMAL").Trim().ToUpperInvariant()
             If s = "" Then s = "NORMAL"
-            If s = "DELETED" Then s = "SELLER_DELETE"
+            If s = "SELLER_DELETE" Then s = "DELETED"
             Return s
         End Function
     End Class

@@ -132,7 +132,7 @@ Namespace Global.ShopeeSDK
             Dim matched As List(Of StoreItem)
             SyncLock ShopStore.Gate
                 matched = ShopStore.LoadItems(_shopId).Where(
-                    Function(i) i.Status() <> "SELLER_DELETE" AndAlso
+                    Function(i) i.Status() <> "DELETED" AndAlso
                                 (Not update_time_from.HasValue OrElse i.update_time >= update_time_from.Value) AndAlso
                                 (Not update_time_to.HasValue OrElse i.update_time <= update_time_to.Value)).ToList()
             End SyncLock

@@ -407,7 +407,7 @@ Namespace Global.ShopeeSdkV2
             Select Case s
                 Case GIL.EnumItemStatus.Banned : Return "BANNED"
                 Case GIL.EnumItemStatus.Unlist : Return "UNLIST"
-                Case GIL.EnumItemStatus.SellerDelete : Return "SELLER_DELETE"
+                Case GIL.EnumItemStatus.SellerDelete : Return "DELETED"
                 Case Else : Return "NORMAL"
             End Select
         End Function

@@ -200,6 +200,28 @@ Public Class ShopeeItemTests
     End Sub
 
     <Fact>
+    Public Sub 蝦皮商品連結_依上架狀態查詢時刪除蝦皮已刪除的商品()
+        '範例商店的 100004 在蝦皮設為刪除
+        Dim items As String = Path.Combine(fx.DataFolder, "shopee", "10001", "items.json")
+        Dim saved As String = File.ReadAllText(items)
+        File.WriteAllText(items, saved.Replace("""UNLIST""", """DELETED"""))
+        Try
+            新增蝦皮商品("900000000041", "100004", "0", "")
+            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
+                                   Sub(w)
+                                       w.ComboItemType.SelectedValue = "A"
+                                       w.Button1.PerformClick()
+                                   End Sub))
+                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
+            End Using
+            結果()
+            Assert.Equal("", 取值("select A01 from TBA171 where A01='900000000041'"))
+        Finally
+            File.WriteAllText(items, saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 蝦皮商品連結_匯出Excel後以NPOI開啟()
         新增蝦皮商品("900000000031", "100002", "0", "A0001")
         Directory.CreateDirectory(Path.Combine(SeltaLor.Fun_Days.Apppath, "TEMP"))
