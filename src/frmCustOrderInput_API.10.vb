@@ -173,7 +173,7 @@ Partial Public Class frmCustOrderInput_API
                         Next
                     End If
                 Else
-                    Err.Description = shopesp.error
+                    Err.Description = shopesp.msg
                     Err.Raise(1)
                 End If
             Next

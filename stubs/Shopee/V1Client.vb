@@ -35,11 +35,13 @@ Namespace Global.ShopeeSDK
         Public Function GetOrdersByStatus(order_status As OE.OrderStatusEnum, create_time_from As Date, create_time_to As Date,
                                           pagination_entries_per_page As Integer, pagination_offset As Integer) As MO.GetOrdersByStatusResponse
             Dim r As New MO.GetOrdersByStatusResponse
-            If Not ShopStore.ShopKnown(_shopId) Then r.error = "error_auth" : Return r
+            If Not ShopStore.ShopKnown(_shopId) Then
+                r.error = "error_auth" : r.msg = NotLinked : Return r
+            End If
             Dim from As Long = ShopStore.ToUnix(create_time_from), [to] As Long = ShopStore.ToUnix(create_time_to)
             If [to] < from OrElse [to] - from > FifteenDays OrElse pagination_entries_per_page < 1 OrElse
                pagination_entries_per_page > 100 OrElse pagination_offset < 0 Then
-                r.error = "error_param" : Return r
+                r.error = "error_param" : r.msg = "create_time range should be at most 15 days and pagination_entries_per_page between 1 and 100" : Return r
             End If
             Dim status As String = order_status.ToString()
             Dim matched As List(Of StoreOrder)

@@ -17,6 +17,7 @@ Namespace Global.ShopeeSDK.Models.Orders
     ''' <summary>orders/get: the order numbers of one status in a create_time window.</summary>
     Public Class GetOrdersByStatusResponse
         Public [error] As String
+        Public msg As String
         Public more As Boolean
         Public orders As List(Of Order)
 

@@ -129,6 +129,25 @@ Public Class ShopeeOrderApiTests
     End Sub
 
     <Fact>
+    Public Sub V1_沒有授權的商店_顯示設定說明()
+        Sql("insert into TBA142 (A01,A02,C01,C02) values ('shopee_API','10003','01','未授權商店')")
+        Using d As New Dialogs()
+            Dim f As New frmCustOrderInput_API
+            Try
+                f.Show()
+                Application.DoEvents()
+                f.ComboAPID.SelectedValue = "10003"
+                f.Day1.Text = "2026/12/13" : f.Day2.Text = "2026/12/13"
+                f.btnIn.PerformClick()
+                Assert.Contains(d.Messages, Function(m) m.StartsWith("請先至畫面上方【進階設定】【平台設定】"))
+            Finally
+                f.Close()
+                Sql("delete from TBA142 where A01='shopee_API' and A02='10003'")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub V1_來源付款方式對應_套用到全部訂單()
         清除()
         Using d As New Dialogs(Function(frm)
