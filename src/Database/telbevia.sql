@@ -14,5 +14,5 @@ CREATE TABLE shopdata_tb01 (
 );
 
 -- start row for shop 10001 (TBA142 shopee_API 10001). partner_id/appKey stay empty because PuC960 = B uses the partner of the program.
--- The demo tokens are old, so the first API call tries a refresh, which fails without real Shopee credentials and marks TBA142.C07 = B.
-INSERT INTO shopdata_tb01 (shop_id, partner_id, appKey, refresh_token, access_token, expire_in, access_token_time, data_edit_time) VALUES (10001, '', '', 'demo-refresh-token', 'demo-access-token', 14400, '2024-01-01T00:00:00', '2024-01-01T00:00:00');
+-- The access token is old, so the first API call refreshes with the refresh token of the Shopee stand-in's sample store (stubs/Shopee/sample/shopee/10001/auth.json); another one would be refused and mark TBA142.C07 = B.
+INSERT INTO shopdata_tb01 (shop_id, partner_id, appKey, refresh_token, access_token, expire_in, access_token_time, data_edit_time) VALUES (10001, '', '', '7b3e9d1f5a2c8e4b6d0f2a4c6e8b1d3f', 'demo-access-token', 14400, '2024-01-01T00:00:00', '2024-01-01T00:00:00');

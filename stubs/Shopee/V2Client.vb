@@ -55,13 +55,14 @@ Namespace Global.ShopeeSdkV2
         End Function
 
         ''' <summary>auth/access_token/get with the refresh token: a new random token pair valid for
-        ''' 4 hours, written to auth.json. An unknown shop or an empty refresh token gives an answer
-        ''' without access_token.</summary>
+        ''' 4 hours, written to auth.json. An unknown shop, or a refresh token that is not the shop's
+        ''' current one in auth.json, gives an answer without access_token.</summary>
         Public Function RefreshAccessToken() As AT.AccessTokenResponse
             Dim r As New AT.AccessTokenResponse
             If Not ShopStore.ShopKnown(_shopId) OrElse ShopStore.S(_refreshToken).Trim() = "" Then Return r
             SyncLock ShopStore.Gate
                 Dim auth As StoreAuth = If(ShopStore.LoadAuth(_shopId), New StoreAuth)
+                If ShopStore.S(auth.refresh_token) <> _refreshToken Then Return r
                 auth.access_token = ShopStore.NewToken()
                 auth.refresh_token = ShopStore.NewToken()
                 auth.expire_time = ShopStore.UnixNow() + TokenLifetime

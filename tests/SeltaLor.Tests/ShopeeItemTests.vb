@@ -74,6 +74,27 @@ Public Class ShopeeItemTests
     End Sub
 
     <Fact>
+    Public Sub 更新權杖用的不是商店目前的權杖_顯示授權已到期()
+        Dim token As String = 取值("select refresh_token from telbevia.dbo.shopdata_tb01 where shop_id=10001")
+        執行("update telbevia.dbo.shopdata_tb01 set refresh_token='other-refresh-token',access_token_time='2024-01-01T00:00:00' where shop_id=10001")
+        Try
+            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
+                                   Sub(w)
+                                       w.ComboItemType.SelectedValue = "A"
+                                       w.Button1.PerformClick()
+                                   End Sub))
+                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
+                結果()
+                Assert.Contains(d.Messages, Function(m) m.Contains("蝦皮賣家授權已到期，或授權失敗"))
+            End Using
+            Assert.Equal("B", 取值("select C07 from TBA142 where A01='shopee_API' and A02='10001'"))
+        Finally
+            執行("update telbevia.dbo.shopdata_tb01 set refresh_token=" & SeltaLor.Fun_Days.SqlInsert(token) & " where shop_id=10001")
+            執行("update TBA142 set C07='A' where A01='shopee_API' and A02='10001'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 蝦皮商品連結_按EzTooL商品代號選商品後寫入連結()
         新增蝦皮商品("900000000001", "100005", "0", "")
         Dim picked As Boolean = False
