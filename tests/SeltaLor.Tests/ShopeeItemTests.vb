@@ -74,6 +74,27 @@ Public Class ShopeeItemTests
     End Sub
 
     <Fact>
+    Public Sub 更新權杖用的不是商店目前的權杖_顯示授權已到期()
+        Dim token As String = 取值("select refresh_token from telbevia.dbo.shopdata_tb01 where shop_id=10001")
+        執行("update telbevia.dbo.shopdata_tb01 set refresh_token='other-refresh-token',access_token_time='2024-01-01T00:00:00' where shop_id=10001")
+        Try
+            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
+                                   Sub(w)
+                                       w.ComboItemType.SelectedValue = "A"
+                                       w.Button1.PerformClick()
+                                   End Sub))
+                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
+                結果()
+                Assert.Contains(d.Messages, Function(m) m.Contains("蝦皮賣家授權已到期，或授權失敗"))
+            End Using
+            Assert.Equal("B", 取值("select C07 from TBA142 where A01='shopee_API' and A02='10001'"))
+        Finally
+            執行("update telbevia.dbo.shopdata_tb01 set refresh_token=" & SeltaLor.Fun_Days.SqlInsert(token) & " where shop_id=10001")
+            執行("update TBA142 set C07='A' where A01='shopee_API' and A02='10001'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 蝦皮商品連結_按EzTooL商品代號選商品後寫入連結()
         新增蝦皮商品("900000000001", "100005", "0", "")
         Dim picked As Boolean = False
@@ -200,6 +221,28 @@ Public Class ShopeeItemTests
     End Sub
 
     <Fact>
+    Public Sub 蝦皮商品連結_依上架狀態查詢時刪除蝦皮已刪除的商品()
+        '範例商店的 100004 在蝦皮設為刪除
+        Dim items As String = Path.Combine(fx.DataFolder, "shopee", "10001", "items.json")
+        Dim saved As String = File.ReadAllText(items)
+        File.WriteAllText(items, saved.Replace("""UNLIST""", """DELETED"""))
+        Try
+            新增蝦皮商品("900000000041", "100004", "0", "")
+            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
+                                   Sub(w)
+                                       w.ComboItemType.SelectedValue = "A"
+                                       w.Button1.PerformClick()
+                                   End Sub))
+                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
+            End Using
+            結果()
+            Assert.Equal("", 取值("select A01 from TBA171 where A01='900000000041'"))
+        Finally
+            File.WriteAllText(items, saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 蝦皮商品連結_匯出Excel後以NPOI開啟()
         新增蝦皮商品("900000000031", "100002", "0", "A0001")
         Directory.CreateDirectory(Path.Combine(SeltaLor.Fun_Days.Apppath, "TEMP"))
@@ -246,6 +289,32 @@ Public Class ShopeeItemTests
         Dim code As String = 取值("select C01 from TBA171 where C14='10001' and C02='100005'")
         Assert.Matches("^" & Now.ToString("yyMMdd") & "\d{4}$", code)
         Assert.Equal("不鏽鋼真空保溫瓶 500ml|A01", 取值("select rtrim(C01)+'|'+rtrim(C04) from TBA011 where A01=" & SeltaLor.Fun_Days.SqlInsert(code)))
+    End Sub
+
+    <Fact>
+    Public Sub 蝦皮商品匯入_點了第一列再全選_每一筆都建立()
+        範例商店的商品()
+        執行("delete from TBA011 where A01='MUG-350'")     '100002 與 100005 兩筆未連結
+        Dim rows As New List(Of Integer)
+        Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee2_V2)(
+                               Sub(w)
+                                   w.ComboAPID.SelectedValue = "10001"
+                                   w.ComboType.SelectedValue = "A"
+                                   w.Button3.PerformClick()
+                                   rows.Add(w.DataGridView4.RowCount)
+                                   w.DataGridView4.CurrentCell = w.DataGridView4(5, 0)    '先點第一列的品名
+                                   w.CheckBox1.Checked = True
+                                   w.btnUpdate.PerformClick()
+                                   rows.Add(w.DataGridView4.RowCount)
+                               End Sub))
+            Using f As New SeltaLor.frmItemAddshopee2_V2
+                f.ShowDialog()
+            End Using
+            結果()
+            Assert.Contains(d.Messages, Function(m) m.StartsWith("共有 2筆沒輸入商品分類"))
+        End Using
+        Assert.Equal({2, 0}, rows)
+        Assert.Equal("2", 取值("select count(*) from TBA171 where C14='10001' and C02 in ('100002','100005') and C01<>''"))
     End Sub
 
     <Fact>
