@@ -10,9 +10,10 @@ dotnet build stubs/SqlServerStandIn -nologo -v q
 out=src/bin/Debug/net48
 data=$out/StandInData
 mkdir -p "$data/sql"
-# 結構檔比資料庫新時，重新建立資料庫
-if [ -n "$(find src/Database -newer "$data/sql/seltalor.db" 2>/dev/null)" ]; then rm -f "$data"/sql/*.db; fi
-cp -rn stubs/Shopee/sample/. stubs/MomoSDK/sample/. "$data/"
+# 結構檔比資料庫新時，重新建立資料庫，平台替身的範例資料也重新複製(權杖與資料庫的開始資料一致)
+cpflag=-rn
+if [ -n "$(find src/Database -newer "$data/sql/seltalor.db" 2>/dev/null)" ]; then rm -f "$data"/sql/*.db; cpflag=-r; fi
+cp $cpflag stubs/Shopee/sample/. stubs/MomoSDK/sample/. "$data/"
 mono stubs/SqlServerStandIn/bin/Debug/net48/SqlServerStandIn.exe 14330 "$data/sql" src/Database > "$data/standin.out" 2> "$data/standin.log" &
 pid=$!
 trap 'kill $pid' EXIT
