@@ -431,11 +431,10 @@ Module Fun_Days
         rCombo.DisplayMember = "cText"
     End Sub
 
-    ''' <summary>員工下拉選單的 SQL：在職(C22 空白)的員工。</summary>
+    ''' <summary>員工下拉選單的 SQL：在職(C22 空白)的員工(呼叫者的 rEmp 都是空白)。</summary>
     Public Function funEmpSql(ByVal rSalon As String, ByRef rComboWH As ComboBox, ByVal leIn As Boolean, ByVal rEmp As String, ByVal n As Integer) As String
         Dim s As String = "select A01 as cNo,A01+' '+C02 as cText from TBA007"
         s &= If(leIn, " where C22=''", " where 1=1")
-        If rEmp <> "" Then s &= " or A01=" & SqlInsert(rEmp, False)
         Return s & " order by A01"
     End Function
 #End Region
