@@ -9,8 +9,10 @@ Module Fun_frmAuto
         ' A property that fails to set is skipped, and the loop continues with the next control.
         On Error Resume Next
         ' A zero means this form has not been seeded yet. The first call only records the width,
-        ' so the ratio below never divides by zero.
-        If PrevResizeX = 0 Then 'Prevresizex是全域變數
+        ' so the ratio below never divides by zero. While the form scales itself for its font
+        ' (AutoScaleDimensions not yet the current ones; the form is resized before its controls)
+        ' the width is only recorded too, so the controls are not scaled twice.
+        If PrevResizeX = 0 Or tmpForm.CurrentAutoScaleDimensions <> tmpForm.AutoScaleDimensions Then 'Prevresizex是全域變數
             PrevResizeX = tmpForm.Size.Width
             Exit Sub
         End If
@@ -52,8 +54,8 @@ Module Fun_frmAuto
     Public Sub SubAutoFromX(ByRef tmpForm As Form, ByRef PrevResizeX As Long, ByRef PrevResizeY As Long)
         On Error Resume Next
         ' PrevResizeY is seeded only together with PrevResizeX, so callers must keep the two in
-        ' step.
-        If PrevResizeX = 0 Then 'Prevresizex是全域變數
+        ' step. While the form scales itself for its font both are only recorded, as above.
+        If PrevResizeX = 0 Or tmpForm.CurrentAutoScaleDimensions <> tmpForm.AutoScaleDimensions Then 'Prevresizex是全域變數
             PrevResizeX = tmpForm.Size.Width
             PrevResizeY = tmpForm.Size.Height
             Exit Sub

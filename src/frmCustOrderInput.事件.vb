@@ -11,6 +11,7 @@ Partial Public Class frmCustOrderInput
         ElseIf Math.Abs(PrevResizeX - Me.Size.Width) > 10 Then
             Fun_frmAuto.SubAutoFromX(Me, PrevResizeX)
         End If
+        If Me.CurrentAutoScaleDimensions <> Me.AutoScaleDimensions Then Exit Sub '依字型縮放中，控制項稍後才縮放
         '預覽區填滿視窗
         If Me.ClientSize.Width - GroupBox2.Left - 7 > 100 Then
             GroupBox2.Width = Me.ClientSize.Width - GroupBox2.Left - 7

@@ -150,6 +150,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                 Call Fun_frmAuto.SubAutoFromX(Me, PrevResizeX)
             End If
         End If
+        If Me.CurrentAutoScaleDimensions <> Me.AutoScaleDimensions Then Exit Sub '依字型縮放中，控制項稍後才縮放
         '預覽區跟著視窗放大(表格不在 SubAutoFromX 內調整)
         GroupBox2.Height = Me.ClientSize.Height - GroupBox2.Top - 5
         gvOrder.Width = Labelpro.Left - gvOrder.Left - 5

@@ -134,6 +134,7 @@ Public Class frmItemAddplatform
                     SubAutoFromX(Me, PrevResizeX)
                 End If
             End If
+            If Me.CurrentAutoScaleDimensions <> Me.AutoScaleDimensions Then Exit Sub '依字型縮放中，控制項稍後才縮放
             GroupBox2.Width = Me.Width - 30
             GroupBox2.Height = Me.Size.Height - GroupBox2.Top - 30
             DataGridView4.Height = GroupBox2.Height - DataGridView4.Top - 25

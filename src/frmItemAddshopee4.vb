@@ -134,8 +134,9 @@ Public Class frmItemAddshopee4
                 Call Fun_frmAuto.SubAutoFromX(Me, PrevResizeX)
             End If
         End If
+        If Me.CurrentAutoScaleDimensions <> Me.AutoScaleDimensions Then Exit Sub '依字型縮放中，控制項稍後才縮放
         DataGridView1.Width = Me.Width - 30
-        DataGridView1.Height = Me.Size.Height - btnOut.Top - 40
+        DataGridView1.Height = Me.ClientSize.Height - DataGridView1.Top - 5
     End Sub
 
     Private Sub ShowGrid()

@@ -282,4 +282,15 @@ Public Class frmCustOrderInputTests
         Assert.Equal(0, 查詢("select A01 from TBB009L where C89 in ('R901','R902')").Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub 畫面開啟及放大後_按鈕區都在視窗內()
+        開啟("shopee_", "蝦皮購物", Sub(f)
+                                     For Each w As Integer In {f.Width, f.Width + 200}
+                                         f.Width = w
+                                         Assert.InRange(f.GroupBox1.Right, 0, f.ClientSize.Width)
+                                         Assert.InRange(f.GroupBox2.Bottom, 0, f.ClientSize.Height)
+                                     Next
+                                 End Sub)
+    End Sub
+
 End Class
