@@ -115,7 +115,6 @@ Partial Public Class frmCustOrderInput2
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         mydt2.Dispose()
         mydt3.Dispose()
-        Me.Dispose()
         Me.Close()
     End Sub
 

@@ -251,7 +251,6 @@ Partial Public Class frmCustOrderInput_API
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         mydt2.Dispose()
         mydt3.Dispose()
-        Me.Dispose()
         Me.Close()
     End Sub
 

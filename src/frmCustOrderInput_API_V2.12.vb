@@ -208,6 +208,10 @@ Partial Public Class frmCustOrderInput_API_V2
         End If
     End Sub
 
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
+
     ''' <summary>
     ''' 取得訂單：讀取所選蝦皮商店在日期區間內的(待出貨、待處理)訂單到預覽區。
     ''' </summary>

@@ -41,9 +41,9 @@ Public Class frmMenu
         Dim aSelFlag() As String = Nothing
         Dim tb As New DataTable
         Dim tx1 As String = "", tx2 As String = ""
-        If New frmItemQuest().gHelp(aRet, aSelFlag, tb, tx1, tx2) Then
-            LabMsg.Text = Trim(aRet(1)) & " " & Trim(aRet(2))
-        End If
+        Using f As New frmItemQuest
+            If f.gHelp(aRet, aSelFlag, tb, tx1, tx2) Then LabMsg.Text = Trim(aRet(1)) & " " & Trim(aRet(2))
+        End Using
     End Sub
 
     Private Sub btnPhraseTBA014_Click(sender As Object, e As EventArgs) Handles btnPhraseTBA014.Click
@@ -75,19 +75,25 @@ Public Class frmMenu
 
     Private Sub btnCustOrderSet_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet.Click
         If Trim(ComboType.SelectedValue) = "" Then Exit Sub
-        Call New frmCustOrderSet().gHelp(ComboType.SelectedValue, Me.Text, ComboType.Text)
+        Using f As New frmCustOrderSet
+            f.gHelp(ComboType.SelectedValue, Me.Text, ComboType.Text)
+        End Using
     End Sub
 
     Private Sub btnCustOrderSet4_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet4.Click
         Dim sYN As String = "", s據點 As String = ""
         If pri_商店("A02") = "" Then Exit Sub
-        If New frmCustOrderSet4().gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+        Using f As New frmCustOrderSet4
+            If f.gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+        End Using
     End Sub
 
     Private Sub btnCustOrderSet5_Click(sender As Object, e As EventArgs) Handles btnCustOrderSet5.Click
         Dim sYN As String = "", s據點 As String = ""
         If pri_商店("A02") = "" Then Exit Sub
-        If New frmCustOrderSet5().gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+        Using f As New frmCustOrderSet5
+            If f.gHelp(pri_商店("A01"), pri_商店("A02"), pri_商店("C02"), sYN, s據點) Then LabMsg.Text = sYN & " " & s據點
+        End Using
     End Sub
 
     Private Sub btnHelpDB_Click(sender As Object, e As EventArgs) Handles btnHelpDB.Click
@@ -102,37 +108,44 @@ Public Class frmMenu
     End Sub
 
     Private Sub btnItemGroup_Click(sender As Object, e As EventArgs) Handles btnItemGroup.Click
-        Call New frmItemGroup().ShowDialog()
+        Using f As New frmItemGroup
+            f.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnCustOrderInput2_Click(sender As Object, e As EventArgs) Handles btnCustOrderInput2.Click
         Dim f As New frmCustOrderInput2
         f.Owner = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub btnMomo_Click(sender As Object, e As EventArgs) Handles btnMomo.Click
         Dim f As New frmCustOrderInput_API_momo
         f.Owner = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub btnMomo1_Click(sender As Object, e As EventArgs) Handles btnMomo1.Click
         Dim f As New frmCustOrderInput_API_momo1
         f.Owner = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub btnShopeeAPI_Click(sender As Object, e As EventArgs) Handles btnShopeeAPI.Click
         Dim f As New frmCustOrderInput_API
         f.Owner = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub btnShopeeAPIV2_Click(sender As Object, e As EventArgs) Handles btnShopeeAPIV2.Click
         Dim f As New frmCustOrderInput_API_V2
         f.Owner = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     '蝦皮商店：選取的商店是 shopee_API 時為商店號碼，否則為 0
@@ -144,7 +157,9 @@ Public Class frmMenu
     Private Sub btnShopeeItemEz_Click(sender As Object, e As EventArgs) Handles btnShopeeItemEz.Click
         Dim leedit As Boolean = False
         If pri_蝦皮商店() = 0 Then Exit Sub
-        Call New frmShopeeItemEz_V2().gHelp(pri_蝦皮商店(), leedit)
+        Using f As New frmShopeeItemEz_V2
+            f.gHelp(pri_蝦皮商店(), leedit)
+        End Using
     End Sub
 
     Private Sub btnItemAddshopee4_Click(sender As Object, e As EventArgs) Handles btnItemAddshopee4.Click
@@ -163,12 +178,16 @@ Public Class frmMenu
     End Sub
 
     Private Sub btnItemAddshopee2_Click(sender As Object, e As EventArgs) Handles btnItemAddshopee2.Click
-        Call New frmItemAddshopee2_V2().ShowDialog()
+        Using f As New frmItemAddshopee2_V2
+            f.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnCustOrderInput_Click(sender As Object, e As EventArgs) Handles btnCustOrderInput.Click
         If Trim(ComboType.SelectedValue) = "" Then Exit Sub
-        Call New frmCustOrderInput().gHelp(ComboType.SelectedValue, "Excel 訂單匯入", ComboType.Text)
+        Using f As New frmCustOrderInput
+            f.gHelp(ComboType.SelectedValue, "Excel 訂單匯入", ComboType.Text)
+        End Using
     End Sub
 
 End Class

@@ -22,4 +22,21 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub 主選單開的Excel訂單匯入按關閉後_主選單仍可使用()
+        Dim done As Boolean = False
+        Using f As New SeltaLor.frmMenu, d As New Dialogs(Function(frm)
+                                                                If done OrElse Not TypeOf frm Is SeltaLor.frmCustOrderInput Then Return False
+                                                                done = True
+                                                                frm.BeginInvoke(New Action(Sub() DirectCast(frm, SeltaLor.frmCustOrderInput).btnClose.PerformClick()))
+                                                                Return True
+                                                            End Function)
+            f.Show()
+            Application.DoEvents()
+            f.btnCustOrderInput.PerformClick()
+            Assert.True(done)
+            Assert.True(f.Enabled)
+        End Using
+    End Sub
+
 End Class
