@@ -196,7 +196,7 @@ Partial Public Class frmCustOrderInput
                 X1.Visible = True
                 X1.Workbooks.Close()
                 X1.Quit()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(X1)
+                If System.Runtime.InteropServices.Marshal.IsComObject(X1) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(X1)
                 GC.Collect()
                 X1 = Nothing
             Catch ex As Exception

@@ -141,6 +141,8 @@ Public Class frmCustOrderInputTests
         Dim msgs = 開啟("shopee_", "蝦皮購物", Sub(f)
                                                 f.lblFile.Text = fn
                                                 f.btnIn.PerformClick()
+                                                '檢查無誤：活頁簿關閉且放開，不落入結束 EXCEL 程序的 Catch
+                                                Assert.Null(SeltaLor.Fun_Excel.X1)
                                                 n訂單 = f.gvOrder.Rows.Count
                                                 Assert.Equal(2, f.gvP.Rows.Count)
                                                 Assert.Equal("A0001", f.gvP.Item(3, 0).Value)
