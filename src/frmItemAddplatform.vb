@@ -171,6 +171,7 @@ Public Class frmItemAddplatform
         strSql += " and A01 in(" & mystrA01_In & ")"
 
         ' Clear keeps mydt's columns, so Fill reuses the same schema on every reload.
+        DataGridView4.CurrentCell = Nothing 'Mono 重讀後仍留著已移除資料列的儲存格，表格失去焦點時會出錯
         mydt.Clear()
         AdoConn1.objCmd.CommandText = strSql
         AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd

@@ -125,8 +125,11 @@ Public Class ShopeeItemTests
                                        輸入(w.DataGridView4, 2, i, "NEW-" & w.DataGridView4(1, i).Value.ToString.Trim)
                                        觸發(w.DataGridView4, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(4, i, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
                                    Next
+                                   w.DataGridView4.GetType.GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.DataGridView4, {Keys.Tab})
                                    w.btnUpdate.PerformClick()
                                    left = w.DataGridView4.RowCount
+                                   '按過 Tab 後存檔重讀表格，表格失去焦點(按關閉)時不可結束程式
+                                   觸發(w.DataGridView4, "OnLostFocus", EventArgs.Empty)
                                End Sub))
             Call New SeltaLor.frmItemAddplatform().gHelp(本店未連結(), "10001", edited)
             結果()
