@@ -8,7 +8,6 @@ Partial Public Class frmCustOrderInput
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         mydt2.Dispose()
         mydt3.Dispose()
-        Me.Dispose()
         Me.Close()
     End Sub
 
@@ -199,7 +198,7 @@ Partial Public Class frmCustOrderInput
                 X1.Visible = True
                 X1.Workbooks.Close()
                 X1.Quit()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(X1)
+                If System.Runtime.InteropServices.Marshal.IsComObject(X1) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(X1)
                 GC.Collect()
                 X1 = Nothing
             Catch ex As Exception

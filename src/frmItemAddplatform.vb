@@ -134,6 +134,7 @@ Public Class frmItemAddplatform
                     SubAutoFromX(Me, PrevResizeX)
                 End If
             End If
+            If Me.CurrentAutoScaleDimensions <> Me.AutoScaleDimensions Then Exit Sub '依字型縮放中，控制項稍後才縮放
             GroupBox2.Width = Me.Width - 30
             GroupBox2.Height = Me.Size.Height - GroupBox2.Top - 30
             DataGridView4.Height = GroupBox2.Height - DataGridView4.Top - 25
@@ -170,6 +171,7 @@ Public Class frmItemAddplatform
         strSql += " and A01 in(" & mystrA01_In & ")"
 
         ' Clear keeps mydt's columns, so Fill reuses the same schema on every reload.
+        DataGridView4.CurrentCell = Nothing 'Mono 重讀後仍留著已移除資料列的儲存格，表格失去焦點時會出錯
         mydt.Clear()
         AdoConn1.objCmd.CommandText = strSql
         AdoConn1.objAdapt.SelectCommand = AdoConn1.objCmd

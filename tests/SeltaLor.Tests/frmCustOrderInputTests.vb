@@ -141,6 +141,8 @@ Public Class frmCustOrderInputTests
         Dim msgs = 開啟("shopee_", "蝦皮購物", Sub(f)
                                                 f.lblFile.Text = fn
                                                 f.btnIn.PerformClick()
+                                                '檢查無誤：活頁簿關閉且放開，不落入結束 EXCEL 程序的 Catch
+                                                Assert.Null(SeltaLor.Fun_Excel.X1)
                                                 n訂單 = f.gvOrder.Rows.Count
                                                 Assert.Equal(2, f.gvP.Rows.Count)
                                                 Assert.Equal("A0001", f.gvP.Item(3, 0).Value)
@@ -332,6 +334,17 @@ Public Class frmCustOrderInputTests
                                 End Sub)
         Assert.Contains("請至少輸入收件人", str結果)
         Assert.Equal(0, 查詢("select A01 from TBB009L where C89 in ('R901','R902')").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub 畫面開啟及放大後_按鈕區都在視窗內()
+        開啟("shopee_", "蝦皮購物", Sub(f)
+                                     For Each w As Integer In {f.Width, f.Width + 200}
+                                         f.Width = w
+                                         Assert.InRange(f.GroupBox1.Right, 0, f.ClientSize.Width)
+                                         Assert.InRange(f.GroupBox2.Bottom, 0, f.ClientSize.Height)
+                                     Next
+                                 End Sub)
     End Sub
 
 End Class
