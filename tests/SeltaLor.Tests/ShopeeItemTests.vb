@@ -277,6 +277,7 @@ Public Class ShopeeItemTests
                                    w.ComboType.SelectedValue = "A"
                                    w.Button3.PerformClick()
                                    rows.Add(w.DataGridView4.RowCount)
+                                   w.DataGridView4.CurrentCell = w.DataGridView4(5, 0)    '先點第一列的品名，全選仍要建立它
                                    w.CheckBox1.Checked = True
                                    w.btnUpdate.PerformClick()
                                    rows.Add(w.DataGridView4.RowCount)
@@ -292,32 +293,6 @@ Public Class ShopeeItemTests
         Dim code As String = 取值("select C01 from TBA171 where C14='10001' and C02='100005'")
         Assert.Matches("^" & Now.ToString("yyMMdd") & "\d{4}$", code)
         Assert.Equal("不鏽鋼真空保溫瓶 500ml|A01", 取值("select rtrim(C01)+'|'+rtrim(C04) from TBA011 where A01=" & SeltaLor.Fun_Days.SqlInsert(code)))
-    End Sub
-
-    <Fact>
-    Public Sub 蝦皮商品匯入_點了第一列再全選_每一筆都建立()
-        範例商店的商品()
-        執行("delete from TBA011 where A01='MUG-350'")     '100002 與 100005 兩筆未連結
-        Dim rows As New List(Of Integer)
-        Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee2_V2)(
-                               Sub(w)
-                                   w.ComboAPID.SelectedValue = "10001"
-                                   w.ComboType.SelectedValue = "A"
-                                   w.Button3.PerformClick()
-                                   rows.Add(w.DataGridView4.RowCount)
-                                   w.DataGridView4.CurrentCell = w.DataGridView4(5, 0)    '先點第一列的品名
-                                   w.CheckBox1.Checked = True
-                                   w.btnUpdate.PerformClick()
-                                   rows.Add(w.DataGridView4.RowCount)
-                               End Sub))
-            Using f As New SeltaLor.frmItemAddshopee2_V2
-                f.ShowDialog()
-            End Using
-            結果()
-            Assert.Contains(d.Messages, Function(m) m.StartsWith("共有 2筆沒輸入商品分類"))
-        End Using
-        Assert.Equal({2, 0}, rows)
-        Assert.Equal("2", 取值("select count(*) from TBA171 where C14='10001' and C02 in ('100002','100005') and C01<>''"))
     End Sub
 
     <Fact>
