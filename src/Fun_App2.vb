@@ -594,12 +594,7 @@ Partial Module Fun_App2
 
             strSQL = " select A01," & Ft_IIF_Isnull("C51", "''") & " as C51 from TBA011"
             strSQL &= " where A01 in(" & SqlPar(lstItem.Count) & ")"
-            DB.objCmd.Parameters.Clear()
-            For k As Integer = 0 To lstItem.Count - 1
-                DB.objCmd.Parameters.AddWithValue("@A" & AddZero(k + 1, 2), lstItem(k))
-            Next
-            dt = DB.GetDataTable(DB, strSQL, strErr)
-            DB.objCmd.Parameters.Clear()
+            dt = DB.GetDataTable(DB, strSQL, strErr, lstItem.ToArray)
             If strErr <> "" Then Return strErr
             For Each dr As DataRow In dt.Rows
                 dicItem(Trim(dr("A01"))) = Trim(dr("C51"))
@@ -667,12 +662,7 @@ Partial Module Fun_App2
         strSQL &= " from TBA011GRIT a left join TBA011 b on a.C01=b.A01"
         strSQL &= " where a.A01 in(" & SqlPar(lst組合品.Count) & ")"
         strSQL &= " order by a.A01,a.C01"
-        AdoConn1.objCmd.Parameters.Clear()
-        For k As Integer = 0 To lst組合品.Count - 1
-            AdoConn1.objCmd.Parameters.AddWithValue("@A" & AddZero(k + 1, 2), lst組合品(k))
-        Next
-        dtGR = AdoConn1.GetDataTable(AdoConn1, strSQL, strErr)
-        AdoConn1.objCmd.Parameters.Clear()
+        dtGR = AdoConn1.GetDataTable(AdoConn1, strSQL, strErr, lst組合品.ToArray)
         If strErr <> "" Then
             Err.Description = strErr
             Err.Raise(1)

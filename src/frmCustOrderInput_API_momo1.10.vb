@@ -727,12 +727,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             strSQL &= " and a.C03=@A02"
             strSQL &= " and a.C13='momoshop'"
             strSQL &= " and a.C14=@A03"
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", str商品編號)
-            AdoConn1.objCmd.Parameters.AddWithValue("@A02", str單品編號)
-            AdoConn1.objCmd.Parameters.AddWithValue("@A03", str統一編號)
-            Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg)
-            AdoConn1.objCmd.Parameters.Clear()
+            Dim dt171 As DataTable = AdoConn1.GetDataTable(AdoConn1, strSQL, ErrMsg, New Object() {str商品編號, str單品編號, str統一編號})
             If ErrMsg.Trim <> "" Then
                 Err.Description = ErrMsg
                 Err.Raise(1)
@@ -816,11 +811,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             strSql = " select * from TBA138 "
             strSql &= " where A01=@A01"
             strSql &= " and A02=@A02"
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
-            AdoConn1.objCmd.Parameters.AddWithValue("@A02", by_momo付款方式)
-            dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult)
-            AdoConn1.objCmd.Parameters.Clear()
+            dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult, New Object() {myInfileFlag, by_momo付款方式})
 
             If objResult.Trim <> "" Then
                 Err.Description = objResult
@@ -880,11 +871,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             strSql = " select * from TBA137  "
             strSql &= " where A01=@A01"
             strSql &= " and A02=@A02"
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
-            AdoConn1.objCmd.Parameters.AddWithValue("@A02", Fun_Days.Trim(by_momo貨運方式))
-            dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult)
-            AdoConn1.objCmd.Parameters.Clear()
+            dt = AdoConn1.GetDataTable(AdoConn1, strSql, objResult, New Object() {myInfileFlag, Fun_Days.Trim(by_momo貨運方式)})
 
             If objResult.Trim <> "" Then
                 Err.Description = objResult
@@ -936,10 +923,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             ref_dt付款方式.Clear()
             strSql = " select a.A01 as KA01,a.A02 as KA02,b.A01,b.C01 from TBA138 as a left join TBB009AC as b on a.C01=b.A01 "
             strSql &= " where a.A01=@A01"
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
-            ref_dt付款方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError)
-            AdoConn1.objCmd.Parameters.Clear()
+            ref_dt付款方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError, New Object() {myInfileFlag})
 
             If objError.Trim <> "" Then
                 Err.Description = objError
@@ -964,10 +948,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             strSql = strSql & " left join TBA104 a on a.A02=b.C01)"
             strSql = strSql & " left join TBA103 c on a.A01=c.A01)"
             strSql &= " where b.A01=@A01"
-            AdoConn1.objCmd.Parameters.Clear()
-            AdoConn1.objCmd.Parameters.AddWithValue("@A01", myInfileFlag)
-            ref_dt貨運方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError)
-            AdoConn1.objCmd.Parameters.Clear()
+            ref_dt貨運方式 = AdoConn1.GetDataTable(AdoConn1, strSql, objError, New Object() {myInfileFlag})
 
             If objError.Trim <> "" Then
                 Err.Description = objError
