@@ -78,15 +78,9 @@ Public Class ShopeeItemTests
         Dim token As String = 取值("select refresh_token from telbevia.dbo.shopdata_tb01 where shop_id=10001")
         執行("update telbevia.dbo.shopdata_tb01 set refresh_token='other-refresh-token',access_token_time='2024-01-01T00:00:00' where shop_id=10001")
         Try
-            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
-                                   Sub(w)
-                                       w.ComboItemType.SelectedValue = "A"
-                                       w.Button1.PerformClick()
-                                   End Sub))
-                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
-                結果()
-                Assert.Contains(d.Messages, Function(m) m.Contains("蝦皮賣家授權已到期，或授權失敗"))
-            End Using
+            Dim messages As New List(Of String)
+            依上架狀態查詢(10001, messages)
+            Assert.Contains(messages, Function(m) m.Contains("蝦皮賣家授權已到期，或授權失敗"))
             Assert.Equal("B", 取值("select C07 from TBA142 where A01='shopee_API' and A02='10001'"))
         Finally
             執行("update telbevia.dbo.shopdata_tb01 set refresh_token=" & SeltaLor.Fun_Days.SqlInsert(token) & " where shop_id=10001")
@@ -202,17 +196,7 @@ Public Class ShopeeItemTests
                 新增蝦皮商品((900000000100 + n).ToString, (200000 + n).ToString, "0", "", "10002")
             Next
             新增蝦皮商品("900000000199", "200001", "5555", "", "10002")
-            Dim shown As Integer = 0
-            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
-                                   Sub(w)
-                                       w.ComboItemType.SelectedValue = "A"
-                                       w.Button1.PerformClick()
-                                       shown = w.DataGridView1.RowCount
-                                   End Sub))
-                Call New SeltaLor.frmItemAddshopee4().gHelp(10002)
-            End Using
-            結果()
-            Assert.Equal(21, shown)
+            Assert.Equal(21, 依上架狀態查詢(10002))
             Assert.Equal("", 取值("select A01 from TBA171 where A01='900000000199'"))
             Assert.Equal("21", 取值("select count(*) from TBA171 where C14='10002'"))
         Finally
@@ -231,14 +215,7 @@ Public Class ShopeeItemTests
         File.WriteAllText(items, saved.Replace("""UNLIST""", """DELETED"""))
         Try
             新增蝦皮商品("900000000041", "100004", "0", "")
-            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
-                                   Sub(w)
-                                       w.ComboItemType.SelectedValue = "A"
-                                       w.Button1.PerformClick()
-                                   End Sub))
-                Call New SeltaLor.frmItemAddshopee4().gHelp(10001)
-            End Using
-            結果()
+            依上架狀態查詢(10001)
             Assert.Equal("", 取值("select A01 from TBA171 where A01='900000000041'"))
         Finally
             File.WriteAllText(items, saved)
@@ -334,6 +311,22 @@ Public Class ShopeeItemTests
     Private Sub 結果()
         If failure IsNot Nothing Then Throw New Exception("操作失敗", failure)
     End Sub
+
+    '蝦皮商品連結：依上架狀態(上線)查詢後關閉；傳回畫面上的筆數，rMsg 收下出現的訊息
+    Private Function 依上架狀態查詢(ByVal rShop As Long, Optional ByVal rMsg As List(Of String) = Nothing) As Integer
+        Dim shown As Integer = 0
+        Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee4)(
+                               Sub(w)
+                                   w.ComboItemType.SelectedValue = "A"
+                                   w.Button1.PerformClick()
+                                   shown = w.DataGridView1.RowCount
+                               End Sub))
+            Call New SeltaLor.frmItemAddshopee4().gHelp(rShop)
+            If rMsg IsNot Nothing Then rMsg.AddRange(d.Messages)
+        End Using
+        結果()
+        Return shown
+    End Function
 
     '代碼就是範例商店 10001 的貨號的商品(ZZ-NO-MATCH-999 與主貨號 TS-BASIC 沒有商品)
     Private Sub 範例商店的商品()
