@@ -396,9 +396,28 @@ Public Class SqlEngine
     Private Function Failure(ex As Exception, sql As String) As StmtResult
         Dim msg = ex.Message.Replace("SQLite error" & vbCrLf, "").Replace("SQLite error" & vbLf, "").Replace(vbCrLf, " ").Replace(vbLf, " ")
         Dim number = If(TypeOf ex Is TSqlException, CType(ex, TSqlException).Number, If(msg.Contains("syntax error"), 102, 50000))
+        ' A duplicate key is answered as SQL Server (Traditional Chinese) answers it: 2627 for the primary key, 2601 for a unique index.
+        Dim dup = Regex.Match(msg, "UNIQUE constraint failed: (\w+)\.\w+(, \1\.\w+)*")
+        If dup.Success Then
+            Dim table = dup.Groups(1).Value
+            Dim cols = Regex.Matches(dup.Value, "\.(\w+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+            Dim pk As New List(Of String)
+            Using cmd = conn.CreateCommand()
+                cmd.CommandText = "PRAGMA table_info([" & table & "])"
+                Using r = cmd.ExecuteReader()
+                    While r.Read()
+                        If CLng(r("pk")) > 0 Then pk.Add(CStr(r("name")))
+                    End While
+                End Using
+            End Using
+            Dim key = "(" & String.Join(", ", cols) & ")"
+            number = If(pk.Count = cols.Count AndAlso pk.All(Function(c) cols.Contains(c, StringComparer.OrdinalIgnoreCase)), 2627, 2601)
+            msg = If(number = 2627, "違反 PRIMARY KEY 條件約束 'PK_" & table & "'。無法在物件 'dbo." & table & "' 中插入重複的索引鍵 " & key & "。",
+                     "無法在具有唯一索引 'IX_" & table & "_" & String.Join("_", cols) & "' 的物件 'dbo." & table & "' 中插入重複的索引鍵資料列 " & key & "。")
+        End If
         Console.Error.WriteLine("error " & number & ": " & msg & "  [" & If(sql.Length > 500, sql.Substring(0, 500) & "...", sql) & "]")
         Return New StmtResult With {.Kind = ResultKind.Failure, .ErrorNumber = number,
-                                    .Message = "SQL Server stand-in: " & msg & " [" & If(sql.Length > 300, sql.Substring(0, 300) & "...", sql) & "]"}
+                                    .Message = If(dup.Success, msg, "SQL Server stand-in: " & msg & " [" & If(sql.Length > 300, sql.Substring(0, 300) & "...", sql) & "]")}
     End Function
 
     ' ---- transactions (T-SQL nesting: only the outermost BEGIN/COMMIT reach SQLite)

@@ -202,12 +202,15 @@ Public Class LookupSettingsTests
     End Sub
 
     <Fact>
-    Public Sub 商品分類_名稱空白或代碼已被商品使用_不存檔()
+    Public Sub 商品分類_名稱空白或代碼已被商品使用或代碼重覆_不存檔()
         Dim m = 摘要存檔("TBA014", Sub(g) 輸入(g, g.RowCount - 1, "B03", "", "3"))
         Assert.Contains(m, Function(x) x.Contains("必需輸入商品分類名稱"))
         Assert.Equal("", 查("select A01 from TBA013 where A01='B03'"))
         m = 摘要存檔("TBA014", Sub(g) 輸入(g, 0, ""))
         Assert.Contains(m, Function(x) x.Contains("已被【商品】"))
+        Assert.Equal("一般商品", 查("select C01 from TBA013 where A01='A01'"))
+        m = 摘要存檔("TBA014", Sub(g) 輸入(g, g.RowCount - 1, "A01", "重覆", "4"))
+        Assert.Equal({"代碼是為重覆"}, m.Select(Function(x) If(x.Contains("代碼是為重覆"), "代碼是為重覆", x)))
         Assert.Equal("一般商品", 查("select C01 from TBA013 where A01='A01'"))
     End Sub
 
