@@ -1768,7 +1768,7 @@ Partial Class frmCustOrderInput
         'gvOrder
         '
         me.gvOrder.AllowUserToAddRows = false
-        me.gvOrder.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        me.gvOrder.ColumnHeadersHeight = 42
         me.gvOrder.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DL, Me.編號, Me.明細, Me.訂購日期, Me.訂購人, Me.訂購人行動電話, Me.訂購人電話, Me.收件人, Me.收件人行動電話, Me.收件人電話, Me.郵遞區號, Me.收件地址, Me.服務員, Me.訂金, Me.運費, Me.折扣, Me.訂單備註, Me.物流商, Me.物流方式, Me.物流名稱, Me.統一編號, Me.發票抬頭, Me.顧客付款方式, Me.顧客付款方式名稱, Me.收件人EMail, Me.預計出貨日})
         me.gvOrder.Location = new System.Drawing.Point(2, 21)
         me.gvOrder.MultiSelect = false

@@ -339,6 +339,8 @@ Public Class frmCustOrderInputTests
     <Fact>
     Public Sub 畫面開啟及放大後_按鈕區都在視窗內()
         開啟("shopee_", "蝦皮購物", Sub(f)
+                                     '選擇編輯/全選/取消 在 gvOrder 的表頭內，不蓋住第一列
+                                     Assert.InRange(f.lKC705C1.Bottom, 0, f.gvOrder.Top + f.gvOrder.ColumnHeadersHeight)
                                      For Each w As Integer In {f.Width, f.Width + 200}
                                          f.Width = w
                                          Assert.InRange(f.GroupBox1.Right, 0, f.ClientSize.Width)
