@@ -285,6 +285,30 @@ Partial Public Class frmCustOrderInput_API_V2
         Fun_App.get_teach("frmCustOrderInput_API_V2")
     End Sub
 
+    '全選
+    Private Sub LinkLabel4_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
+        For i As Integer = 0 To dtO.Rows.Count - 1
+            dtO.Rows(i)("DL") = "V"
+        Next
+        CheckDetailData(0, True, False)
+    End Sub
+
+    '取消
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        For i As Integer = 0 To dtO.Rows.Count - 1
+            dtO.Rows(i)("DL") = ""
+        Next
+        CheckDetailData(0, True, False)
+    End Sub
+
+    '整批編輯：每一筆的勾選反過來
+    Private Sub lKC705C1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lKC705C1.LinkClicked
+        For i As Integer = 0 To dtO.Rows.Count - 1
+            dtO.Rows(i)("DL") = IIf(Fun_Days.Trim(dtO.Rows(i)("DL")) = "V", "", "V")
+        Next
+        CheckDetailData(0, True, False)
+    End Sub
+
     ''' <summary>
     ''' 顯示 gvOrder 的主檔 dtO(依 ComboSort 排序)，並顯示第一筆的明細。
     ''' </summary>

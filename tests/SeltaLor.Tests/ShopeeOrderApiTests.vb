@@ -313,6 +313,8 @@ Public Class ShopeeOrderApiTests
             Try
                 修正第一筆(f, f.gvOrder, f.gvP)
                 Assert.Equal("", 值(f.gvOrder, 0, "明細"))
+                Run(f.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))   '取消，再只勾第一筆
+                Run(f, "gvOrder_CellClick", f.gvOrder, New DataGridViewCellEventArgs(0, 0))
                 f.btnAdd.PerformClick()
 
                 Assert.Contains(d.Messages, Function(m) m.Contains("匯入成功，共產生 1 張訂單"))
