@@ -144,7 +144,7 @@ Public Class frmCustOrderSet
         With DataGridView1
             Select Case e.ColumnIndex
                 Case ColC03
-                    DataGridView1.BeginEdit(False)
+                    'Mono 在 CellLeave 前已結束編輯，這裡再 BeginEdit 會讓離開的格子留在編輯中(畫成空白)，編輯框也不跟到下一格
             End Select
         End With
     End Sub

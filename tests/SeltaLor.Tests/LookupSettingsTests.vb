@@ -265,12 +265,14 @@ Public Class LookupSettingsTests
         Using d As New Dialogs(操作(Of frmCustOrderSet)(Sub(f)
                                                            For Each cols In rSets
                                                                For i As Integer = 0 To cols.Length - 1
-                                                                   '在 Excel欄位 輸入字母
+                                                                   '像使用者：點 Excel欄位 的格子，打字母(取代選取的字)
                                                                    f.DataGridView1.CurrentCell = f.DataGridView1.Rows(i).Cells(2)
-                                                                   f.DataGridView1.BeginEdit(True)
-                                                                   f.DataGridView1.EditingControl.Text = cols(i)
-                                                                   f.DataGridView1.EndEdit()
+                                                                   '編輯框要在點的格子上(否則字打進別格，畫面與存檔不同)
+                                                                   If DirectCast(f.DataGridView1.EditingControl, IDataGridViewEditingControl).EditingControlRowIndex <> i Then m.Add("編輯框不在第" & i & "列")
+                                                                   DirectCast(f.DataGridView1.EditingControl, TextBox).SelectedText = cols(i)
                                                                Next
+                                                               '點儲存：表格失去焦點，結束編輯
+                                                               f.Button1.Focus()
                                                                f.Button1.PerformClick()
                                                            Next
                                                            f.Close()
