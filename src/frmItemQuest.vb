@@ -481,6 +481,8 @@ Public Class frmItemQuest
 
         myRS.DataSource = mydt
         myRS.ResetBindings(False)
+        'Mono 只在版面配置時依 AllCells 調整欄寬，換了資料要再配置一次，代碼才不會被截成 "A…"
+        Me.DataGridView1.PerformLayout()
 
         subShowCount()
 

@@ -98,15 +98,17 @@ Public Class LookupSettingsTests
         Dim aRet(6) As String, aSel(4) As String
         Dim tb As New DataTable
         Dim tx1 As String = "", tx2 As String = ""
-        Dim ok As Boolean
+        Dim ok As Boolean, 代碼全寬 As Boolean
         Using d As New Dialogs(操作(Of frmItemQuest)(Sub(f)
                                                         f.TxtC01.Text = "示範"
+                                                        代碼全寬 = f.DataGridView1.Columns(1).Width >= f.DataGridView1(1, 0).PreferredSize.Width
                                                         事件(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(1, 0))
                                                     End Sub))
             ok = New frmItemQuest().gHelp(aRet, aSel, tb, tx1, tx2)
             Assert.Empty(d.Messages)
         End Using
         Assert.True(ok)
+        Assert.True(代碼全寬)           '代碼欄依內容放寬，代碼不被截斷
         Assert.Equal("A0001", aRet(1).Trim)
         Assert.Equal("示範商品", aRet(2).Trim)
         Assert.Equal(1, tb.Rows.Count)  '組合商品不列出
