@@ -196,6 +196,7 @@ Partial Class frmItemGroup
         Me.Labeladdnew.TabIndex = 954
         Me.Labeladdnew.Text = "商品代碼"
         Me.Labeladdnew.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Labeladdnew.UseCompatibleTextRendering = True
         Me.Labeladdnew.Visible = False
         '
         'TxtC07
@@ -294,6 +295,7 @@ Partial Class frmItemGroup
         Me.AA03.Size = New System.Drawing.Size(191, 34)
         Me.AA03.TabIndex = 945
         Me.AA03.Text = "字體裡面定義"
+        Me.AA03.UseCompatibleTextRendering = True
         Me.AA03.Visible = False
         '
         'txtPhoto
