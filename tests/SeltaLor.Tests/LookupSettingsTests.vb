@@ -98,15 +98,17 @@ Public Class LookupSettingsTests
         Dim aRet(6) As String, aSel(4) As String
         Dim tb As New DataTable
         Dim tx1 As String = "", tx2 As String = ""
-        Dim ok As Boolean
+        Dim ok As Boolean, 代碼全寬 As Boolean
         Using d As New Dialogs(操作(Of frmItemQuest)(Sub(f)
                                                         f.TxtC01.Text = "示範"
+                                                        代碼全寬 = f.DataGridView1.Columns(1).Width >= f.DataGridView1(1, 0).PreferredSize.Width
                                                         事件(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(1, 0))
                                                     End Sub))
             ok = New frmItemQuest().gHelp(aRet, aSel, tb, tx1, tx2)
             Assert.Empty(d.Messages)
         End Using
         Assert.True(ok)
+        Assert.True(代碼全寬)           '代碼欄依內容放寬，代碼不被截斷
         Assert.Equal("A0001", aRet(1).Trim)
         Assert.Equal("示範商品", aRet(2).Trim)
         Assert.Equal(1, tb.Rows.Count)  '組合商品不列出
@@ -268,12 +270,14 @@ Public Class LookupSettingsTests
         Using d As New Dialogs(操作(Of frmCustOrderSet)(Sub(f)
                                                            For Each cols In rSets
                                                                For i As Integer = 0 To cols.Length - 1
-                                                                   '在 Excel欄位 輸入字母
+                                                                   '像使用者：點 Excel欄位 的格子，打字母(取代選取的字)
                                                                    f.DataGridView1.CurrentCell = f.DataGridView1.Rows(i).Cells(2)
-                                                                   f.DataGridView1.BeginEdit(True)
-                                                                   f.DataGridView1.EditingControl.Text = cols(i)
-                                                                   f.DataGridView1.EndEdit()
+                                                                   '編輯框要在點的格子上(否則字打進別格，畫面與存檔不同)
+                                                                   If DirectCast(f.DataGridView1.EditingControl, IDataGridViewEditingControl).EditingControlRowIndex <> i Then m.Add("編輯框不在第" & i & "列")
+                                                                   DirectCast(f.DataGridView1.EditingControl, TextBox).SelectedText = cols(i)
                                                                Next
+                                                               '點儲存：表格失去焦點，結束編輯
+                                                               f.Button1.Focus()
                                                                f.Button1.PerformClick()
                                                            Next
                                                            f.Close()
