@@ -1857,6 +1857,7 @@ Partial Class frmCustOrderInput2
         Me.TL2.TabIndex = 380
         Me.TL2.Text = "0"
         Me.TL2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.TL2.UseCompatibleTextRendering = True
         Me.TL2.Visible = False
         '
         'TL1

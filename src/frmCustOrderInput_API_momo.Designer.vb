@@ -474,6 +474,7 @@ Partial Class frmCustOrderInput_API_momo
         Me.TL3err.TabIndex = 619
         Me.TL3err.Text = "TL3err"
         Me.TL3err.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.TL3err.UseCompatibleTextRendering = True
         Me.TL3err.Visible = False
         '
         'CheckBox4
@@ -1256,6 +1257,7 @@ Partial Class frmCustOrderInput_API_momo
         Me.TL2.TabIndex = 380
         Me.TL2.Text = "0"
         Me.TL2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.TL2.UseCompatibleTextRendering = True
         Me.TL2.Visible = False
         '
         'ComboAPID

@@ -588,6 +588,7 @@ Partial Class frmCustOrderInput_API_momo1
         Me.TL2.TabIndex = 380
         Me.TL2.Text = "0"
         Me.TL2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.TL2.UseCompatibleTextRendering = True
         Me.TL2.Visible = False
         '
         'ComboAPID
@@ -1275,6 +1276,7 @@ Partial Class frmCustOrderInput_API_momo1
         Me.TL3err.TabIndex = 619
         Me.TL3err.Text = "TL3err"
         Me.TL3err.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.TL3err.UseCompatibleTextRendering = True
         Me.TL3err.Visible = False
         '
         'LabelCUS

@@ -159,6 +159,7 @@ Partial Class frmItemAddshopee4
         Me.AA03.Size = New System.Drawing.Size(184, 34)
         Me.AA03.TabIndex = 484
         Me.AA03.Text = "讀取中.........."
+        Me.AA03.UseCompatibleTextRendering = True
         Me.AA03.Visible = False
         '
         'DataGridView1
