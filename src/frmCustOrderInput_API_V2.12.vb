@@ -285,26 +285,10 @@ Partial Public Class frmCustOrderInput_API_V2
         Fun_App.get_teach("frmCustOrderInput_API_V2")
     End Sub
 
-    '全選
-    Private Sub LinkLabel4_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
+    '全選、取消、整批編輯(每一筆的勾選反過來)
+    Private Sub LinkDL_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked, LinkLabel1.LinkClicked, lKC705C1.LinkClicked
         For i As Integer = 0 To dtO.Rows.Count - 1
-            dtO.Rows(i)("DL") = "V"
-        Next
-        CheckDetailData(0, True, False)
-    End Sub
-
-    '取消
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        For i As Integer = 0 To dtO.Rows.Count - 1
-            dtO.Rows(i)("DL") = ""
-        Next
-        CheckDetailData(0, True, False)
-    End Sub
-
-    '整批編輯：每一筆的勾選反過來
-    Private Sub lKC705C1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lKC705C1.LinkClicked
-        For i As Integer = 0 To dtO.Rows.Count - 1
-            dtO.Rows(i)("DL") = IIf(Fun_Days.Trim(dtO.Rows(i)("DL")) = "V", "", "V")
+            dtO.Rows(i)("DL") = If(sender Is LinkLabel4, "V", If(sender Is LinkLabel1 OrElse Fun_Days.Trim(dtO.Rows(i)("DL")) = "V", "", "V"))
         Next
         CheckDetailData(0, True, False)
     End Sub
