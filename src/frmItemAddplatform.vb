@@ -261,8 +261,10 @@ Public Class frmItemAddplatform
         TxtC01ref.ReadOnly = False
     End Sub
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnUpdate.Click
-        ' This pushes any pending cell edit into mydt before sub2 filters on CK.
+        ' This pushes any pending cell edit, and the current row's edit, into mydt before sub2
+        ' filters on CK. A row still in edit keeps its new values (CK too) out of the filter.
         DataGridView4.EndEdit()
+        BindingContext(mydt).EndCurrentEdit()
         If DataGridView4.RowCount = 0 Then
             MsgBox_fw(fw("沒有任何資料可新增商品"), MsgBoxStyle.OkOnly, "")
             Exit Sub
@@ -456,17 +458,16 @@ Public Class frmItemAddplatform
         Dim mySQL2 As String = ""
         Dim mySQLFlag As Boolean = False
         Dim dt As New DataTable
-        ' The selected rows are copied into dt and the shared filter is cleared again on both
-        ' paths. The grid is bound to mydt and would otherwise show only checked rows.
-        mydt.DefaultView.RowFilter = "CK=1"
-        dt = mydt.DefaultView.ToTable
+        ' The selected rows are copied into dt through a view of their own. Setting or clearing
+        ' mydt.DefaultView.RowFilter (the view the grid shows) made Mono rebuild the grid's rows and
+        ' write the cell it then edited into whichever row stood there: a price or a tick landed on
+        ' another row.
+        dt = New DataView(mydt, "CK=1", "", DataViewRowState.CurrentRows).ToTable
         If dt.Rows.Count = 0 Then
-            mydt.DefaultView.RowFilter = ""
             MsgBox_fw(fw("沒有選取任何資料。"), MsgBoxStyle.OkOnly, "")
             ' This returns before BeginTransaction, so no transaction is left open.
             Exit Sub
         End If
-        mydt.DefaultView.RowFilter = ""
         ProgressBar1.Maximum = dt.Rows.Count + 1
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0
@@ -759,7 +760,6 @@ Public Class frmItemAddplatform
 
             myleedit = True
             Try
-                mydt.DefaultView.RowFilter = ""
                 ' The reload selects only C01='' listings, so rows just linked drop out of the
                 ' grid. A reload failure is ignored because the data is already committed.
                 Call ShowGrid()

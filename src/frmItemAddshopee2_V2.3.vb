@@ -29,10 +29,13 @@ Partial Public Class frmItemAddshopee2_V2
         Dim Tmp_DefaultClass As String = ""
 
         ' ToTable makes detached copies, so later edits to dt, such as clearing EZA01, never reach
-        ' the grid.
-        mydt.DefaultView.RowFilter = "CK=1"
-        dt = mydt.DefaultView.ToTable
-        dty23 = mydt.DefaultView.ToTable
+        ' the grid. The ticked rows come from a view of their own: setting or clearing
+        ' mydt.DefaultView.RowFilter (the view the grid shows) made Mono rebuild the grid's rows,
+        ' write the tick box it then edited into the current row as 0 (a No dropped that row) and
+        ' keep a cell of a removed row as current (the next read showed an empty grid).
+        Dim dvCK As New DataView(mydt, "CK=1", "", DataViewRowState.CurrentRows)
+        dt = dvCK.ToTable
+        dty23 = dvCK.ToTable
 
         ' dty2 and dty3 are used only for their counts, to choose the prompts below; rows are
         ' always processed from dt. EZC04='' matches only empty text, so a category of only spaces
@@ -44,17 +47,12 @@ Partial Public Class frmItemAddshopee2_V2
         dty3 = dty23.DefaultView.ToTable '已建立
 
         If dt.Rows.Count = 0 Then
-            mydt.DefaultView.RowFilter = ""
             Fun_Days.MsgBox_fw(fw("沒有選取任何資料。"), MsgBoxStyle.OkOnly, "")
             Exit Sub
         End If
         ' The shop number comes from the first ticked row only, and the duplicate check uses it
         ' for every row.
         my商店號碼 = Trim(dt.Rows(0).Item("C14"))
-
-        ' Clearing the filter here lets the grid show all rows again on every later exit. The
-        ' early exit above clears it itself.
-        mydt.DefaultView.RowFilter = ""
 
         ' This is the lowest A01 in TBA013, or "" when that table is empty. Rows with a blank
         ' category get this value at insert time.
@@ -512,7 +510,6 @@ TAG_SKIP:
             myleedit = True
 
             Try
-                mydt.DefaultView.RowFilter = ""
                 ShowGrid(0)
             Catch ex As Exception
 

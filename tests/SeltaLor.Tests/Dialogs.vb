@@ -5,6 +5,8 @@ Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>訊息含這段文字時答「否」(一次)。</summary>
+    Public AnswerNo As String = ""
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private ReadOnly act As Func(Of Form, Boolean)
     Private ReadOnly waits As New Dictionary(Of Form, Integer)
@@ -24,6 +26,7 @@ Public Class Dialogs
                 Dim msgText = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 If msgText IsNot Nothing Then Messages(Messages.Count - 1) = msgText.GetValue(f) & ""
                 f.DialogResult = DialogResult.OK
+                If AnswerNo <> "" AndAlso Messages.Last.Contains(AnswerNo) Then f.DialogResult = DialogResult.No : AnswerNo = ""
                 f.Close()
             ElseIf Not Handled(f) Then
                 '沒有人處理的對話框(例如錯誤視窗)約 5 秒後關閉，測試不會停住

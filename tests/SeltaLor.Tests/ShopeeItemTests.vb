@@ -136,12 +136,13 @@ Public Class ShopeeItemTests
                                Sub(w)
                                    '上次選的分類，在分類欄按右鍵帶入
                                    w.COLC04 = "A01" : w.COLC04N = "一般商品"
-                                   For i As Integer = 0 To w.DataGridView4.RowCount - 1
-                                       輸入(w.DataGridView4, 2, i, "NEW-" & w.DataGridView4(1, i).Value.ToString.Trim)
-                                       觸發(w.DataGridView4, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(4, i, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
+                                   '每次只填第一列，不離開這一列就按新增；第二次時只剩一筆
+                                   For Each n As Integer In {2, 1}
+                                       輸入(w.DataGridView4, 2, 0, "NEW-" & w.DataGridView4(1, 0).Value.ToString.Trim, False)
+                                       觸發(w.DataGridView4, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(4, 0, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
+                                       If n = 1 Then w.DataGridView4.GetType.GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.DataGridView4, {Keys.Tab})
+                                       w.btnUpdate.PerformClick()
                                    Next
-                                   w.DataGridView4.GetType.GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.DataGridView4, {Keys.Tab})
-                                   w.btnUpdate.PerformClick()
                                    left = w.DataGridView4.RowCount
                                    '按過 Tab 後存檔重讀表格，表格失去焦點(按關閉)時不可結束程式
                                    觸發(w.DataGridView4, "OnLostFocus", EventArgs.Empty)
@@ -158,24 +159,33 @@ Public Class ShopeeItemTests
     End Sub
 
     <Fact>
-    Public Sub 平台商品建EZ商品_有一筆沒有分類時整批不寫入()
+    Public Sub 平台商品建EZ商品_有一筆沒有分類時整批不寫入_補上分類後各以自己的售價建立()
         新增蝦皮商品("900000000021", "100005", "0", "")
         新增蝦皮商品("900000000022", "100004", "0", "")
+        執行("update TBA171 set C12=80 where A01='900000000022'")
         Dim edited As Boolean = False
+        Dim first As String = "-"
         Using d As New Dialogs(操作(Of SeltaLor.frmItemAddplatform)(
                                Sub(w)
                                    w.COLC04 = "A01" : w.COLC04N = "一般商品"
                                    輸入(w.DataGridView4, 2, 0, "NEW-X1")
                                    觸發(w.DataGridView4, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(4, 0, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
                                    輸入(w.DataGridView4, 2, 1, "NEW-X2")
+                                   w.DataGridView4.CurrentCell = w.DataGridView4(7, 1)    '點第二列的售價再按新增
+                                   w.btnUpdate.PerformClick()
+                                   first = 取值("select C01 from TBA171 where A01='900000000021'") & 取值("select A01 from TBA011 where A01 in ('NEW-X1','NEW-X2')")
+                                   '補上第二列的分類再存
+                                   觸發(w.DataGridView4, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(4, 1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
                                    w.btnUpdate.PerformClick()
                                End Sub))
             Call New SeltaLor.frmItemAddplatform().gHelp(本店未連結(), "10001", edited)
             結果()
+            Assert.Contains(d.Messages, Function(m) m.Contains("商品分類必須選擇"))
         End Using
-        Assert.False(edited)
-        Assert.Equal("", 取值("select C01 from TBA171 where A01='900000000021'"))
-        Assert.Equal("", 取值("select A01 from TBA011 where A01 in ('NEW-X1','NEW-X2')"))
+        Assert.Equal("", first)
+        Assert.True(edited)
+        Dim s As String = "select rtrim(a.A01)+'|'+cast(cast(a.C09 as int) as varchar(10)) from TBA011 a inner join TBA171 b on b.C01=a.A01 where b.A01="
+        Assert.Equal("NEW-X1|580 NEW-X2|80", 取值(s & "'900000000021'") & " " & 取值(s & "'900000000022'"))
     End Sub
 
     <Fact>
@@ -247,26 +257,41 @@ Public Class ShopeeItemTests
     <Fact>
     Public Sub 蝦皮商品匯入_全商品讀取後自動編碼建立未連結的商品()
         範例商店的商品()
+        '100002 的貨號改成沒有商品的，讀取後有兩筆未連結；第二次讀取前蝦皮多一個商品
+        Dim items As String = Path.Combine(fx.DataFolder, "shopee", "10001", "items.json")
+        Dim saved As String = File.ReadAllText(items)
+        File.WriteAllText(items, saved.Replace("""MUG-350""", """ZZ-MUG-350"""))
         Dim rows As New List(Of Integer)
-        Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee2_V2)(
-                               Sub(w)
-                                   w.ComboAPID.SelectedValue = "10001"
-                                   w.ComboType.SelectedValue = "A"
-                                   w.Button3.PerformClick()
-                                   rows.Add(w.DataGridView4.RowCount)
-                                   w.DataGridView4.CurrentCell = w.DataGridView4(5, 0)    '先點第一列的品名，全選仍要建立它
-                                   w.CheckBox1.Checked = True
-                                   w.btnUpdate.PerformClick()
-                                   rows.Add(w.DataGridView4.RowCount)
-                               End Sub))
-            Using f As New SeltaLor.frmItemAddshopee2_V2
-                f.ShowDialog()
+        Try
+            Using d As New Dialogs(操作(Of SeltaLor.frmItemAddshopee2_V2)(
+                                   Sub(w)
+                                       w.ComboAPID.SelectedValue = "10001"
+                                       w.ComboType.SelectedValue = "A"
+                                       w.Button3.PerformClick()
+                                       rows.Add(w.DataGridView4.RowCount)
+                                       w.DataGridView4.CurrentCell = w.DataGridView4(5, 0)    '先點第一列的品名，全選仍要建立它
+                                       w.CheckBox1.Checked = True
+                                       w.btnUpdate.PerformClick()    '問沒輸入商品分類時答否，再按一次匯入
+                                       w.btnUpdate.PerformClick()
+                                       rows.Add(w.DataGridView4.RowCount)
+                                       File.WriteAllText(items, "[{""item_id"":100009,""item_name"":""新商品"",""item_sku"":""ZZ-NEW"",""item_status"":""NORMAL"",""update_time"":1796092200,""price"":100,""stock"":1,""models"":[]}," & saved.Substring(1))
+                                       w.Button3.PerformClick()
+                                       rows.Add(w.DataGridView4.RowCount)
+                                   End Sub))
+                d.AnswerNo = "沒輸入商品分類"
+                Using f As New SeltaLor.frmItemAddshopee2_V2
+                    f.ShowDialog()
+                End Using
+                結果()
+                Assert.Equal(2, d.Messages.Where(Function(m) m.StartsWith("共有 2筆沒輸入商品分類")).Count)
+                Assert.Contains("勾選資料!!已建立成功!!", d.Messages)
+                Assert.Contains("成功讀取 1筆，蝦皮商品資料。", d.Messages)
             End Using
-            結果()
-            Assert.Contains("成功讀取 1筆，蝦皮商品資料。", d.Messages)
-            Assert.Contains("勾選資料!!已建立成功!!", d.Messages)
-        End Using
-        Assert.Equal({1, 0}, rows)
+        Finally
+            File.WriteAllText(items, saved)
+        End Try
+        Assert.Equal({2, 0, 1}, rows)
+        Assert.Equal("", 取值("select A01 from TBA171 where C14='10001' and C02 in ('100002','100005') and C01=''"))
         Dim code As String = 取值("select C01 from TBA171 where C14='10001' and C02='100005'")
         Assert.Matches("^" & Now.ToString("yyMMdd") & "\d{4}$", code)
         Assert.Equal("不鏽鋼真空保溫瓶 500ml|A01", 取值("select rtrim(C01)+'|'+rtrim(C04) from TBA011 where A01=" & SeltaLor.Fun_Days.SqlInsert(code)))
@@ -348,13 +373,13 @@ Public Class ShopeeItemTests
         Return 查詢("select A01 as EZ_platform_id from TBA171 where C01='' and C14='10001' and A01>'900000000000'")
     End Function
 
-    '像使用者一樣：點到儲存格，在編輯框打字，離開儲存格；離開這一列時資料列才存回資料表
-    Private Shared Sub 輸入(ByVal g As DataGridView, ByVal col As Integer, ByVal row As Integer, ByVal v As String)
+    '像使用者一樣：點到儲存格，在編輯框打字，離開儲存格；離開這一列時(rLeaveRow)資料列才存回資料表
+    Private Shared Sub 輸入(ByVal g As DataGridView, ByVal col As Integer, ByVal row As Integer, ByVal v As String, Optional ByVal rLeaveRow As Boolean = True)
         g.CurrentCell = g(col, row)
         If g.EditingControl Is Nothing Then g.BeginEdit(False)
         g.EditingControl.Text = v
         g.EndEdit()
-        g.BindingContext(g.DataSource).EndCurrentEdit()
+        If rLeaveRow Then g.BindingContext(g.DataSource).EndCurrentEdit()
     End Sub
 
     Private Shared Sub 觸發(ByVal c As Object, ByVal rMethod As String, ByVal e As EventArgs)
