@@ -182,21 +182,11 @@ Partial Public Class frmCustOrderInput2
     End Sub
 
     ''' <summary>
-    ''' 全選：預覽區所有訂單勾選。
+    ''' 全選 / 取消：預覽區所有訂單勾選 / 取消勾選。
     ''' </summary>
-    Private Sub LinkLabel4_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
+    Private Sub LinkDL_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked, LinkLabel1.LinkClicked
         For i As Integer = 0 To dtO.Rows.Count - 1
-            dtO.Rows(i).Item("DL") = "V"
-        Next
-        gvOrder.Refresh()
-    End Sub
-
-    ''' <summary>
-    ''' 取消：預覽區所有訂單取消勾選。
-    ''' </summary>
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        For i As Integer = 0 To dtO.Rows.Count - 1
-            dtO.Rows(i).Item("DL") = ""
+            dtO.Rows(i).Item("DL") = If(sender Is LinkLabel4, "V", "")
         Next
         gvOrder.Refresh()
     End Sub
