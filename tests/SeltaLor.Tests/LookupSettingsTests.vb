@@ -370,6 +370,7 @@ Public Class LookupSettingsTests
         End Using
         Assert.True(ok)
         Assert.Equal("Y", sYN)
+        Assert.Equal("主倉庫", s據點)
         Assert.Equal("Y01A50", 查("select C19+C20+C21+cast(cast(C22 as int) as nvarchar(10)) from TBA142 where A01='shopee_API' and A02='10001'"))
         執行("update TBA142 set C19='',C21='B',C22=100 where A01='shopee_API' and A02='10001'")
     End Sub
