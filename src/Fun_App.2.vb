@@ -52,7 +52,7 @@ Partial Module Fun_App
                Continue For
             End If
             '-- 配對折扣前先找可以給折扣
-            tboff.DefaultView.RowFilter = "A01='" & tbd.Rows(I)("C01").ToString.Trim & "'"
+            tboff.DefaultView.RowFilter = "A01='" & Replace(tbd.Rows(I)("C01").ToString.Trim, "'", "''") & "'"
             ' Sorting by A03 descending makes DefaultView(0) the rule with the largest A03.
             tboff.DefaultView.Sort = "A03 desc "
             If tboff.DefaultView.Count = 0 Then
@@ -101,7 +101,7 @@ Partial Module Fun_App
             End If
 
             '-- 配對折扣前先找可以給折扣
-            tboff.DefaultView.RowFilter = "A01='" & tbd.Rows(I)("C01").ToString.Trim & "'"
+            tboff.DefaultView.RowFilter = "A01='" & Replace(tbd.Rows(I)("C01").ToString.Trim, "'", "''") & "'"
             tboff.DefaultView.Sort = "A03 desc  "
             If tboff.DefaultView.Count = 0 Then
                tboff.DefaultView.RowFilter = ""
@@ -347,7 +347,7 @@ Partial Module Fun_App
       Dim i2 As Integer = 0
       Try
          '-- 配對 贈品
-         mydt2.DefaultView.RowFilter = "C22 > 1 and (C02 * C22)  =C03 and C07=100 and C18='' and C15 =''"
+         mydt2.DefaultView.RowFilter = "C22 > 1 and (C02 * C22)  =C03 and C07=100 and Trim(IsNull(C18,''))='' and Trim(IsNull(C15,'')) =''"
          ' The matching rows are copied out before removal. The split single-unit rows are
          ' appended at the end of mydt2, so the original line order is not kept.
          newdt2 = mydt2.DefaultView.ToTable
@@ -405,7 +405,7 @@ Partial Module Fun_App
             Next
          End If
          '-- 配對加贈
-         mydt3.DefaultView.RowFilter = "C02 > 1 and (C03 * C02 )=C04 and C06=100 and C11='' and C10='' and C17=''"
+         mydt3.DefaultView.RowFilter = "C02 > 1 and (C03 * C02 )=C04 and C06=100 and Trim(IsNull(C11,''))='' and Trim(IsNull(C10,''))='' and Trim(IsNull(C17,''))=''"
          newdt3 = mydt3.DefaultView.ToTable
          mydt3.DefaultView.RowFilter = ""
          If newdt3.Rows.Count <> 0 Then
