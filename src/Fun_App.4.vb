@@ -115,12 +115,12 @@ Partial Module Fun_App
                 ' times1 scales the bundle's per-set quantity. For example, C01 = 2 with times1 =
                 ' 3 gives count1 = 6.
                 strx = "select a.A01 as compid,a.A02 as kind,a.A03 as proid,a.C01 * " & tbadd.Rows(xj).Item("times1").ToString() & " as count1,a.C08 as price1,b.C01 as C01name,b.C04 as kindid," & _
-                " 0 as staffp,b.C02 as oprice1,999999 as qty,d.C01 as compname,'' as Unit" & _
+                " 0 as staffp,b.C02 as oprice1,999999 as qty,d.C01 as compname,'' as Unit,0 as ord,0 as pur" & _
                 " from (TBA011PrAdd a inner join TBA015 b on a.A03 = b.A01) inner join TBA011PrTyX d on a.A01 = d.A01 where a.A01='" & Replace(tbadd.Rows(xj).Item("prono1").ToString.Trim, "'", "''") & "' and a.A02 ='D'" & _
                 " union all " & _
                 "select a.A01 as compid,a.A02 as kind,a.A03 as proid,a.C01 * " & tbadd.Rows(xj).Item("times1").ToString() & " as count1,a.C08 as price1,b.C01 as C01name,b.C04 as kindid,b.C06 as staffp,b.C09 as oprice1," & _
                 MLogin.Ft_IIF_Isnull("c.C01", "0") & " as qty,d.C01 as compname," & MLogin.Ft_IIF_Isnull("x.C01", "''") & " as Unit," & MLogin.Ft_IIF_Isnull("c.C03", "0") & " as ord," & MLogin.Ft_IIF_Isnull("c.C04", "0") & " as pur" & _
-                " from (((TBA011PrAdd a inner join TBA011 b on a.A03 = b.A01) left join (select A01,C01 from TBB005 where A03='" & Replace(by倉庫代號, "'", "''") & "') c on b.A01=c.A01) inner join TBA011PrTyX d on a.A01 = d.A01) left join TBA105 x on b.C07=x.A01 where a.A01='" & Replace(tbadd.Rows(xj).Item("prono1").ToString.Trim, "'", "''") & "' and a.A02 ='B'"
+                " from (((TBA011PrAdd a inner join TBA011 b on a.A03 = b.A01) left join (select A01,C01,C03,C04 from TBB005 where A03='" & Replace(by倉庫代號, "'", "''") & "') c on b.A01=c.A01) inner join TBA011PrTyX d on a.A01 = d.A01) left join TBA105 x on b.C07=x.A01 where a.A01='" & Replace(tbadd.Rows(xj).Item("prono1").ToString.Trim, "'", "''") & "' and a.A02 ='B'"
                 If Fun_GetData(AdoConn1, strx, tb) = True Then
                     '若有值  則開始匯入明細資料
                     For xk = 0 To tb.Rows.Count - 1
@@ -163,7 +163,7 @@ Partial Module Fun_App
         mydr("C15") = ""
         mydr("C17") = "" '委託營業員
         mydr("C04") = ComboC05.SelectedValue
-        mydr("C04Name") = ComboC05.SelectedText
+        mydr("C04Name") = ComboC05.Text
         ' A price of zero marks the line as a gift and anything else marks it as an add-on. The
         ' pairing marker is always included so comp_add_set1 can find the line later.
         mydr("C18") = IIf(CDBL_X(tbx.Rows(xj)("price1")) = 0, pub_贈品 & ":", pub_加購品 & ":") & tbx.Rows(xj)("C01name").ToString.Trim & "[" & pub_配對折扣 & ":" & tbx.Rows(xj)("compname").ToString.Trim & "]" & fw("原單價:") & FormatRound(tbx.Rows(xj)("oprice1"), False) & " " & IIf(CDBL_X(tbx.Rows(xj)("price1")) = 0, "", fw("加購價:") & FormatRound(tbx.Rows(xj)("price1"), False))

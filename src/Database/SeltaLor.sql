@@ -956,8 +956,7 @@ CREATE TABLE TBB147 (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBB005: stock per item and warehouse (Fun_App.4.vb:123 "(select A01,C01 from TBB005 where A03=...)", Ft_TBB5Sum gives C01, C03, C04)
--- note: Fun_App.4.vb:116-123 joins a UNION ALL of 12 and 14 columns and reads c.C03/c.C04 from a derived table that only has A01,C01, that statement fails whatever the schema
+-- TBB005: stock per item and warehouse (Fun_App.4.vb:123 "(select A01,C01,C03,C04 from TBB005 where A03=...)", Ft_TBB5Sum gives C01, C03, C04)
 CREATE TABLE TBB005 (
   A01    nvarchar(30)   NOT NULL,                          -- item
   A03    nvarchar(10)   NOT NULL,                          -- warehouse
