@@ -139,14 +139,16 @@ Module Fun_App7
         ' Starting blank makes sub_OtherMather always create a new document number.
         Dim strOrderNO As String = ""
         Try
-            ' Errors raised here are caught below and come back only as False.
+            ' Errors raised here are caught below and come back as False with ErrMsg set.
             If by倉庫代號.Trim = "" Or by出庫單號.Trim = "" Then Err.Description = "參數送入錯誤。" : Err.Raise(1)
             ' ChackDay returns a non-empty string when the date fails its check.
             If ChackDay(by費用日期, "費用日期", True) <> "" Then Err.Description = "參數送入 費用日期錯誤!!" : Err.Raise(1)
             ' Here C10 receives PuTBB012領料 and C11 the issue number, whatever the month and year
             ' labels in sub_OtherMather say. Quantity, price and type are all "0".
             sub_OtherMather(DB, strOrderNO, by費用日期, "0", "0", "0", strUserName, PuTBB012領料, by出庫單號, by倉庫代號)
+            by費用單號 = strOrderNO
         Catch ex As Exception
+            ErrMsg = ex.Message
             Return (False)
         End Try
         Return (True)
