@@ -219,7 +219,7 @@ Module Fun_Appdef
             ' First lookup goes through the per-source mapping in TBA137 by source and the
             ' platform's shipping text. There is no TOP or ORDER BY, so with several matches the
             ' first row returned is used. strFlag joins the two C01 names with a space.
-            strSQL = " select b.A01,b.A02,c.C01,b.C01+' '+c.C01 as strFlag"
+            strSQL = " select b.A01,b.A02,rtrim(b.C01) as C01,b.C01+' '+c.C01 as strFlag"
             strSQL = strSQL & " from ((TBA137 as a "
             strSQL = strSQL & " inner join TBA104 as b  on a.C01=b.A02) "
             strSQL = strSQL & " inner join TBA103 as c  on b.A01=c.A01)"
