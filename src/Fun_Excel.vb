@@ -152,7 +152,7 @@ Module Fun_Excel
                     oRObj.Workbooks.Open(cVFileName)
                 Catch ex As Exception
                     Err.Description = "請安裝「Microsoft Office Excel」。" & Fun_Days.strNewLine & "請勿安裝隨機免費版如 Office Starter。"
-
+                    Err.Raise(1)
                 End Try
             End If
 
