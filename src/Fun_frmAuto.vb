@@ -185,7 +185,7 @@ Module Fun_frmAuto
                     If CType(c, ComboBox).BackColor.A = 255 And CType(c, ComboBox).BackColor.R = 255 And CType(c, ComboBox).BackColor.G = 255 And CType(c, ComboBox).BackColor.B = 255 Then
                         CType(c, ComboBox).BackColor = UnLockColor
                     End If
-                ElseIf TypeOf c Is ToolStrip Then
+                ElseIf TypeOf c Is ToolStrip AndAlso Not TypeOf c Is MenuStrip Then
                     Dim myts As ToolStrip = c
                     For Each mynts As ToolStripItem In myts.Items
                         If TypeOf mynts Is ToolStripButton Then
@@ -208,7 +208,7 @@ Module Fun_frmAuto
                     Next
                 ElseIf TypeOf c Is MenuStrip Then
                     Dim myms As MenuStrip = c
-                    For Each mynms As ToolStripMenuItem In myms.Items
+                    For Each mynms As ToolStripItem In myms.Items
                         If TypeOf mynms Is ToolStripMenuItem Then
                             mynms.Text = fw(mynms.Text)
                             mynms.ToolTipText = fw(mynms.ToolTipText)
@@ -324,7 +324,7 @@ Module Fun_frmAuto
                 '----再用一個call 這一段跟下面的比  五個不一樣
                 For Each C1 As Control In c.Controls
                     '----
-                    If c.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
+                    If C1.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
                     '-----
                     If TypeOf C1 Is PictureBox Then Continue For
                     '-----
@@ -377,7 +377,7 @@ Module Fun_frmAuto
             Case "C" '小字型10
                 For Each C1 As Control In c.Controls
                     '----
-                    If c.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
+                    If C1.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
                     '-----
                     If TypeOf C1 Is PictureBox Then Continue For
                     '-----
@@ -412,7 +412,7 @@ Module Fun_frmAuto
                 For Each C1 As Control In c.Controls
 
                     '----
-                    If c.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
+                    If C1.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
                     '-----
                     If TypeOf C1 Is PictureBox Then Continue For
                     '-----
@@ -497,7 +497,7 @@ Module Fun_frmAuto
                 '(大部分表單導入標準服用判斷)
                 For Each C1 As Control In c.Controls
                     '----
-                    If c.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
+                    If C1.Tag = "no_size" Then Continue For '--勇於前小後大的過濾
                     '-----
                     If TypeOf C1 Is PictureBox Then Continue For
                     '-----
