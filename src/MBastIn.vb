@@ -111,41 +111,42 @@ Module MBastIn
         Dim cvDTab As String = "ImageTableCache"
         ' Upload chunk size. Downloads use a different size.
         Dim intByteLong As Integer = 65536 '一次抓取資量(bytes)
+        Dim fsr As System.IO.FileStream = Nothing
 
         Try
             If Not My.Computer.FileSystem.FileExists(cvFile) Then
                 Exit Sub
             End If
 
-            Dim fsr As New System.IO.FileStream(cvFile, System.IO.FileMode.Open)
+            fsr = New System.IO.FileStream(cvFile, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
             cvWhere = " A01={0} and A02={1} "
             cvWhere = String.Format(cvWhere, Fun_Days.SqlInsert(byType, False), Fun_Days.SqlInsert(byfileName, False))
 
             '刪除檔案
-            cvSQL = " Delete {0} WHERE " & cvWhere
+            cvSQL = " Delete {0} WHERE {1}"
             ' Any leftover cache row from an earlier unfinished upload is removed first, so the
             ' insert below does not add a second row for the key.
-            cvSQL = String.Format(cvSQL, cvDTab)
+            cvSQL = String.Format(cvSQL, cvDTab, cvWhere)
             Fun_Days.AdoConn1.objCmd.CommandText = cvSQL
             Fun_Days.AdoConn1.objCmd.ExecuteScalar()
 
             '新增檔案
             cvSQL = " Insert {0} (A01,A02,C01,C02,C03,C04) Values("
-            cvSQL &= Fun_Days.SqlInsert(byType, False) & ","              'A01
-            cvSQL &= Fun_Days.SqlInsert(byfileName, False) & ","          'A02
+            cvSQL &= "{2},"              'A01
+            cvSQL &= "{3},"          'A02
             ' The image column starts as an empty 0x value rather than NULL so that TEXTPTR below
             ' returns a valid pointer for UPDATETEXT.
             cvSQL += "getdate(),getdate(),{1},0x)"
             ' Slot {0} is the table name and slot {1} puts PubMS_SysKEY into C03.
-            cvSQL = String.Format(cvSQL, cvDTab, Fun_Days.SqlInsert(Fun_Days.PubMS_SysKEY, False))
+            cvSQL = String.Format(cvSQL, cvDTab, Fun_Days.SqlInsert(Fun_Days.PubMS_SysKEY, False), Fun_Days.SqlInsert(byType, False), Fun_Days.SqlInsert(byfileName, False))
             Fun_Days.AdoConn1.objCmd.CommandText = cvSQL
             Fun_Days.AdoConn1.objCmd.ExecuteNonQuery()
 
             '上傳檔案
             Dim strSQL As String = "DECLARE @ptrval varbinary(16) " & _
                                    "SELECT @ptrval = TEXTPTR(" & cvColumn & ") " & _
-                                   "FROM " & cvDTab & " WHERE " & cvWhere & _
+                                   "FROM " & cvDTab & " WHERE {2}" & _
                                    " UPDATETEXT " & cvDTab & "." & cvColumn & " @ptrval {0} 0 {1}"
 
             ' A VB array bound is the last index, so this buffer holds 65537 bytes and each round
@@ -157,7 +158,7 @@ Module MBastIn
                 ' UPDATETEXT at offset intByteTotal with 0 bytes deleted inserts at the current
                 ' end, so chunks append in file order. For example, a 150000-byte file goes in at
                 ' offsets 0, 65537 and 131074, the last chunk being 18926 bytes.
-                Fun_Days.AdoConn1.objCmd.CommandText = String.Format(strSQL, intByteTotal, Fun_Days.ByteArrayToHexString(myData, intByteRead))
+                Fun_Days.AdoConn1.objCmd.CommandText = String.Format(strSQL, intByteTotal, Fun_Days.ByteArrayToHexString(myData, intByteRead), cvWhere)
                 Fun_Days.AdoConn1.objCmd.ExecuteNonQuery()
                 intByteTotal += intByteRead
                 intByteRead = fsr.Read(myData, 0, myData.Length)
@@ -198,6 +199,7 @@ Module MBastIn
             Fun_Days.AdoConn1.objCmd.ExecuteNonQuery()
 
         Catch ex As Exception
+            If fsr IsNot Nothing Then fsr.Close()
             '------------------------------------------
             Err.Description = Err.Description
             Err.Raise(1)
@@ -218,6 +220,7 @@ Module MBastIn
         Dim cvDTab As String = "ImageTable"
         ' Download chunk size.
         Dim intByteLong As Integer = 131072 '一次抓取資量(bytes)
+        Dim fst As System.IO.FileStream = Nothing
 
         Try
 
@@ -253,16 +256,16 @@ Module MBastIn
                 '讀取檔案
                 Dim strSQL As String = "DECLARE @ptrval varbinary(16) " & _
                 "SELECT @ptrval = TEXTPTR(" & cvColumn & ") " & _
-                "FROM " & cvDTab & " WHERE " & cvWhere & _
+                "FROM " & cvDTab & " WHERE {2}" & _
                 " READTEXT " & cvDTab & "." & cvColumn & " @ptrval {0} {1}"
 
                 Dim intByteStart As Integer = 0
-                Dim fst As New System.IO.FileStream(byfilelistNameE, System.IO.FileMode.Create)
+                fst = New System.IO.FileStream(byfilelistNameE, System.IO.FileMode.Create)
                 While intByteStart < intBytes
                     ' Full chunks until the rest is shorter. For example, 300000 bytes are read as
                     ' 131072, 131072 and 37856.
                     Dim intByteRead As Integer = IIf(intBytes - intByteStart >= intByteLong, intByteLong, intBytes - intByteStart)
-                    Fun_Days.AdoConn1.objCmd.CommandText = String.Format(strSQL, intByteStart, intByteRead)
+                    Fun_Days.AdoConn1.objCmd.CommandText = String.Format(strSQL, intByteStart, intByteRead, cvWhere)
                     Dim myData As Byte() = Fun_Days.AdoConn1.objCmd.ExecuteScalar()
                     fst.Write(myData, 0, myData.Length)
                     intByteStart += intByteRead
@@ -294,6 +297,7 @@ Module MBastIn
 
             '------------------------------------------
             cvReturnVale = False
+            If fst IsNot Nothing Then fst.Close()
             Err.Description = Err.Description
             Err.Raise(1)
             '------------------------------------------
@@ -311,6 +315,7 @@ Module MBastIn
     Public Function fun_ImageZip(ByVal byfineName As String, ByVal byfineNewName As String, Optional ByVal leShow As Boolean = True) As Boolean
 
         Dim cvReturnVale As Boolean = False
+        Dim img As System.Drawing.Image = Nothing
 
         Try
 
@@ -328,18 +333,22 @@ Module MBastIn
                 Else
 
                     Dim cvValue As Double
-                    Dim img As System.Drawing.Image = New System.Drawing.Bitmap(byfineName)
+                    img = New System.Drawing.Bitmap(byfineName)
 
                     ' Width is capped at 560 and then height at 450, keeping the aspect ratio. For
                     ' example, 800x1000 becomes 560x700 and then 360x450.
                     If img.Width > 560 Then
                         cvValue = 560 / img.Width
+                        Dim imgOld As System.Drawing.Image = img
                         img = img.GetThumbnailImage(560, Convert.ToInt32(img.Height * cvValue), Nothing, Nothing)
+                        imgOld.Dispose()
                     End If
 
                     If img.Height > 450 Then
                         cvValue = 450 / img.Height
+                        Dim imgOld As System.Drawing.Image = img
                         img = img.GetThumbnailImage(Convert.ToInt32(img.Width * cvValue), 450, Nothing, Nothing)
+                        imgOld.Dispose()
                     End If
 
                     ' The encoder is picked by its position in the installed encoder list, not by
@@ -377,6 +386,7 @@ Module MBastIn
 
             '------------------------------------------
             cvReturnVale = False
+            If img IsNot Nothing Then img.Dispose()
             ' With leShow False, errors are swallowed and False is returned. Otherwise they are
             ' re-raised.
             If leShow Then
