@@ -185,13 +185,13 @@ Partial Public Class frmCustOrderInput
             Try
                 X1.Visible = True
             Catch ex As Exception
-                MsgBox_fw("Microsoft Office Excel COM 異常!!", MsgBoxStyle.OkOnly, "") : Exit Sub
+                MsgBox_fw("Microsoft Office Excel COM 異常!!", MsgBoxStyle.OkOnly, "")
             End Try
         ElseIf CheckOPEN.Checked = True Then
             Try
                 X1.Visible = True
             Catch ex As Exception
-                MsgBox_fw("Microsoft Office Excel COM 異常!!", MsgBoxStyle.OkOnly, "") : Exit Sub
+                MsgBox_fw("Microsoft Office Excel COM 異常!!", MsgBoxStyle.OkOnly, "")
             End Try
         Else
             Try
@@ -233,10 +233,12 @@ Partial Public Class frmCustOrderInput
             End If
         Else
             ' If END1 is not set and the row counters differ, the check stopped at a blank cell in
-            ' column A. The method exits here, leaving btnOpen and btnIn in whatever state they
-            ' were already in.
+            ' column A. The method exits here, after showing btnOpen, btnIn and btnAgain again.
             If intRowY <> intRowchack Then
                 MsgBox_fw("EXCEL A欄 " & intRowY.ToString & "行 為空白，匯入檢查中止!!", MsgBoxStyle.OkOnly, "")
+                btnOpen.Visible = True
+                btnIn.Visible = True
+                btnAgain.Visible = True
                 Exit Sub
             Else
                 ' If the counters match, the form returns to its pre-import state so another file
