@@ -157,15 +157,15 @@ lyFO:                           mystr3 = dtO.Rows(e.RowIndex).Item(dtOCol平台�
             Case 0
 
                 Try
-                    ' If the current row cannot be removed, the first detail row is removed
-                    ' instead, and the totals and detail check are redone either way.
+                    ' If the current row cannot be removed, the error is shown to the user,
+                    ' and the totals and detail check are redone either way.
                     Me.gvP.Rows.RemoveAt(Me.gvP.CurrentRow.Index)
 
                 Catch ex As Exception
-                    Me.gvP.Rows.RemoveAt(0)
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
                 RestMaoney()
-                CheckDetailData(e.RowIndex, False)
+                If gvOrder.CurrentRow IsNot Nothing Then CheckDetailData(gvOrder.CurrentRow.Index, False)
         End Select
     End Sub
     Private Sub gvP_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellDoubleClick
@@ -207,7 +207,7 @@ lyFO:                           mystr3 = dtO.Rows(e.RowIndex).Item(dtOCol平台�
                         CheckDetailData(gvOrder.CurrentRow.Index, False)
                     End If
                 Catch ex As Exception
-
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
             Case dtPCol組合商品
                 Try
@@ -234,7 +234,7 @@ lyFO:                           mystr3 = dtO.Rows(e.RowIndex).Item(dtOCol平台�
                         CheckDetailData(gvOrder.CurrentRow.Index, False)
                     End If
                 Catch ex As Exception
-
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
         End Select
     End Sub
