@@ -404,7 +404,7 @@ Partial Public Class frmCustOrderInput
                                         ' without "(" throws, and the row is marked with the
                                         ' exception text.
                                         Case "Friday"
-                                            Dim aa As String = IIf(Trim(.Range(sQ & intRowY).Value & "").Replace("'", "") = "", "", Trim(.Range(sQ & intRowY).Value & "").Replace("'", "").Split("(")(1).Split(")")(0))
+                                            Dim aa As String = If(Trim(.Range(sQ & intRowY).Value & "").Replace("'", "") = "", "", Trim(.Range(sQ & intRowY).Value & "").Replace("'", "").Split("(")(1).Split(")")(0))
                                             Dim bb As String = IIf(Trim(.Range(sP & intRowY).Value & "").Replace("'", "") = "", "", Trim(.Range(sP & intRowY).Value & "").Replace("'", "").Split("(")(0))
 
                                             strErrRow &= chackNuceric_正常(aa, bb)
@@ -718,7 +718,7 @@ rtcc:
                             strK7 += Trim(.Range(Y3 & intRowY).Value & "").Replace("'", "")
                             Select Case myInfileFlag
                                 Case "Friday" '數量與單價調整
-                                    strK5 = IIf(Trim(.Range(sQ & intRowY).Value & "").Replace("'", "") = "", "", Trim(.Range(sQ & intRowY).Value & "").Replace("'", "").Split("(")(1).Split(")")(0))
+                                    strK5 = If(Trim(.Range(sQ & intRowY).Value & "").Replace("'", "") = "", "1", Trim(.Range(sQ & intRowY).Value & "").Replace("'", "").Split("(")(1).Split(")")(0))
                                     strK6 = IIf(Trim(.Range(sP & intRowY).Value & "").Replace("'", "") = "", 1, Trim(.Range(sP & intRowY).Value & "").Replace("'", "").Split("(")(0))
                                 Case "Pcone", "Pcone711"
                                     ' Pcone takes the cell value untrimmed.
