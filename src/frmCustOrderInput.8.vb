@@ -56,6 +56,7 @@ Partial Public Class frmCustOrderInput
                         If Not CheckBox4.Checked AndAlso (Trim(.Range(sA & "2").Value & "") <> fw(sAName) Or Trim(.Range(sB & "2").Value & "") <> fw(sBName) Or
                             Trim(.Range(sC & "2").Value & "") <> fw(sCName) Or Trim(.Range(XX & "2").Value & "") <> fw(XXName)) Then
                             Err.Description = "EXCEL欄位順序錯誤,請檢查【買動漫】格式是否有誤!"
+                            Err.Raise(1, , Err.Description)
                         End If
                         strTitle = "【買動漫】"
                 End Select
