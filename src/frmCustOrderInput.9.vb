@@ -52,6 +52,7 @@ Partial Public Class frmCustOrderInput
                     If Trim(xlsSheet.Range(CStr(sA & 2)).Value & "") <> fw(sAName) Or Trim(xlsSheet.Range(CStr(sB & 2)).Value & "") <> fw(sBName) Or _
                         Trim(xlsSheet.Range(CStr(sC & 2)).Value & "") <> fw(sCName) Or Trim(xlsSheet.Range(CStr(XX & 2)).Value & "") <> fw(XXName) Then
                         Err.Description = "EXCEL欄位順序錯誤,請檢查【Easy Store】格式是否有誤!"
+                        Err.Raise(1)
                     End If
                 End If
                 ' This prefix is later put in front of the system note and txtPS.
@@ -127,9 +128,9 @@ Partial Public Class frmCustOrderInput
                     str收件地址 = strPS_D & strPS_DW & strPSS
                     str收件地址 = Replace(str收件地址, vbNewLine, "")
                     str收件地址 = Replace(str收件地址, vbTab, "")
-                    ' vbNewLine is CR+LF and this pair is LF followed by CR. A lone CR or LF left
-                    ' inside the address is not removed.
-                    str收件地址 = Replace(str收件地址, vbLf & vbCr, "")
+                    ' vbNewLine is CR+LF. Any lone CR or LF left inside the address is removed
+                    ' here.
+                    str收件地址 = Replace(Replace(str收件地址, vbLf, ""), vbCr, "")
 
                     str物流碼1 = Trim(xlsSheet.Range(CStr(aZ & intRowY)).Value & "").Replace("'", "")
                     str物流碼3 = Trim(xlsSheet.Range(CStr(bZ & intRowY)).Value & "").Replace("'", "")
@@ -172,12 +173,11 @@ Partial Public Class frmCustOrderInput
                         ' order skip them.
                         If chk履約 Then
                             If IsDate(xlsSheet.Range(CStr(sA & intRowY)).Value & "") Then
-                                ' This ToString has no InvariantCulture, so "/" becomes the
-                                ' current culture's date separator. The separator tests below pass
-                                ' only where that separator is "/".
-                                If Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd").Length <> 10 Then
+                                ' InvariantCulture keeps "/" as the separator, so the separator
+                                ' tests below do not depend on the current culture.
+                                If Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Length <> 10 Then
                                     str訂單編號檢察ERR = str訂單編號檢察ERR & "訂購日期請輸入正確日期格式!!" & ChrW(12288)
-                                ElseIf Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd").Substring(4, 1) <> "/" Or Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd").Substring(7, 1) <> "/" Then
+                                ElseIf Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(4, 1) <> "/" Or Convert.ToDateTime(Trim(xlsSheet.Range(CStr(sA & intRowY)).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(7, 1) <> "/" Then
                                     str訂單編號檢察ERR = str訂單編號檢察ERR & "訂購日期請輸入正確日期格式!!" & ChrW(12288)
                                 End If
                             Else
