@@ -133,12 +133,12 @@ Partial Public Class frmCustOrderInput2
         If gvP.CurrentCell.RowIndex < 0 Then Exit Sub
         Select Case e.ColumnIndex
             ' A click in column 0 removes that product line. If the current row cannot be used,
-            ' the first row is removed instead.
+            ' the error is shown and no row is removed.
             Case 0
                 Try
                     gvP.Rows.RemoveAt(gvP.CurrentRow.Index)
-                Catch
-                    gvP.Rows.RemoveAt(0)
+                Catch ex As Exception
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
                 ' Totals are recalculated before the details are rechecked.
                 RestMaoney()
