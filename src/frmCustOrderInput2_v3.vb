@@ -122,12 +122,12 @@ Partial Public Class frmCustOrderInput2
     Private Sub RestMaoney()
         Dim tmpMoney As Decimal = 0, tmpPro As Decimal = 0
 
-        ' Only rows with a product code count; the money label is the plain sum of the unit price
-        ' column.
+        ' Only rows with a product code count; the money label is the sum of quantity times unit
+        ' price.
         For Each r As DataRow In dtP.Rows
             If r("商品代碼") & "" <> "" Then
                 tmpPro += r("商品數量")
-                tmpMoney += r("商品單價")
+                tmpMoney += CDec(r("商品數量")) * CDec(r("商品單價"))
             End If
         Next
         Labelpro.Text = tmpPro
