@@ -92,7 +92,7 @@ Partial Public Class frmCustOrderInput_API
                         With dtp1.DefaultView
                             ' KA01 and KA02 are the aliases from the query above, so matching uses
                             ' the marketplace flag plus the order's source payment code.
-                            .RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & dtO.Rows(intXm)(dt0Col來源付款方式) & "'"
+                            .RowFilter = " KA01='" & Replace(myInfileFlag, "'", "''") & "' AND KA02='" & Replace(dtO.Rows(intXm)(dt0Col來源付款方式) & "", "'", "''") & "'"
                             dt = dtp1.DefaultView.ToTable
                             ' The filter is cleared at once so the next order's lookup starts from
                             ' the full mapping table.
@@ -137,7 +137,7 @@ Partial Public Class frmCustOrderInput_API
                 For intX = 0 To dtO.Rows.Count - 1 Step 1
                     If Fun_Days.Trim(dtO.Rows(intX)(dt0Col來源貨運方式已關聯)) = "點我設定" Then
                         With dtp1.DefaultView
-                            .RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & dtO.Rows(intX)(dt0Col來源貨運方式) & "'"
+                            .RowFilter = " KA01='" & Replace(myInfileFlag, "'", "''") & "' AND KA02='" & Replace(dtO.Rows(intX)(dt0Col來源貨運方式) & "", "'", "''") & "'"
                             dt = dtp1.DefaultView.ToTable
                             dtp1.DefaultView.RowFilter = ""
                             If dt.Rows.Count > 0 Then
@@ -172,7 +172,7 @@ Partial Public Class frmCustOrderInput_API
     Private Sub gvOrder_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellClick
         ' Clicking the DL column toggles the row's mark between "V" (navy text) and empty (black
         ' text).
-        If e.ColumnIndex = dtOColDL Then
+        If e.ColumnIndex = dtOColDL AndAlso e.RowIndex >= 0 Then
             If dtO.Rows(e.RowIndex)("DL") = "V" Then
                 dtO.Rows(e.RowIndex)("DL") = ""
                 gvOrder.Rows(e.RowIndex).DefaultCellStyle.ForeColor = Color.Black
@@ -217,7 +217,8 @@ Partial Public Class frmCustOrderInput_API
                 Try
                     gvP.Rows.RemoveAt(gvP.CurrentRow.Index)
                 Catch ex As Exception
-                    gvP.Rows.RemoveAt(0)
+                    Call Fun_Days.ShowMsg(Me, ex, Err, "", False)
+                    Exit Sub
                 End Try
 
                 ' RestMaoney and CheckDetailData run after the removal, so they see only the
