@@ -164,7 +164,7 @@ Partial Public Class frmCustOrderInput_API
             If r.Item("商品代碼") & "" <> "" Then
                 ' The sums are Decimal because quantities may have decimal places.
                 SellCount = SellCount + r.Item("商品數量") '考慮數字為有小數位之情況
-                SellMoney = SellMoney + r.Item("商品單價")
+                SellMoney = SellMoney + CDec(r.Item("商品數量")) * CDec(r.Item("商品單價"))
             End If
         Next
         Me.Labelpro.Text = CStr(SellCount)
