@@ -292,8 +292,13 @@ myExit:
             Else
                 ' The run stops here, before any document is written, when no customer has been
                 ' chosen.
-                MsgBox_fw("選擇顧客資料代入某一顧客者，請在右方上選擇顧客", MsgBoxStyle.OkOnly, "")
-                Exit Sub
+                If CheckAuto.Checked = False Then
+                    MsgBox_fw("選擇顧客資料代入某一顧客者，請在右方上選擇顧客", MsgBoxStyle.OkOnly, "")
+                    Exit Sub
+                Else
+                    TL3err.Text = "選擇顧客資料代入某一顧客者，請在右方上選擇顧客"
+                    Exit Sub
+                End If
             End If
         End If
 
