@@ -160,6 +160,10 @@ Partial Public Class frmCustOrderInput_API
                         ' the coin and voucher amounts used by ComboDown mode C.
                         dosget_escrow_details = dos.GetEscrowDetails(arrStr(0))
                         If dosget_order_details.error Is Nothing Then
+                            If dosget_escrow_details.error IsNot Nothing OrElse dosget_escrow_details.order Is Nothing Then
+                                Err.Description = dosget_escrow_details.msg
+                                Err.Raise(1)
+                            End If
                             For jj As Integer = 0 To dosget_order_details.orders.Count - 1
                                 shopee_order_detail = dosget_order_details.orders(jj)
                                 Dim dblCoin_Voucher = 0.0

@@ -72,6 +72,8 @@ Namespace Global.ShopeeSDK.Models.Orders
 
     ''' <summary>orders/my_income (escrow details).</summary>
     Public Class GetEscrowDetailsResponse
+        Public [error] As String
+        Public msg As String
         Public order As DetailOrder
 
         Public Class DetailOrder
