@@ -189,7 +189,7 @@ Partial Public Class frmCustOrderInput_API_V2
                     ' When Shopee returns no detail for an order, its number is listed in strErr
                     ' and the flag is forced off. That order is skipped rather than ending the
                     ' run.
-                    If rv蝦皮_order_detail_V2.response.order_list.Count <= 0 Then
+                    If Trim(rv蝦皮_order_detail_V2.error) = "" AndAlso rv蝦皮_order_detail_V2.response.order_list.Count <= 0 Then
                         noDetail單號 += Trim(order_sn(0) & "，")
                         strErr.AppendLine("蝦皮單號:" & order_sn(0) & ",正常單據,無法取得蝦皮相關訂單明細,請詢問蝦皮官網。")
                         no_明細單號 = False
@@ -203,7 +203,10 @@ Partial Public Class frmCustOrderInput_API_V2
                         ' A detail error aborts the whole run. Rows already added to dtO stay
                         ' there, but the grid is not refreshed and the date range is not saved.
                         If Trim(rv蝦皮_order_detail_V2.error) = "" Then
-
+                            If Trim(rv蝦皮_escrow_detail_V2.error) <> "" Then
+                                Err.Description = Trim(rv蝦皮_escrow_detail_V2.error)
+                                Err.Raise(1)
+                            End If
 
                             For S11 As Integer = 0 To rv蝦皮_order_detail_V2.response.order_list.Count - 1
                                 order_list蝦皮_detail_V2 = rv蝦皮_order_detail_V2.response.order_list(S11)
