@@ -294,30 +294,36 @@ Partial Public Class frmCustOrderInput_API_V2
                     If shopesp.more Then
                         '改為每10分鐘抓取一次
                         Dim d1 As Integer = 1
-                        ' d1 runs 1 to 6 alongside d2 and picks minutes 00-09, 10-19 … 50-59. The
-                        ' end is built from the next hour minus one minute, so its HH is the same
-                        ' hour.
+                        Dim dtSliceStart As Date = DateTime.Parse(str時間起始)
+                        Dim strSliceEnd As String = str時間終止
+                        ' d1 runs 1 to 6 alongside d2 and picks the six ten-minute parts of the
+                        ' hour slice, counted from its start. Each end is clamped to the hour
+                        ' slice end.
                         For d2 As Integer = 0 To 5
                             Select Case d1
                                 Case 1
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:00:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:09:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(9).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                                 Case 2
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:10:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:19:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.AddMinutes(10).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(19).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                                 Case 3
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:20:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:29:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.AddMinutes(20).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(29).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                                 Case 4
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:30:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:39:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.AddMinutes(30).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(39).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                                 Case 5
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:40:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:49:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.AddMinutes(40).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(49).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                                 Case 6
-                                    str時間起始 = DateTime.Parse(str日期起始).AddHours(lngHour).ToString("yyyy/MM/dd HH:50:00", System.Globalization.CultureInfo.InvariantCulture)
-                                    str時間終止 = DateTime.Parse(str日期起始).AddHours(lngHour + 1).AddMinutes(-1).ToString("yyyy/MM/dd HH:59:59", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間起始 = dtSliceStart.AddMinutes(50).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                    str時間終止 = dtSliceStart.AddMinutes(59).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
                             End Select
+                            If str時間起始 > strSliceEnd Then Exit For
+                            If str時間終止 >= strSliceEnd Then
+                                str時間終止 = strSliceEnd
+                            End If
 
                             TL2.Text = fw(String.Format("讀取【{0}】資料中，請稍後‧‧‧", strSelectWH)) & str時間起始 & " ~ " & str時間終止
                             Application.DoEvents()
@@ -326,14 +332,17 @@ Partial Public Class frmCustOrderInput_API_V2
                             If shopesp.error Is Nothing Then
                                 If shopesp.more Then
                                     Dim strTemp As Date = DateTime.Parse(str時間起始)
-                                    ' Index 14 of yyyy/MM/dd HH:mm:ss is the tens digit of the
-                                    ' minute. For 13:20:00 that is "2", so the loop below reads
-                                    ' 13:20 through 13:29 one minute at a time.
-                                    Dim strongstring As String = str時間起始.Substring(14, 1)
+                                    Dim strTenEnd As String = str時間終止
+                                    ' The loop below reads the slice from its start one minute
+                                    ' at a time, e.g. 13:20 through 13:29.
                                     For di1 As Integer = 0 To 9
 
-                                        str時間起始 = strTemp.ToString("yyyy/MM/dd HH:" & strongstring & di1.ToString & ":00", System.Globalization.CultureInfo.InvariantCulture)
-                                        str時間終止 = strTemp.ToString("yyyy/MM/dd HH:" & strongstring & di1.ToString & ":59", System.Globalization.CultureInfo.InvariantCulture)
+                                        str時間起始 = strTemp.AddMinutes(di1).ToString("yyyy/MM/dd HH:mm:00", System.Globalization.CultureInfo.InvariantCulture)
+                                        str時間終止 = strTemp.AddMinutes(di1).ToString("yyyy/MM/dd HH:mm:59", System.Globalization.CultureInfo.InvariantCulture)
+                                        If str時間起始 > strTenEnd Then Exit For
+                                        If str時間終止 >= strTenEnd Then
+                                            str時間終止 = strTenEnd
+                                        End If
                                         TL2.Text = fw(String.Format("讀取【{0}】資料中，請稍後‧‧‧", strSelectWH)) & str時間起始 & " ~ " & str時間終止
                                         Application.DoEvents()
                                         shopesp = client.GetOrdersByStatus(ShopeeSDK.Orders.OrderStatusEnum.READY_TO_SHIP, CDate(str時間起始), CDate(str時間終止), 100, 0)
@@ -374,7 +383,9 @@ Partial Public Class frmCustOrderInput_API_V2
 
                                                 Next
                                             End If
-
+                                        Else
+                                            Err.Description = shopesp.error
+                                            Err.Raise(1)
                                         End If
 
                                     Next
@@ -395,7 +406,9 @@ Partial Public Class frmCustOrderInput_API_V2
 
                                     Next
                                 End If
-
+                            Else
+                                Err.Description = shopesp.error
+                                Err.Raise(1)
                             End If
                         Next
                     Else
