@@ -52,6 +52,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             CheckDetailData(gvOrder.CurrentRow.Index, False, False)
                         End If
                     Catch ex As Exception
+                        MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
 
                     End Try
                 Case dtPCol組合商品
@@ -173,13 +174,13 @@ Partial Public Class frmCustOrderInput_API_V2
     '===================================================
     '說明:將賣場上的商品加總
     Private Sub RestMaoney()
-        ' Quantities and unit prices are summed separately. For example, rows (2, 100) and (3, 50)
-        ' give 5 and 150. Rows with an empty code are skipped.
+        ' Quantities are summed, and each row's quantity times unit price is added to the amount.
+        ' For example, rows (2, 100) and (3, 50) give 5 and 350. Rows with an empty code are skipped.
         Dim money As Decimal = 0, pro As Decimal = 0
         For Each dRowP As DataRow In dtP.Rows
             If dRowP("商品代碼") & "" <> "" Then
                 pro = pro + dRowP("商品數量")
-                money = money + dRowP("商品單價")
+                money = money + dRowP("商品數量") * dRowP("商品單價")
             End If
         Next
         Labelpro.Text = pro
