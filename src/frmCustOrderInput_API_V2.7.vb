@@ -391,6 +391,7 @@ Partial Public Class frmCustOrderInput_API_V2
                 dtO.Clear()
                 dtO = dtOrderTmp.DefaultView.ToTable()
                 Dim strNow As String
+                Dim nDone As Integer = 0
                 Dim dtnow As DateTime = Date.Now
                 ' InvariantCulture keeps "/" as the separator. A culture-specific date separator
                 ' would otherwise replace it.
@@ -759,6 +760,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             If Fun_Days.Trim(TxtC51.Text) <> "" Then vMsgX = vMsgX & String.Format(",訂購人電話:{0}", Fun_Days.Trim(TxtC51.Text))
 
                             sb.AppendLine("訂單單號:" & ttA01 & " " & vMsgX)
+                            nDone += 1
                         Catch ex As Exception
                             AdoConn1.objCmd.Transaction.Rollback()
                             Err.Description = Err.Description
@@ -784,17 +786,14 @@ Partial Public Class frmCustOrderInput_API_V2
 
                     If WFlag.Trim.Substring(0, 1) = "A" Then
                         If CheckAuto.Checked = False Then
-                            Fun_Days.MsgBox_fw("匯入成功，共產生" & dtO.Rows.Count.ToString & "張" & vA & "，您可使用【查詢】找到您所匯入的資料。")
+                            Fun_Days.MsgBox_fw("匯入成功，共產生" & nDone.ToString & "張" & vA & "，您可使用【查詢】找到您所匯入的資料。")
                         End If
 
                         ' After a full import the preview is cleared. In ticked mode, rows left
                         ' after sub_DLDtill remain on screen.
                         btnClear_Click(btnAgain, System.EventArgs.Empty)
                     Else
-                        Dim C04 As String = ""
-                        dtO.DefaultView.RowFilter = "DL='V'"
-                        C04 = dtO.DefaultView.Count.ToString
-                        dtO.DefaultView.RowFilter = ""
+                        Dim C04 As String = nDone.ToString
                         sub_DLDtill()
 
                         dtO.DefaultView.RowFilter = "DL='V'"
