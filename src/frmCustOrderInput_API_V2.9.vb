@@ -49,7 +49,7 @@ Partial Public Class frmCustOrderInput_API_V2
             End If
             ' When the first rounding leaves zero, the price is worked out again at two decimals
             ' so a small amount is still kept.
-            If Fun_App.CDBL_X(bln單價) = 0 Then
+            If Fun_App.CDBL_X(bln單價) = 0 AndAlso bln數量 <> 0 Then
                 bln單價 = Fun_Days.RoundS(bln金額 / bln數量, 2)
             End If
 
