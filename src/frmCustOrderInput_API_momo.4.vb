@@ -191,7 +191,7 @@ Partial Public Class frmCustOrderInput_API_momo
     Private Sub gvOrder_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles gvOrder.CellClick
         ' Clicking the DL column toggles the "V" delete mark. Marked rows are drawn in navy and
         ' unmarked rows in black.
-        If e.ColumnIndex = dtOColDL Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = dtOColDL Then
             If dtO.Rows(e.RowIndex).Item("DL") = "V" Then
                 dtO.Rows(e.RowIndex).Item("DL") = ""
                 gvOrder.Rows(e.RowIndex).DefaultCellStyle.ForeColor = Color.Black
