@@ -56,7 +56,7 @@ Partial Public Class frmCustOrderInput_API_momo
                     End If
 
                 Catch ex As Exception
-
+                    MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
                 End Try
 
             Case dtPCol組合商品
@@ -94,7 +94,7 @@ Partial Public Class frmCustOrderInput_API_momo
                         CheckDetailData(gvOrder.CurrentRow.Index, False)
                     End If
                 Catch ex As Exception
-
+                    MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
                 End Try
 
         End Select
