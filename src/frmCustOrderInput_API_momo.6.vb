@@ -64,10 +64,9 @@ Partial Public Class frmCustOrderInput_API_momo
         Dim i As Integer
         o1 = dtO.Rows.Count
         For i = 0 To dtP.Rows.Count - 1
-            ' An empty or DBNull cell gives an empty string, and converting it throws a
-            ' FormatException.
-            p1 += Convert.ToDouble(dtP.Rows(i)("商品數量").ToString)
-            s1 += Convert.ToDouble(dtP.Rows(i)("商品數量").ToString) * Convert.ToDouble(dtP.Rows(i)("商品單價").ToString)
+            ' An empty or DBNull cell counts as 0.
+            p1 += CDBL_X(dtP.Rows(i)("商品數量"))
+            s1 += CDBL_X(dtP.Rows(i)("商品數量")) * CDBL_X(dtP.Rows(i)("商品單價"))
         Next
 
         For i = 0 To dtS.Rows.Count - 1
