@@ -127,7 +127,7 @@ Partial Public Class frmCustOrderInput_API_momo
                         objNew.str收件人手機號碼 = momoOrder_單據.receiverMobile
                         objNew.str收件人電話 = momoOrder_單據.receiverTel
                         objNew.str收件人郵遞區號 = momoOrder_單據.postNo
-                        objNew.str顧客備註1 = ""
+                        objNew.str顧客備註1 = momoOrder_單據.msg
                         Dim strPSS As String = "" '賣家備註
                         Dim strPS2 As String = "" '寄件備註
                         objNew.str收件人地址 = momoOrder_單據.receiverAddr
