@@ -110,7 +110,7 @@ Partial Public Class frmCustOrderInput_API_momo
                         myC.str收件人手機號碼 = momoOrder_訂單.receiverMobile
                         myC.str收件人電話 = momoOrder_訂單.receiverTel
                         myC.str收件人郵遞區號 = momoOrder_訂單.postNo
-                        myC.str顧客備註1 = ""
+                        myC.str顧客備註1 = momoOrder_訂單.msg
 
                         Dim my物流備註1 As String = ""
                         Dim my物流備註2 As String = ""
