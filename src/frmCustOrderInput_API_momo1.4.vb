@@ -29,7 +29,7 @@ Partial Public Class frmCustOrderInput_API_momo1
     ''' unfiltered or the wrong order gets edited.
     ''' </summary>
     Private Sub gvOrder_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellContentClick
-        If gvOrder.RowCount > 0 AndAlso gvOrder.CurrentCell.RowIndex >= 0 Then
+        If gvOrder.RowCount > 0 AndAlso e.RowIndex >= 0 Then
             Dim Str As String = ""
             Dim errmsg As String = ""
             Dim dt As New DataTable
@@ -103,7 +103,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                         For I As Int32 = 0 To dtO.Rows.Count - 1
                             If Trim(dtO.Rows(I).Item(dt0Col來源付款方式已關聯)) = "點我設定" Then
                                 ' The first matching mapping is used when several exist.
-                                dt1.DefaultView.RowFilter = " KA01='" & Me.myInfileFlag & "' AND KA02='" & dtO.Rows(I).Item(dt0Col來源付款方式) & "'"
+                                dt1.DefaultView.RowFilter = " KA01='" & Me.myInfileFlag & "' AND KA02='" & Strings.Replace(dtO.Rows(I).Item(dt0Col來源付款方式) & "", "'", "''") & "'"
                                 dt = dt1.DefaultView.ToTable
                                 dt1.DefaultView.RowFilter = ""
                                 If dt.Rows.Count > 0 Then
@@ -143,7 +143,7 @@ Partial Public Class frmCustOrderInput_API_momo1
 
                         For I As Int32 = 0 To dtO.Rows.Count - 1
                             If Trim(dtO.Rows(I).Item(dt0Col來源貨運方式已關聯)) = "點我設定" Then
-                                dt1.DefaultView.RowFilter = " KA01='" & Me.myInfileFlag & "' AND KA02='" & dtO.Rows(I).Item(dt0Col來源貨運方式) & "'"
+                                dt1.DefaultView.RowFilter = " KA01='" & Me.myInfileFlag & "' AND KA02='" & Strings.Replace(dtO.Rows(I).Item(dt0Col來源貨運方式) & "", "'", "''") & "'"
                                 dt = dt1.DefaultView.ToTable
                                 dt1.DefaultView.RowFilter = ""
                                 If dt.Rows.Count > 0 Then
@@ -182,7 +182,7 @@ Partial Public Class frmCustOrderInput_API_momo1
     Private Sub gvOrder_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellClick
         ' Toggles the "V" mark and row colour; the click then still reloads the product lines
         ' below.
-        If e.ColumnIndex = dtOColDL Then
+        If e.ColumnIndex = dtOColDL AndAlso e.RowIndex >= 0 Then
             If dtO.Rows(e.RowIndex).Item("DL") = "V" Then
                 dtO.Rows(e.RowIndex).Item("DL") = ""
                 gvOrder.Rows(e.RowIndex).DefaultCellStyle.ForeColor = System.Drawing.Color.Black
@@ -232,10 +232,10 @@ Partial Public Class frmCustOrderInput_API_momo1
             Select Case e.ColumnIndex
                 Case 0 '刪除
                     Try
-                        ' If removing the current row fails, the first row is removed instead.
+                        ' If removing the current row fails, the error is shown and no row is removed.
                         gvP.Rows.RemoveAt(gvP.CurrentRow.Index)
                     Catch ex As Exception
-                        gvP.Rows.RemoveAt(0)
+                        ShowMsg(Me, ex, Err, "", False)
                     End Try
                     ' Totals are recalculated after the removal, then the detail check runs with
                     ' the clicked row index.
