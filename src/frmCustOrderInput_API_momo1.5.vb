@@ -50,7 +50,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                             Call CheckDetailData(gvOrder.CurrentRow.Index, False)
                         End If
                     Catch ex As Exception
-
+                        MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
                     End Try
                 Case dtPCol組合商品
                     Try
@@ -81,7 +81,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                             Call CheckDetailData(gvOrder.CurrentRow.Index, False)
                         End If
                     Catch ex As Exception
-
+                        MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
                     End Try
             End Select
 
