@@ -181,6 +181,9 @@ Public Class frmCustOrderSet
 
     Private Sub DataGridView1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataGridView1.KeyPress
 
+        If DataGridView1.CurrentCell Is Nothing Then
+            Return
+        End If
         With DataGridView1
             Select Case DataGridView1.CurrentCell.ColumnIndex
                 Case ColC03
@@ -220,7 +223,7 @@ Public Class frmCustOrderSet
 
 
                 Dim EndCS = (From Rows1 In mydt1
-                             Where Rows1("C03").ToString.Trim <> "").GroupBy(Function(r) r("C03")).Where(Function(g) g.Count > 1)
+                             Where Rows1("C03").ToString.Trim <> "").GroupBy(Function(r) r("C03").ToString.Trim.ToUpper).Where(Function(g) g.Count > 1)
 
                 If EndCS.Count > 0 Then
                     Err.Description = "Excel欄位重覆"
