@@ -82,6 +82,7 @@ Public Class frmCustOrderSet4
 
         Dim myg As Graphics = Me.CreateGraphics
         Dim bolRtnA As Boolean = Fun_frmAuto.fun_comboAutoWith(myg, Me.ComboC12)
+        myg.Dispose()
         ' Runs after every list is filled, so the saved codes can match list items. The defaults
         ' below apply only where the stored value came back empty.
         subShowData()
@@ -274,13 +275,13 @@ Public Class frmCustOrderSet4
             ss.AppendLine(String.Format("and A02={0}", Fun_Days.SqlInsert(s商店ID, False)))
             Fun_Days.AdoConn1.objCmd.CommandText = ss.ToString
             Fun_Days.AdoConn1.objCmd.ExecuteNonQuery()
-            ' The values returned to the caller are set only after the UPDATE has run without an
-            ' exception.
+            Fun_Days.AdoConn1.objCmd.Transaction.Commit()
+            ' The values returned to the caller are set only after the UPDATE has been committed
+            ' without an exception.
             s是否開啟輔助 = ComboC11.SelectedValue
             s據點 = ComboC01.Text
             b更新成功 = True
             Fun_Days.MsgBox_fw("訂單輔助更新完成", MsgBoxStyle.OkOnly, "")
-            Fun_Days.AdoConn1.objCmd.Transaction.Commit()
         Catch ex As Exception
             Fun_Days.AdoConn1.objCmd.Transaction.Rollback()
             MsgBox(Err.Description)
