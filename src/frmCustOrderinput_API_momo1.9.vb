@@ -120,7 +120,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                         cls1.str收件人手機號碼 = momoOrderData_廠商.receiverMobile
                         cls1.str收件人電話 = momoOrderData_廠商.receiverTel
                         cls1.str收件人郵遞區號 = momoOrderData_廠商.postNo
-                        cls1.str顧客備註1 = ""
+                        cls1.str顧客備註1 = momoOrderData_廠商.msg
                         Dim str物流備註 As String = ""
                         Dim str物流備註1 As String = ""
 
