@@ -112,7 +112,7 @@ Partial Public Class frmItemAddshopee2_V2
 
             ' Any EZA01 value shared by two or more ticked rows is a duplicate within this batch.
             ' Those rows go into the same warning list as the database check below.
-            Dim dum1 = dt.AsEnumerable().GroupBy(Function(x) x.Item("EZA01")).Where(Function(x) x.Count > 1)
+            Dim dum1 = dt.AsEnumerable().Where(Function(x) Trim(x.Item("EZA01") & "") <> "").GroupBy(Function(x) x.Item("EZA01")).Where(Function(x) x.Count > 1)
 
             If dum1.Count > 0 Then
                 '顯示列表
@@ -266,7 +266,7 @@ Partial Public Class frmItemAddshopee2_V2
                             End If
 
                             '字串長度不可小於3
-                            If XnewItem.Trim.Length <= 3 Then
+                            If XnewItem.Trim.Length < 3 Then
                                 Err.Description = "自行輸入「" + XnewItem + "」不可編碼小於三碼。"
                                 Err.Raise(1)
                             End If
