@@ -232,10 +232,10 @@ Partial Public Class frmItemAddshopee2_V2
                             row2("item_id") = myitem.item_id
                             row2("item_sku") = myitem.item_sku
                             row2("item_name") = myitem_detail.name
-                            row2("variation_id") = "0"
-                            row2("variation_sku") = ""
-                            row2("variation_name") = ""
-                            row2("price") = myitem_detail.original_price
+                            row2("variation_id") = myvariation.variation_id
+                            row2("variation_sku") = myvariation.variation_sku
+                            row2("variation_name") = myvariation.name
+                            row2("price") = myvariation.original_price
                             Me.my_tbitem.Rows.Add(row2)
                             Call mydt2蝦皮API(my_dt, str廠商, l_shop_id)
 
