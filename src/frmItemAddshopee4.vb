@@ -863,7 +863,6 @@ Public Class frmItemAddshopee4
                 Dim irec_count As Integer = Fun_App.CINT_X(myqry.Count)
                 Dim ifetch_count As Integer = 0
 
-                ifetch_count += 1
                 AA03.Text = fw($"讀取【蝦皮線上狀態】資料中 {ifetch_count.ToString + "/" + irec_count.ToString} ...") : System.Windows.Forms.Application.DoEvents()
                 ' The flag goes True again whenever any response's error is Nothing or non-empty.
                 ' After the loop it is False only if every response came back with an empty error
