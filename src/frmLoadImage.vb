@@ -18,7 +18,8 @@ Public Class frmLoadImage
                 Dim bytes() As Byte = My.Computer.FileSystem.ReadAllBytes(cRFileImage)
                 Dim mstream As New System.IO.MemoryStream(bytes)
 
-                .Image = Image.FromStream(mstream)
+                Dim img As Image = Image.FromStream(mstream)
+                .Image = img
                 ' The +20 and +50 allow for the window frame. For example, a 1010x700 picture
                 ' needs 1030 wide, so it is stretched into 1024x768.
                 If .Image.Width + 20 > 1024 Or .Image.Height + 50 > 768 Then
@@ -34,6 +35,8 @@ Public Class frmLoadImage
                 End If
                 ' Modal: gHelp returns only after closing, and closing disposes this form.
                 Me.ShowDialog()
+                img.Dispose()
+                mstream.Dispose()
             End With
         Catch ex As Exception
             Fun_Days.MsgBox_fw("圖片讀取錯誤!!", MsgBoxStyle.OkOnly, "")
