@@ -798,8 +798,8 @@ Public Class frmShopeeItemEz_V2
                             dr_my("price") = amount.ToString
                             my_tbitem.Rows.Add(dr_my)
 
-                            ' ic04 comes back as the TBA171 A01 key of the mapping row, or empty
-                            ' when the write failed. It is appended quoted and comma-separated to
+                            ' ic04 comes back as the TBA171 A01 key of the mapping row; a failed
+                            ' write raises an error. It is appended quoted and comma-separated to
                             ' mystrA01_In.
                             mydt2蝦皮API(mydt_APIItem, ic04, iAPI_商店ID)
                             If mystrA01_In.Trim = "" Then
@@ -1047,8 +1047,11 @@ endsub:
 
         Dim strA01 As String = ""
 
-        ' On failure strA01 stays empty, so ref平台商品碼 is returned empty.
-        Call up_平台資訊_API_ITEMAll(bydt_APIItem, "shopee", strEZA01, strEZA02, strEZC04N, strA01, ErrMsg, long平台帳號)
+        ' On failure the error message is raised to the caller.
+        If up_平台資訊_API_ITEMAll(bydt_APIItem, "shopee", strEZA01, strEZA02, strEZC04N, strA01, ErrMsg, long平台帳號) = False Then
+            Err.Description = ErrMsg
+            Err.Raise(1)
+        End If
         ref平台商品碼 = strA01
 
     End Sub
