@@ -48,7 +48,7 @@ Public Class sHelpSEL
                             Case "L"
                                 .Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             Case "R"
-                                .Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.BottomRight
+                                .Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                             Case "C"
                                 .Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                             Case Else
@@ -64,7 +64,7 @@ Public Class sHelpSEL
                     End If
                 Next
                 If nCol = 1 Then
-                    .Columns(0).Width = DataGridView1.Width - 50
+                    .Columns(Array.IndexOf(myVisible, True)).Width = DataGridView1.Width - 50
                 End If
                 fw_gridhand(DataGridView1)
             End With
