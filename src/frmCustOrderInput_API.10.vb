@@ -129,7 +129,9 @@ Partial Public Class frmCustOrderInput_API
 
                                                 Next
                                             End If
-
+                                        Else
+                                            Err.Description = shopesp.msg
+                                            Err.Raise(1)
                                         End If
 
                                     Next
@@ -150,7 +152,9 @@ Partial Public Class frmCustOrderInput_API
 
                                     Next
                                 End If
-
+                            Else
+                                Err.Description = shopesp.msg
+                                Err.Raise(1)
                             End If
                         Next
                     Else
