@@ -225,7 +225,7 @@ Partial Public Class frmCustOrderInput_API
                 ' remaining product rows.
                 RestMaoney()
 
-                Call CheckDetailData(e.RowIndex, False)
+                If gvOrder.CurrentRow IsNot Nothing Then Call CheckDetailData(gvOrder.CurrentRow.Index, False)
 
             Case dtPCol蝦皮商品名稱
                 Dim url As String = "https://seller.shopee.tw/portal/product/"

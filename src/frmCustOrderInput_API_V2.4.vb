@@ -133,7 +133,7 @@ Partial Public Class frmCustOrderInput_API_V2
                                 ' The filter runs against the in-memory copy, so one query serves
                                 ' every row; it is cleared afterwards so the view is left
                                 ' unfiltered.
-                                dtx1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & dtO.Rows(i).Item(dt0Col來源付款方式) & "'"
+                                dtx1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(dtO.Rows(i).Item(dt0Col來源付款方式) & "", "'", "''") & "'"
                                 dtxTemp1 = dtx1.DefaultView.ToTable
                                 dtx1.DefaultView.RowFilter = ""
                                 If dtxTemp1.Rows.Count > 0 Then
@@ -175,7 +175,7 @@ Partial Public Class frmCustOrderInput_API_V2
                         Dim i As Integer
                         For i = 0 To dtO.Rows.Count - 1
                             If Fun_Days.Trim(dtO.Rows(i).Item(dt0Col來源貨運方式已關聯)) = "點我設定" Then
-                                dtx1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & dtO.Rows(i).Item(dt0Col來源貨運方式) & "'"
+                                dtx1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(dtO.Rows(i).Item(dt0Col來源貨運方式) & "", "'", "''") & "'"
                                 dtxTemp1 = dtx1.DefaultView.ToTable
                                 dtx1.DefaultView.RowFilter = ""
                                 If dtxTemp1.Rows.Count > 0 Then
@@ -219,7 +219,7 @@ Partial Public Class frmCustOrderInput_API_V2
     End Sub
 
     Private Sub gvOrder_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellClick
-        If e.ColumnIndex = dtOColDL Then
+        If e.ColumnIndex = dtOColDL AndAlso e.RowIndex >= 0 Then
             ' DL toggles between "V" and an empty string, and navy text marks the flagged rows.
             If dtO.Rows(e.RowIndex)("DL") = "V" Then
                 dtO.Rows(e.RowIndex)("DL") = ""
@@ -273,13 +273,14 @@ Partial Public Class frmCustOrderInput_API_V2
                 Try
                     gvP.Rows.RemoveAt(gvP.CurrentRow.Index)
                 Catch ex As Exception
-                    gvP.Rows.RemoveAt(0)
+                    Call Fun_Days.ShowMsg(Me, ex, Err, "", False)
+                    Exit Sub
                 End Try
 
                 ' Totals are recomputed after the removal and before the detail check, so the
                 ' check sees the reduced order.
                 Call RestMaoney()
-                Call CheckDetailData(e.RowIndex, False, False)
+                If gvOrder.CurrentRow IsNot Nothing Then Call CheckDetailData(gvOrder.CurrentRow.Index, False, False)
 
                 Exit Sub
             Case dtPCol蝦皮商品名稱

@@ -25,7 +25,7 @@ Partial Public Class frmCustOrderInput_API_momo
     ''' </summary>
     Private Sub gvOrder_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvOrder.CellContentClick
         If gvOrder.RowCount > 0 Then
-            If gvOrder.CurrentCell.RowIndex < 0 Then Exit Sub
+            If e.RowIndex < 0 Then Exit Sub
             Dim Msgstr1, MsgStr As String
             Msgstr1 = "": MsgStr = ""
 
@@ -242,12 +242,12 @@ Partial Public Class frmCustOrderInput_API_momo
                     Try
                         gvP.Rows.RemoveAt(gvP.CurrentRow.Index)
                     Catch ex As Exception
-                        gvP.Rows.RemoveAt(0)
+                        ShowMsg(Me, ex, Err, "", False)
                     End Try
                     ' These calls run after the removal, so they only see the product lines that
                     ' remain.
                     RestMaoney()
-                    CheckDetailData(e.RowIndex, False)
+                    If gvOrder.CurrentRow IsNot Nothing Then CheckDetailData(gvOrder.CurrentRow.Index, False)
                 Case dtPCol蝦皮商品名稱
                     Dim url As String = "https://seller.shopee.tw/portal/product/"
                     ' The product code is trimmed and followed by "/" to form the product page

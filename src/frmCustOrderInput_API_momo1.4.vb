@@ -237,10 +237,10 @@ Partial Public Class frmCustOrderInput_API_momo1
                     Catch ex As Exception
                         ShowMsg(Me, ex, Err, "", False)
                     End Try
-                    ' Totals are recalculated after the removal, then the detail check runs with
-                    ' the clicked row index.
+                    ' Totals are recalculated after the removal, then the detail check runs on
+                    ' the current order.
                     RestMaoney()
-                    CheckDetailData(e.RowIndex, False)
+                    If gvOrder.CurrentRow IsNot Nothing Then CheckDetailData(gvOrder.CurrentRow.Index, False)
                 Case dtPCol蝦皮商品名稱
                     Dim B2B_URL2 As String = "https://scm.momoshop.com.tw/manage/login.jsp"
 
