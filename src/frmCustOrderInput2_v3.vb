@@ -23,6 +23,7 @@ Partial Public Class frmCustOrderInput2
                         CheckDetailData()
                     End If
                 Catch ex As Exception
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
             Case dtPCol組合商品
                 Try
@@ -36,6 +37,7 @@ Partial Public Class frmCustOrderInput2
                         CheckDetailData()
                     End If
                 Catch ex As Exception
+                    ShowMsg(Me, ex, Err, "", False)
                 End Try
         End Select
     End Sub

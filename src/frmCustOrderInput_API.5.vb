@@ -41,6 +41,7 @@ Partial Public Class frmCustOrderInput_API
                     CheckDetailData(Me.gvOrder.CurrentRow.Index, False)
                 End If
             Catch ex As Exception
+                MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
             End Try
         ElseIf e.ColumnIndex = dtPCol組合商品 Then '組合商品
             Try
@@ -74,6 +75,7 @@ Partial Public Class frmCustOrderInput_API
                     CheckDetailData(Me.gvOrder.CurrentRow.Index, False)
                 End If
             Catch ex As Exception
+                MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
             End Try
         End If
     End Sub

@@ -85,7 +85,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             CheckDetailData(gvOrder.CurrentRow.Index, False, False)
                         End If
                     Catch ex As Exception
-
+                        MsgBox_fw(ex.Message, MsgBoxStyle.OkOnly, "")
                     End Try
             End Select
         End If

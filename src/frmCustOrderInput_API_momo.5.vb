@@ -188,8 +188,8 @@ Partial Public Class frmCustOrderInput_API_momo
     End Sub
 
     ''' <summary>
-    ''' Unit prices are summed without being multiplied by quantity. For example, rows (2, 100) and
-    ''' (1, 50) give 3 items and 150.
+    ''' Quantities are summed, and each row adds quantity times unit price. For example, rows
+    ''' (2, 100) and (1, 50) give 3 items and 250.
     ''' </summary>
     Private Sub RestMaoney()
         Dim Moneys As Decimal = 0
@@ -197,7 +197,7 @@ Partial Public Class frmCustOrderInput_API_momo
         For Each rR As System.Data.DataRow In dtP.Rows
             If rR("商品代碼") & "" <> "" Then
                 Pros += rR("商品數量")
-                Moneys += rR("商品單價")
+                Moneys += rR("商品數量") * rR("商品單價")
             End If
         Next
         Labelpro.Text = Pros

@@ -167,12 +167,12 @@ Partial Public Class frmCustOrderInput_API_momo1
         Dim m As New Decimal(0)
         Dim pr As New Decimal(0)
         Dim row As DataRow
-        ' Quantities and unit prices are summed separately, not multiplied; 2 units at 100 plus 3
-        ' at 50 gives 5 and 150.
+        ' Quantities are summed, and each row adds quantity times unit price; 2 units at 100 plus
+        ' 3 at 50 gives 5 and 350.
         For Each row In dtP.Rows
             If (row("商品代碼") & "") <> "" Then
                 pr = pr + row("商品數量")
-                m = m + row("商品單價")
+                m = m + row("商品數量") * row("商品單價")
             End If
         Next
         Labelpro.Text = pr '這是商品數量

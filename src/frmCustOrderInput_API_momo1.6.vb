@@ -52,8 +52,8 @@ Partial Public Class frmCustOrderInput_API_momo1
         o1 = dtO.Rows.Count
 
         For i = 0 To dtP.Rows.Count - 1
-            p1 += Convert.ToDouble(dtP.Rows(i).Item("商品數量").ToString)
-            s1 += Convert.ToDouble(dtP.Rows(i).Item("商品數量").ToString) * Convert.ToDouble(dtP.Rows(i).Item("商品單價").ToString)
+            p1 += CDBL_X(dtP.Rows(i).Item("商品數量"))
+            s1 += CDBL_X(dtP.Rows(i).Item("商品數量")) * CDBL_X(dtP.Rows(i).Item("商品單價"))
         Next
 
         For i = 0 To dtS.Rows.Count - 1
