@@ -276,7 +276,7 @@ Partial Public Class frmCustOrderInput_API
                                     MyOrder.str系統備註 = Fun_Days.Trim(Strings.Left(strMyDelimitersAPI, 200))
                                     '//=======================================================================
                                     '//找出TBA104的資料 for  myInfileFlag :物流商名  A01 :貨運方式
-                                    myTB104Flag1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & MyOrder.str來源貨運方式 & "'"
+                                    myTB104Flag1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(MyOrder.str來源貨運方式, "'", "''") & "'"
                                     Dim dv3 As DataView = myTB104Flag1.DefaultView
                                     myTbAC_Flag封裝 = dv3.ToTable
                                     myTB104Flag1.DefaultView.RowFilter = ""
@@ -295,7 +295,7 @@ Partial Public Class frmCustOrderInput_API
                                     '//=================================================================================================
                                     '//=======================================================================
                                     '//找出TBA138的資料 for  myInfileFlag :物流商名  A02 :付款方式编号
-                                    myTb_TBA138.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & MyOrder.str來源付款方式 & "'"
+                                    myTb_TBA138.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(MyOrder.str來源付款方式, "'", "''") & "'"
                                     Dim dv6 As DataView = myTb_TBA138.DefaultView
                                     myTbAC_Flag封裝 = dv6.ToTable
                                     myTb_TBA138.DefaultView.RowFilter = ""

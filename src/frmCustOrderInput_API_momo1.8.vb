@@ -134,7 +134,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                         ' "點我設定" for the user to pick one. No row at all means pri_add_貨運 creates
                         ' one. The filter is cleared right after because dt貨運方式 is shared by every
                         ' order in the loop.
-                        dt貨運方式.DefaultView.RowFilter = " KA01='" + myInfileFlag + "' AND KA02='" & oClass.str來源貨運方式 & "'"
+                        dt貨運方式.DefaultView.RowFilter = " KA01='" + myInfileFlag + "' AND KA02='" & Replace(oClass.str來源貨運方式, "'", "''") & "'"
                         mydt = dt貨運方式.DefaultView.ToTable
                         dt貨運方式.DefaultView.RowFilter = ""
                         If mydt.Rows.Count > 0 Then
