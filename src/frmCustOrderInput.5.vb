@@ -239,11 +239,10 @@ Partial Public Class frmCustOrderInput
                         ' The three address parts are joined with no separator.
                         strCX19 = strCX16 + strCX17 + strCX18
 
-                        ' Only these exact sequences are removed; a lone CR or a lone LF stays
-                        ' in the address.
+                        ' CR+LF, tabs and any lone CR or LF are removed from the address.
                         strCX19 = Replace(strCX19, vbCrLf, "")
                         strCX19 = Replace(strCX19, vbTab, "")
-                        strCX19 = Replace(strCX19, vbLf & vbCr, "")
+                        strCX19 = Replace(Replace(strCX19, vbLf, ""), vbCr, "")
 
                         ' For buyer and recipient alike: mobile first, then phone, then
                         ' pub_處理手機空白 with the phone before the mobile.

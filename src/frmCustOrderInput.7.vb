@@ -123,11 +123,10 @@ Partial Public Class frmCustOrderInput
                         myT2 = Trim(.Range(sH & intRowY).Value & "") '郵遞區號
                         myT7 = Trim(.Range(sI & intRowY).Value & "") '收件地址
                         myT7 = Trim(.Range(sI & intRowY).Value & "")
-                        ' Only CR+LF, tabs and LF+CR pairs are removed. A lone LF or CR stays in
-                        ' the address.
+                        ' CR+LF, tabs and any lone LF or CR are removed from the address.
                         myT7 = Replace(myT7, vbCrLf, "")
                         myT7 = Replace(myT7, vbTab, "")
-                        myT7 = Replace(myT7, vbLf & vbCr, "")
+                        myT7 = Replace(Replace(myT7, vbLf, ""), vbCr, "")
                         myT4 = Trim(.Range(aZ & intRowY).Value & "").Replace("'", "") '貨運單號
                         myT5 = Trim(.Range(bZ & intRowY).Value & "").Replace("'", "") '平台單號
                         Dim myTW, myTP As String
@@ -203,7 +202,7 @@ Partial Public Class frmCustOrderInput
 
                         myT7 = Replace(myT7, vbCrLf, "")
                         myT7 = Replace(myT7, vbTab, "")
-                        myT7 = Replace(myT7, vbLf & vbCr, "")
+                        myT7 = Replace(Replace(myT7, vbLf, ""), vbCr, "")
 
                         ' Orderer phones are processed before recipient phones, and mobile before
                         ' landline, within each pair.
@@ -268,7 +267,7 @@ Partial Public Class frmCustOrderInput
                                     '訂購日期
                                     If Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Length <> 10 Then
                                         c = c & "訂購日期請輸入正確日期格式!!　"
-                                    ElseIf Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Substring(4, 1) <> "/" Or Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Substring(7, 1) <> "/" Then
+                                    ElseIf Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(4, 1) <> "/" Or Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(7, 1) <> "/" Then
                                         c = c & "訂購日期請輸入正確日期格式!!　"
                                     End If
                                 End If

@@ -126,11 +126,10 @@ Partial Public Class frmCustOrderInput
                         setH5_D10_txt = Trim(.Range(sH & intRowY).Value & "")
                         setI5_txt = Trim(.Range(sI & intRowY).Value & "")
                         setI5_txt = Trim(.Range(sI & intRowY).Value & "")
-                        ' Removes CR+LF pairs, tabs and LF+CR pairs from the address; a lone CR or
-                        ' LF stays.
+                        ' Removes CR+LF pairs, tabs and any lone CR or LF from the address.
                         setI5_txt = Replace(setI5_txt, vbCrLf, "")
                         setI5_txt = Replace(setI5_txt, vbTab, "")
-                        setI5_txt = Replace(setI5_txt, vbLf & vbCr, "")
+                        setI5_txt = Replace(Replace(setI5_txt, vbLf, ""), vbCr, "")
                         txt出貨單號 = Trim(.Range(aZ & intRowY).Value & "").Replace("'", "")
                         txtPlatform = Trim(.Range(bZ & intRowY).Value & "").Replace("'", "")
                         ' Stored as the text of the converted number after removing apostrophes.
@@ -138,7 +137,7 @@ Partial Public Class frmCustOrderInput
 
                         setI5_txt = Replace(setI5_txt, vbCrLf, "")
                         setI5_txt = Replace(setI5_txt, vbTab, "")
-                        setI5_txt = Replace(setI5_txt, vbLf & vbCr, "")
+                        setI5_txt = Replace(Replace(setI5_txt, vbLf, ""), vbCr, "")
 
                         pub_處理手機號碼(setC5_D10_txt)
                         pub_處理電話號碼(setD5_D10_txt)
@@ -180,15 +179,13 @@ Partial Public Class frmCustOrderInput
                             If blnNew Then
                                 '2.1檢查訂購日期:
                                 If IsDate(.Range(sA & intRowY).Value & "") Then
-                                    ' In a custom format, "/" stands for the current culture's
-                                    ' date separator. These length and slash checks therefore
-                                    ' reject a valid order date when Windows uses another
-                                    ' separator.
+                                    ' InvariantCulture keeps "/" as the separator, so the checks
+                                    ' do not depend on the current culture.
                                     If Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Length <> 10 Then
                                         strMsgErr = strMsgErr & "訂購日期請輸入正確日期格式!!　"
                                     Else
-                                        If Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Substring(4, 1) <> "/" Or
-                                       Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd").Substring(7, 1) <> "/" Then
+                                        If Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(4, 1) <> "/" Or
+                                       Convert.ToDateTime(Trim(.Range(sA & intRowY).Value & "")).ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture).Substring(7, 1) <> "/" Then
                                             strMsgErr = strMsgErr & "訂購日期請輸入正確日期格式!!　"
                                         End If
                                     End If
