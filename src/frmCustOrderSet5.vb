@@ -143,10 +143,10 @@ Public Class frmCustOrderSet5
             sql.AppendLine(String.Format("and A02={0}", SqlInsert(s商店ID, False)))
 
             AdoConn1.objCmd.CommandText = sql.ToString() : AdoConn1.objCmd.ExecuteNonQuery()
+            AdoConn1.objCmd.Transaction.Commit() 'Commit Transaction
             s是否開啟輔助 = ComboC19.SelectedValue : s據點 = ComboC20.Text : b更新成功 = True
             MsgBox_fw("庫存輔助更新完成", MsgBoxStyle.OkOnly, "")
 
-            AdoConn1.objCmd.Transaction.Commit() 'Commit Transaction
         Catch ex As Exception
             AdoConn1.objCmd.Transaction.Rollback()
             MsgBox(Err.Description)
