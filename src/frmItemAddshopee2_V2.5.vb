@@ -503,7 +503,10 @@ Partial Public Class frmItemAddshopee2_V2
 
     '------
     Dim ref平台商品碼18 As String = ""
-    up_平台資訊_API_ITEMAll(bydt_APIItem, "shopee", strA171, strB171, strC171, ref平台商品碼18, myErr, long平台帳號)
+    If up_平台資訊_API_ITEMAll(bydt_APIItem, "shopee", strA171, strB171, strC171, ref平台商品碼18, myErr, long平台帳號) = False Then
+      Err.Description = myErr
+      Err.Raise(1)
+    End If
     ref平台商品碼 = ref平台商品碼18
 
   End Sub
