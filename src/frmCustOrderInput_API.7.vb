@@ -204,7 +204,7 @@ myExit:
             End If
             If wk訂單單號.Trim.Substring(0, 1) = "A" Then
                 For idata = 0 To dtP.Rows.Count - 1
-                    dt.DefaultView.RowFilter = "A01='" + dtP.Rows.Item(idata).Item("商品代碼") + "'"
+                    dt.DefaultView.RowFilter = "A01='" + Replace(dtP.Rows.Item(idata).Item("商品代碼") & "", "'", "''") + "'"
                     ' A missing product code stops the whole run before any document is written.
                     If dt.DefaultView.Count <= 0 Then
                         dt.DefaultView.RowFilter = ""
@@ -236,7 +236,7 @@ myExit:
                     If Trim(dtO.Rows.Item(idata).Item("DL") & "") = "V" Then
                         dtP.DefaultView.RowFilter = "編號=" & "'" & dtO.Rows.Item(idata).Item("編號") & "" & "'"
                         For idata2 = 0 To dtP.DefaultView.ToTable.Rows.Count - 1
-                            dt.DefaultView.RowFilter = "A01='" + dtP.DefaultView.ToTable.Rows.Item(idata2).Item("商品代碼") + "'"
+                            dt.DefaultView.RowFilter = "A01='" + Replace(dtP.DefaultView.ToTable.Rows.Item(idata2).Item("商品代碼") & "", "'", "''") + "'"
                             If dt.DefaultView.Count <= 0 Then
                                 dt.DefaultView.RowFilter = ""
                                 If CheckAuto.Checked = False Then
@@ -604,7 +604,7 @@ myExit:
                             drx.Item("C25") = 0
                             ' A product missing from dtx gets an empty free flag rather than
                             ' failing.
-                            dtx.DefaultView.RowFilter = "A01=" & "'" & dtP.DefaultView.ToTable.Rows.Item(idata2).Item("商品代碼").ToString.Trim & "'"
+                            dtx.DefaultView.RowFilter = "A01=" & "'" & Replace(dtP.DefaultView.ToTable.Rows.Item(idata2).Item("商品代碼").ToString.Trim, "'", "''") & "'"
                             If dtx.DefaultView.Count > 0 Then
                                 drx.Item("free") = dtx.DefaultView.ToTable.Rows.Item(0).Item("free") & ""
                             Else

@@ -221,7 +221,7 @@ Partial Public Class frmCustOrderInput_API_V2
             ''再判斷組合商品
             If WFlag.Trim.Substring(0, 1) = "A" Then
                 For J = 0 To dtP.Rows.Count - 1
-                    dt.DefaultView.RowFilter = "A01='" + dtP.Rows.Item(J).Item("商品代碼") + "'"
+                    dt.DefaultView.RowFilter = "A01='" + Replace(dtP.Rows.Item(J).Item("商品代碼") & "", "'", "''") + "'"
                     If dt.DefaultView.Count <= 0 Then
                         dt.DefaultView.RowFilter = ""
                         If CheckAuto.Checked = False Then
@@ -253,7 +253,7 @@ Partial Public Class frmCustOrderInput_API_V2
                     If Fun_Days.Trim(dtO.Rows.Item(J).Item("DL") & "") = "V" Then
                         dtP.DefaultView.RowFilter = "編號='" & dtO.Rows.Item(J).Item("編號") & "" & "'"
                         For K = 0 To dtP.DefaultView.ToTable.Rows.Count - 1
-                            dt.DefaultView.RowFilter = "A01='" + dtP.DefaultView.ToTable.Rows.Item(K).Item("商品代碼") + "'"
+                            dt.DefaultView.RowFilter = "A01='" + Replace(dtP.DefaultView.ToTable.Rows.Item(K).Item("商品代碼") & "", "'", "''") + "'"
                             If dt.DefaultView.Count <= 0 Then
                                 dt.DefaultView.RowFilter = ""
                                 If CheckAuto.Checked = False Then
@@ -560,7 +560,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             ntxRow1.Item("C25") = 0
                             ''來判斷贈品
                             ''商品品號
-                            dtFree.DefaultView.RowFilter = "A01=" & "'" & dtP.DefaultView.ToTable.Rows.Item(I).Item("商品代碼").ToString.Trim & "'"
+                            dtFree.DefaultView.RowFilter = "A01=" & "'" & Replace(dtP.DefaultView.ToTable.Rows.Item(I).Item("商品代碼").ToString.Trim, "'", "''") & "'"
                             If dtFree.DefaultView.Count > 0 Then
                                 ntxRow1.Item("free") = dtFree.DefaultView.ToTable.Rows.Item(0).Item("free") & ""
 

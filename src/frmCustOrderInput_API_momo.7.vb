@@ -176,7 +176,7 @@ Partial Public Class frmCustOrderInput_API_momo
             If G1010.Trim.Substring(0, 1) = "A" Then
                 For i As Integer = 0 To dtP.Rows.Count - 1
 
-                    dt201.DefaultView.RowFilter = "A01='" + dtP.Rows(i)("商品代碼") + "'"
+                    dt201.DefaultView.RowFilter = "A01='" + Replace(dtP.Rows(i)("商品代碼") & "", "'", "''") + "'"
                     ' A code missing from TBA011 stops the import before the transaction starts.
                     If dt201.DefaultView.Count <= 0 Then
                         dt201.DefaultView.RowFilter = ""
@@ -207,7 +207,7 @@ Partial Public Class frmCustOrderInput_API_momo
                         dtP.DefaultView.RowFilter = "編號='" & dtO.Rows(i)("編號") & "" & "'"
                         For a As Integer = 0 To dtP.DefaultView.ToTable.Rows.Count - 1
 
-                            dt201.DefaultView.RowFilter = "A01='" + dtP.DefaultView.ToTable.Rows(a)("商品代碼") + "'"
+                            dt201.DefaultView.RowFilter = "A01='" + Replace(dtP.DefaultView.ToTable.Rows(a)("商品代碼") & "", "'", "''") + "'"
                             If dt201.DefaultView.Count <= 0 Then
                                 dt201.DefaultView.RowFilter = ""
                                 If CheckAuto.Checked = False Then
@@ -654,7 +654,7 @@ Partial Public Class frmCustOrderInput_API_momo
 
                             ' The "free" value is looked up per product. It is blank when the code
                             ' is not in dt20.
-                            dt20.DefaultView.RowFilter = "A01=" & "'" & dtP.DefaultView.ToTable.Rows(a)("商品代碼").ToString.Trim & "'"
+                            dt20.DefaultView.RowFilter = "A01=" & "'" & Replace(dtP.DefaultView.ToTable.Rows(a)("商品代碼").ToString.Trim, "'", "''") & "'"
                             If dt20.DefaultView.Count > 0 Then
                                 drs("free") = dt20.DefaultView.ToTable.Rows(0)("free") & ""
                             Else

@@ -192,7 +192,7 @@ Partial Public Class frmCustOrderInput_API_momo1
             ' auto mode reports it in TL3err instead of a message box.
             If Upfile.Trim.Substring(0, 1) = "A" Then
                 For ia As Integer = 0 To dtP.Rows.Count - 1
-                    dt2.DefaultView.RowFilter = "A01='" + dtP.Rows(ia).Item("" & "商品代碼" & "") + "'"
+                    dt2.DefaultView.RowFilter = "A01='" + Replace(dtP.Rows(ia).Item("" & "商品代碼" & "") & "", "'", "''") + "'"
                     If dt2.DefaultView.Count <= 0 Then
                         dt2.DefaultView.RowFilter = ""
                         If CheckAuto.Checked = False Then
@@ -220,7 +220,7 @@ Partial Public Class frmCustOrderInput_API_momo1
                         dtP.DefaultView.RowFilter = "" & "編號" & "='" & dtO.Rows(ia).Item("" & "編號" & "") & "" & "'"
                         For ja As Integer = 0 To dtP.DefaultView.ToTable.Rows.Count - 1
 
-                            dt2.DefaultView.RowFilter = "A01='" + dtP.DefaultView.ToTable.Rows(ja).Item("" & "商品代碼" & "") + "'"
+                            dt2.DefaultView.RowFilter = "A01='" + Replace(dtP.DefaultView.ToTable.Rows(ja).Item("" & "商品代碼" & "") & "", "'", "''") + "'"
                             If dt2.DefaultView.Count <= 0 Then
                                 dt2.DefaultView.RowFilter = ""
                                 If CheckAuto.Checked = False Then
@@ -612,7 +612,7 @@ Partial Public Class frmCustOrderInput_API_momo1
 
                             ' free comes from TBA011.C59 for the code; a code not found gets an
                             ' empty string.
-                            qServicelist.DefaultView.RowFilter = "A01='" & dtP.DefaultView.ToTable.Rows(j).Item("" & "商品代碼" & "").ToString.Trim & "'"
+                            qServicelist.DefaultView.RowFilter = "A01='" & Replace(dtP.DefaultView.ToTable.Rows(j).Item("" & "商品代碼" & "").ToString.Trim, "'", "''") & "'"
                             If qServicelist.DefaultView.Count > 0 Then
                                 MyRows.Item("free") = qServicelist.DefaultView.ToTable.Rows(0).Item("free") & ""
                             Else
