@@ -359,9 +359,8 @@ Partial Module Fun_App2
                 ' Each trailing comment names the column it fills.
                 sqlstr = " insert into TBB009L (A01,A02,C01,C02,C03,C04,C05,C10,C11,C12,C13,C14,C15,C23,C24,C25,C26,C27,C30,C31,C32,C33,C34,C35,C36,C37,C38,C39,C40,C41,C42,C43,C44,C45,C46,C47,C48,C49,C50,C51,C52,C53,C54,C55,C56,C57,C58,C59,C60,C61,C62,C63,C64,C65,C66,C67,C68,C69,C70,C71,C72,C73,C74,C75,C76,C77,C78,C79,C80,C81,C82,C83,C84,C85,C86,C87,C88,C89,C90,C91,C92,C93) values ("
                 sqlstr &= SqlInsert(cNo, False) & ","                'A01
-                ' A02 is PubstrSalon here, not the form's ComboA02 value. C01 is written empty
-                ' and the customer code goes to C53 instead.
-                sqlstr &= SqlInsert(PubstrSalon, False) & ","        'A02
+                ' C01 is written empty and the customer code goes to C53 instead.
+                sqlstr &= SqlInsert(strA02, False) & ","        'A02
                 sqlstr &= SqlInsert("", False) & ","                 'C01
                 sqlstr &= SqlInsert("", False) & ","                 'C02
                 sqlstr &= SqlInsert(strC03, False) & ","             'C03
