@@ -349,7 +349,7 @@ Partial Public Class frmCustOrderInput
                                             ' it, so no columns from the first query are left
                                             ' over.
                                             mydt2.Reset()
-                                            strCmd5 = " select b.A01,b.A02,c.C01,b.C01+' '+c.C01 as strFlag"
+                                            strCmd5 = " select b.A01,b.A02,rtrim(b.C01) as C01,b.C01+' '+c.C01 as strFlag"
                                             strCmd5 &= " from ((TBA137 as a "
                                             strCmd5 &= " inner join TBA104 as b  on a.C01=b.A02) "
                                             strCmd5 &= " inner join TBA103 as c  on b.A01=c.A01)"

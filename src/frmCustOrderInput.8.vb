@@ -253,7 +253,7 @@ Partial Public Class frmCustOrderInput
                                             str明細 = Trim(myds1.Rows(0).Item("strFlag") & "")
                                         Else
                                             myds1.Reset()
-                                            strSQL = " select b.A01,b.A02,c.C01,b.C01+' '+c.C01 as strFlag"
+                                            strSQL = " select b.A01,b.A02,rtrim(b.C01) as C01,b.C01+' '+c.C01 as strFlag"
                                             strSQL = strSQL & " from ((TBA137 as a "
                                             strSQL = strSQL & " inner join TBA104 as b  on a.C01=b.A02) "
                                             strSQL = strSQL & " inner join TBA103 as c  on b.A01=c.A01)"

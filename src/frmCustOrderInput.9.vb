@@ -247,7 +247,7 @@ Partial Public Class frmCustOrderInput
                                         str付款方式名 = Trim(tmpDT.Rows(0).Item("strFlag") & "")
                                     Else
                                         tmpDT.Reset()
-                                        strSQL = " select b.A01,b.A02,c.C01,b.C01+' '+c.C01 as strFlag"
+                                        strSQL = " select b.A01,b.A02,rtrim(b.C01) as C01,b.C01+' '+c.C01 as strFlag"
                                         strSQL = strSQL & " from ((TBA137 as a "
                                         strSQL = strSQL & " inner join TBA104 as b " & _
                                             " on a.C01=b.A02) " & _
