@@ -306,12 +306,13 @@ Public Class LookupSettingsTests
     <Fact>
     Public Sub 自訂欄位順序_必填空白_欄位重覆_欄位格式錯誤不存檔()
         自訂欄位資料()
-        Dim m = 自訂欄位存檔({"A", "", "C"}, {"A", "A", ""}, {"A", "B1", ""})
-        Assert.Equal(4, m.Count)
+        Dim m = 自訂欄位存檔({"A", "", "C"}, {"A", "A", ""}, {"A", "B1", ""}, {"a", "A", ""})
+        Assert.Equal(5, m.Count)
         Assert.Contains("商品名稱 所對應的Excel欄位需填入資料", m(0))
         Assert.Contains("Excel欄位重覆", m(1))
         Assert.Contains("A~ZZ", m(2))
-        Assert.Equal(",,", m(3))
+        Assert.Contains("Excel欄位重覆", m(3))
+        Assert.Equal(",,", m(4))
         執行("delete from TBA129 where A01='TESTTYPE'")
     End Sub
 

@@ -53,6 +53,9 @@ Public Class MomoOrderTests
                 Assert.Contains(f.gvOrder.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("收件地址").Value.ToString.StartsWith("7-ELEVEN 復北門市"))
                 Dim i As Integer = f.gvOrder.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("編號").Value = "20261201142207").Index
                 Assert.Equal("X", f.gvOrder.Rows(i).Cells("明細").Value)
+                '買家留言：宅配與超商訂單都帶到備註
+                Assert.Equal("送禮用，請勿附上發票", f.gvOrder.Rows(i).Cells("txtPS").Value)
+                Assert.Contains(f.gvOrder.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("txtPS").Value = "到店請簡訊通知")
                 Assert.True(f.btnAdd.Visible)
 
                 '點該訂單，在明細輸入 EzTooL 商品代碼

@@ -42,6 +42,7 @@ Public Class SharedLogicTests
         Assert.True(Fun_App7.fun_Other_商品出庫新增(Db, "OUT-1", "01", "2026/12/15", no, err), err)
         Dim a01 As String = Fun_Days.Fun_GetData(Db, "select A01 from TBB012 where C11='OUT-1'")
         Assert.StartsWith("20261215", a01)
+        Assert.Equal(a01, no)
         Fun_App7.sub_OtherInData(Db, a01, "2005", "訂金", "300", True)
         Fun_App7.sub_OtherInData(Db, a01, "2005", "訂金", "200")
         Fun_App7.sub_OtherMatherUpSum(Db, a01)
@@ -57,6 +58,7 @@ Public Class SharedLogicTests
     Public Sub 其他收入單日期錯誤不建立()
         Dim no As String = "", err As String = ""
         Assert.False(Fun_App7.fun_Other_商品出庫新增(Db, "OUT-2", "01", "2026/1/5", no, err))
+        Assert.Contains("費用日期錯誤", err)
         Assert.Equal("", Fun_Days.Fun_GetData(Db, "select A01 from TBB012 where C11='OUT-2'"))
     End Sub
 

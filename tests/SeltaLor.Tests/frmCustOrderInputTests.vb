@@ -283,6 +283,17 @@ Public Class frmCustOrderInputTests
     End Sub
 
     <Fact>
+    Public Sub friDay_規格數量空白的列算一個_存成訂單()
+        同單號兩列存成一張訂單("Friday", "FD001",
+            列("A", "訂單編號", "B", "訂購日期", "C", "收件人", "D", "收件人手機", "H", "商品編號", "I", "商品名稱", "J", "規格(數量)", "K", "金額(含稅)"),
+            列("A", "FD001", "B", 今天, "C", "鄭九", "D", "0988000009", "G", "台南市中西區1號", "H", "A0001", "I", "杯", "J", "藍(2)", "K", "180(含稅)"),
+            列("A", "FD001", "B", 今天, "C", "鄭九", "D", "0988000009", "G", "台南市中西區1號", "H", "A0001", "I", "杯", "K", "100(含稅)"))
+        Dim dt As DataTable = 查詢("select C02,C03 from TBB011L where A01=(select A01 from TBB009L where C89='FD001') order by A03")
+        Assert.Equal(1D, CDec(dt.Rows(1)("C02")))
+        Assert.Equal(100D, CDec(dt.Rows(1)("C03")))
+    End Sub
+
+    <Fact>
     Public Sub 匯入後背景檢查_已不在系統的商品改為對應不到()
         SeltaLor.Fun_Days.Exec_Sql(SeltaLor.Fun_Days.AdoConn1, "insert into TBA011 (A01,C01,C04,C09,C51) values ('BK001','背景檢查商品','A01',10,'')")
         Dim fn As String = 建立檔案(".xlsx", 蝦皮標題(), 蝦皮列("SP300", "背景檢查商品", "1", "10"))
