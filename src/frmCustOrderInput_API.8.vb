@@ -160,6 +160,10 @@ Partial Public Class frmCustOrderInput_API
                         ' the coin and voucher amounts used by ComboDown mode C.
                         dosget_escrow_details = dos.GetEscrowDetails(arrStr(0))
                         If dosget_order_details.error Is Nothing Then
+                            If dosget_escrow_details.error IsNot Nothing OrElse dosget_escrow_details.order Is Nothing Then
+                                Err.Description = dosget_escrow_details.msg
+                                Err.Raise(1)
+                            End If
                             For jj As Integer = 0 To dosget_order_details.orders.Count - 1
                                 shopee_order_detail = dosget_order_details.orders(jj)
                                 Dim dblCoin_Voucher = 0.0
@@ -272,7 +276,7 @@ Partial Public Class frmCustOrderInput_API
                                     MyOrder.str系統備註 = Fun_Days.Trim(Strings.Left(strMyDelimitersAPI, 200))
                                     '//=======================================================================
                                     '//找出TBA104的資料 for  myInfileFlag :物流商名  A01 :貨運方式
-                                    myTB104Flag1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & MyOrder.str來源貨運方式 & "'"
+                                    myTB104Flag1.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(MyOrder.str來源貨運方式, "'", "''") & "'"
                                     Dim dv3 As DataView = myTB104Flag1.DefaultView
                                     myTbAC_Flag封裝 = dv3.ToTable
                                     myTB104Flag1.DefaultView.RowFilter = ""
@@ -291,7 +295,7 @@ Partial Public Class frmCustOrderInput_API
                                     '//=================================================================================================
                                     '//=======================================================================
                                     '//找出TBA138的資料 for  myInfileFlag :物流商名  A02 :付款方式编号
-                                    myTb_TBA138.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & MyOrder.str來源付款方式 & "'"
+                                    myTb_TBA138.DefaultView.RowFilter = " KA01='" & myInfileFlag & "' AND KA02='" & Replace(MyOrder.str來源付款方式, "'", "''") & "'"
                                     Dim dv6 As DataView = myTb_TBA138.DefaultView
                                     myTbAC_Flag封裝 = dv6.ToTable
                                     myTb_TBA138.DefaultView.RowFilter = ""

@@ -221,7 +221,7 @@ Partial Public Class frmCustOrderInput_API_V2
             ''再判斷組合商品
             If WFlag.Trim.Substring(0, 1) = "A" Then
                 For J = 0 To dtP.Rows.Count - 1
-                    dt.DefaultView.RowFilter = "A01='" + dtP.Rows.Item(J).Item("商品代碼") + "'"
+                    dt.DefaultView.RowFilter = "A01='" + Replace(dtP.Rows.Item(J).Item("商品代碼") & "", "'", "''") + "'"
                     If dt.DefaultView.Count <= 0 Then
                         dt.DefaultView.RowFilter = ""
                         If CheckAuto.Checked = False Then
@@ -253,7 +253,7 @@ Partial Public Class frmCustOrderInput_API_V2
                     If Fun_Days.Trim(dtO.Rows.Item(J).Item("DL") & "") = "V" Then
                         dtP.DefaultView.RowFilter = "編號='" & dtO.Rows.Item(J).Item("編號") & "" & "'"
                         For K = 0 To dtP.DefaultView.ToTable.Rows.Count - 1
-                            dt.DefaultView.RowFilter = "A01='" + dtP.DefaultView.ToTable.Rows.Item(K).Item("商品代碼") + "'"
+                            dt.DefaultView.RowFilter = "A01='" + Replace(dtP.DefaultView.ToTable.Rows.Item(K).Item("商品代碼") & "", "'", "''") + "'"
                             If dt.DefaultView.Count <= 0 Then
                                 dt.DefaultView.RowFilter = ""
                                 If CheckAuto.Checked = False Then
@@ -391,6 +391,7 @@ Partial Public Class frmCustOrderInput_API_V2
                 dtO.Clear()
                 dtO = dtOrderTmp.DefaultView.ToTable()
                 Dim strNow As String
+                Dim nDone As Integer = 0
                 Dim dtnow As DateTime = Date.Now
                 ' InvariantCulture keeps "/" as the separator. A culture-specific date separator
                 ' would otherwise replace it.
@@ -559,7 +560,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             ntxRow1.Item("C25") = 0
                             ''來判斷贈品
                             ''商品品號
-                            dtFree.DefaultView.RowFilter = "A01=" & "'" & dtP.DefaultView.ToTable.Rows.Item(I).Item("商品代碼").ToString.Trim & "'"
+                            dtFree.DefaultView.RowFilter = "A01=" & "'" & Replace(dtP.DefaultView.ToTable.Rows.Item(I).Item("商品代碼").ToString.Trim, "'", "''") & "'"
                             If dtFree.DefaultView.Count > 0 Then
                                 ntxRow1.Item("free") = dtFree.DefaultView.ToTable.Rows.Item(0).Item("free") & ""
 
@@ -759,6 +760,7 @@ Partial Public Class frmCustOrderInput_API_V2
                             If Fun_Days.Trim(TxtC51.Text) <> "" Then vMsgX = vMsgX & String.Format(",訂購人電話:{0}", Fun_Days.Trim(TxtC51.Text))
 
                             sb.AppendLine("訂單單號:" & ttA01 & " " & vMsgX)
+                            nDone += 1
                         Catch ex As Exception
                             AdoConn1.objCmd.Transaction.Rollback()
                             Err.Description = Err.Description
@@ -784,17 +786,14 @@ Partial Public Class frmCustOrderInput_API_V2
 
                     If WFlag.Trim.Substring(0, 1) = "A" Then
                         If CheckAuto.Checked = False Then
-                            Fun_Days.MsgBox_fw("匯入成功，共產生" & dtO.Rows.Count.ToString & "張" & vA & "，您可使用【查詢】找到您所匯入的資料。")
+                            Fun_Days.MsgBox_fw("匯入成功，共產生" & nDone.ToString & "張" & vA & "，您可使用【查詢】找到您所匯入的資料。")
                         End If
 
                         ' After a full import the preview is cleared. In ticked mode, rows left
                         ' after sub_DLDtill remain on screen.
                         btnClear_Click(btnAgain, System.EventArgs.Empty)
                     Else
-                        Dim C04 As String = ""
-                        dtO.DefaultView.RowFilter = "DL='V'"
-                        C04 = dtO.DefaultView.Count.ToString
-                        dtO.DefaultView.RowFilter = ""
+                        Dim C04 As String = nDone.ToString
                         sub_DLDtill()
 
                         dtO.DefaultView.RowFilter = "DL='V'"
