@@ -51,7 +51,7 @@ Public Class ClassOrder
     Public str預計出貨日 As String = ""
 
     ''' <summary>
-    ''' 訂單的購物車商品明細(一筆)。呼叫端(frmCustOrderInput_API_V2.10.vb)目前只宣告
+    ''' 訂單的購物車商品明細(一筆)。呼叫端(frmCustOrderInput_API_V2.蝦皮API.vb)目前只宣告
     ''' List(Of ClassOrder.order_add_items)，還沒有讀寫任何欄位，所以這裡沒有成員。
     ''' </summary>
     Public Class order_add_items

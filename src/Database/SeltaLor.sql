@@ -17,36 +17,36 @@
 
 -- ==== System settings / users / stores / staff ====
 
--- TBA001: company-wide settings, ONE row. Column C### is loaded into the global PuC### at start, Fun_App2.7.vb UpTBA001 writes them with "Update TBA001 Set C###=... where 1=1". The DEFAULTs are the ordinary values (also written by the start row below).
+-- TBA001: company-wide settings, ONE row. Column C### is loaded into the global PuC### at start, Fun_App2.訂金參數.vb UpTBA001 writes them with "Update TBA001 Set C###=... where 1=1". The DEFAULTs are the ordinary values (also written by the start row below).
 CREATE TABLE TBA001 (
   C15    nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = item codes numbered by the system, code column hidden (frmItemAddplatform.vb:59,210,501,600, frmShopeeItemEz_V2.vb:195,300), other = user must type the code
-  C21    nvarchar(20)   NOT NULL DEFAULT '',               -- payment-channel code copied into TBB009L.C67 on every order save (Fun_App2.vb:122, Fun_App2.3.vb:121)
+  C21    nvarchar(20)   NOT NULL DEFAULT '',               -- payment-channel code copied into TBB009L.C67 on every order save (Fun_App2.vb:122, Fun_App2.報價單頭.vb:121)
   C26    nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = item query shows the "orders not shipped" column (frmItemQuest.vb:160)
-  C29    nvarchar(10)   NOT NULL DEFAULT 'N',              -- 'Y' = run the pairing/combination-discount pipeline comp_start (Fun_App.2.vb:151)
-  C41    nvarchar(10)   NOT NULL DEFAULT 'Y',              -- 'Y' = funLog writes the operation log TBC001 (Fun_App.7.vb:47, frmItemAddplatform.vb:751)
+  C29    nvarchar(10)   NOT NULL DEFAULT 'N',              -- 'Y' = run the pairing/combination-discount pipeline comp_start (Fun_App.配對折扣.vb:151)
+  C41    nvarchar(10)   NOT NULL DEFAULT 'Y',              -- 'Y' = funLog writes the operation log TBC001 (Fun_App.紀錄教學.vb:47, frmItemAddplatform.vb:751)
   C52    nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'B' = several customer price identities in use, frmPhraseAll.vb:898-903 switches it to 'B'
   C101   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = several units in use, frmPhraseAll.vb:949-953 switches it to 'A' (frmItemAddplatform.vb:672)
-  C109   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = per-store stock/prices from TBA011WH (Fun_App9.vb:87, frmItemQuest.vb:130,322,523), 'B' = warehouse combo hidden on order import (frmCustOrderInput.4.vb:176-182)
-  C113   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = pairing type 26.B enabled (Fun_App.2.vb:161, only with C29='Y')
-  C122   nvarchar(10)   NOT NULL DEFAULT 'B',              -- default merge rule on Excel import: 'B' = different order dates merged into one order, 'A' = separate orders (frmCustOrderInput.4.vb:155)
-  C123   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'B' = no employee preselected on first load (Fun_App.6.vb:217)
+  C109   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = per-store stock/prices from TBA011WH (Fun_App9.vb:87, frmItemQuest.vb:130,322,523), 'B' = warehouse combo hidden on order import (frmCustOrderInput.載入.vb:176-182)
+  C113   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = pairing type 26.B enabled (Fun_App.配對折扣.vb:161, only with C29='Y')
+  C122   nvarchar(10)   NOT NULL DEFAULT 'B',              -- default merge rule on Excel import: 'B' = different order dates merged into one order, 'A' = separate orders (frmCustOrderInput.載入.vb:155)
+  C123   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'B' = no employee preselected on first load (Fun_App.群組筆數.vb:217)
   C140   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'B' = five-code accounting mode (all TBB009AC codes listed), other = F99 mode, code 00004 hidden (ShowHelp.vb:124-145)
-  C153   nvarchar(10)   NOT NULL DEFAULT 'B',              -- language: 'B' = Traditional Chinese, help pages la=TW (frmHelp.vb:17, Fun_App.7.vb:108), 'A' = fw() converts texts to Simplified (Fun_frmAuto.vb:255)
-  C173   nvarchar(10)   NOT NULL DEFAULT '0',              -- days added to today for the ship date TBB009L.C68 (Fun_App2.vb:118, Fun_App2.3.vb:119), numeric text
+  C153   nvarchar(10)   NOT NULL DEFAULT 'B',              -- language: 'B' = Traditional Chinese, help pages la=TW (frmHelp.vb:17, Fun_App.紀錄教學.vb:108), 'A' = fw() converts texts to Simplified (Fun_frmAuto.vb:255)
+  C173   nvarchar(10)   NOT NULL DEFAULT '0',              -- days added to today for the ship date TBB009L.C68 (Fun_App2.vb:118, Fun_App2.報價單頭.vb:119), numeric text
   C248   nvarchar(10)   NOT NULL DEFAULT '',               -- start marker of the item code inside a platform item text, '' = off (Fun_Appdef.vb:326)
   C249   nvarchar(10)   NOT NULL DEFAULT '',               -- end marker for C248 (Fun_Appdef.vb:332)
-  C703   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = bundle (組合商品) column/link shown (frmCustOrderInput.11.vb:24, frmItemQuest.vb:253, ..._V2.3.vb:49)
+  C703   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = bundle (組合商品) column/link shown (frmCustOrderInput.明細顯示.vb:24, frmItemQuest.vb:253, ..._V2.3.vb:49)
   C704   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = item query shows the "purchase not arrived" column (frmItemQuest.vb:150)
   C708   nvarchar(10)   NOT NULL DEFAULT 'B',              -- 'A' = item query loads item pictures into the grid (frmItemQuest.vb:107,470)
   C730   nvarchar(10)   NOT NULL DEFAULT '20',             -- maximum item-code length, used with CInt (frmItemAddplatform.vb:644, frmItemQuest.vb:77), numeric text
-  C748   nvarchar(10)   NOT NULL DEFAULT '2',              -- decimals kept when prices are divided by an exchange rate (Fun_App.2.vb:319, Fun_App.4.vb:151), numeric text
-  C873   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = disabled items (TBA011.C27='Y') excluded from item lookups (Fun_Appdef.vb:361, frmItemAddshopee2_V2.6.vb:46, frmShopeeItemEz_V2.vb:1080)
+  C748   nvarchar(10)   NOT NULL DEFAULT '2',              -- decimals kept when prices are divided by an exchange rate (Fun_App.配對折扣.vb:319, Fun_App.配對明細.vb:151), numeric text
+  C873   nvarchar(10)   NOT NULL DEFAULT 'A',              -- 'A' = disabled items (TBA011.C27='Y') excluded from item lookups (Fun_Appdef.vb:361, frmItemAddshopee2_V2.平台資訊.vb:46, frmShopeeItemEz_V2.vb:1080)
   C879   nvarchar(10)   NOT NULL DEFAULT 'B',              -- price check on save: 'A'/'D' = not below staff price, 'C'/'E' = not below cost, other = no check (Fun_Appdef.vb:591,654)
   C960   nvarchar(10)   NOT NULL DEFAULT 'B',              -- Shopee partner: 'A'/'C' = each shop has its own partner_id/appKey in shopdata_tb01 and its token state is TBA142.C08, other = the program partner, token state in TBA142.C07 (fun_Module1.vb:207,281,328)
   DBNo   int            NOT NULL DEFAULT 10785,            -- database version, loaded into pub_decDBNo at login (Fun_Days.fun_登入): this schema has the columns of the versions the code tests for (>= 10596 TBA171.C01 written back after an order save, >= 10720 buyer account in the TBB009L.C86 key, Fun_Appdef.vb, > 10784 TBA142.C24, frmCustOrderSet5.vb)
 );
 
--- TBA001M: more company settings. Only Fun_App2.7.vb UpTBA001M writes it ("Update TBA001M Set <StrN>=... where 1=1"), with the column name supplied by a caller, no caller exists, so no setting column is known. Add the column with the setting when a caller appears.
+-- TBA001M: more company settings. Only Fun_App2.訂金參數.vb UpTBA001M writes it ("Update TBA001M Set <StrN>=... where 1=1"), with the column name supplied by a caller, no caller exists, so no setting column is known. Add the column with the setting when a caller appears.
 CREATE TABLE TBA001M (
   A01    nvarchar(10)   NOT NULL DEFAULT '001',            -- row key (one row)
   PRIMARY KEY (A01)
@@ -129,7 +129,7 @@ CREATE TABLE TBA003 (
   PRIMARY KEY (A01, A03)
 );
 
--- TBA004: stores (frmCustOrderInput.4.vb:159 "Select A01 as cNo,A01+C01 as cText from TBA004")
+-- TBA004: stores (frmCustOrderInput.載入.vb:159 "Select A01 as cNo,A01+C01 as cText from TBA004")
 CREATE TABLE TBA004 (
   A01    nvarchar(10)   NOT NULL,                          -- store code (PubstrSalon, TBB009L.A02)
   C01    nvarchar(100)  NOT NULL DEFAULT '',               -- store name (concatenated)
@@ -151,7 +151,7 @@ CREATE TABLE TBA007 (
   A01    nvarchar(20)   NOT NULL,                          -- staff code = login id (PubLoginID)
   C01    nvarchar(10)   NULL,                              -- title code (TBA009.A01, read through isnull)
   C02    nvarchar(50)   NULL,                              -- display name (ShowHelp.vb:89, Excel import matches C02, A01 or C03)
-  C03    nvarchar(50)   NULL,                              -- second code matched on import (frmCustOrderInput.5.vb:315)
+  C03    nvarchar(50)   NULL,                              -- second code matched on import (frmCustOrderInput.檢查_一般格式.vb:315)
   C04    nvarchar(50)   NOT NULL DEFAULT '',               -- login password. Not read by any code in src, for the missing login code
   C06    nvarchar(1)    NOT NULL DEFAULT '',               -- PuUC06: 'Y' = the cost figure is shown in price-check messages (Fun_Appdef.vb:690). Assumed to be this user column, no code in src names it
   C22    nvarchar(10)   NOT NULL DEFAULT '',               -- leave date / flag: '' = active staff (ShowHelp.vb:95-98 C22='' / C22<>'')
@@ -178,7 +178,7 @@ CREATE TABLE TBA009 (
 
 -- ==== Items, codes, price types ====
 
--- TBA011: items. Three inserts (frmItemAddplatform.vb:655-737, frmItemAddshopee2_V2.3.vb:308-384, frmShopeeItemEz_V2.vb:361-437) name these 56 columns
+-- TBA011: items. Three inserts (frmItemAddplatform.vb:655-737, frmItemAddshopee2_V2.新增商品.vb:308-384, frmShopeeItemEz_V2.vb:361-437) name these 56 columns
 CREATE TABLE TBA011 (
   A01    nvarchar(30)   NOT NULL,                          -- item code, upper-cased (length limit PuC730)
   C01    nvarchar(200)  NOT NULL DEFAULT '',               -- name (LIKE searches)
@@ -191,7 +191,7 @@ CREATE TABLE TBA011 (
   C10    decimal(18,4)  NOT NULL DEFAULT 0,
   C17    nvarchar(30)   NOT NULL DEFAULT '',               -- '' = live item (tested with ='' everywhere)
   C22    nvarchar(10)   NULL,                              -- created date yyyy/MM/dd
-  C23    nvarchar(10)   NULL,                              -- date yyyy/MM/dd (Read_DataCount min/max, Fun_App.6.vb:121)
+  C23    nvarchar(10)   NULL,                              -- date yyyy/MM/dd (Read_DataCount min/max, Fun_App.群組筆數.vb:121)
   C24    nvarchar(50)   NULL,                              -- user
   C25    nvarchar(50)   NULL,
   C27    nvarchar(1)    NOT NULL DEFAULT '',               -- 'Y' = disabled
@@ -280,14 +280,14 @@ CREATE TABLE TBA011Pr (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBA011PrTyX: pairing/combination promotions (Fun_App.2.vb:298-309, Fun_App.4.vb:116-123)
+-- TBA011PrTyX: pairing/combination promotions (Fun_App.配對折扣.vb:298-309, Fun_App.配對明細.vb:116-123)
 CREATE TABLE TBA011PrTyX (
   A01    nvarchar(20)   NOT NULL,
   C01    nvarchar(100)  NOT NULL DEFAULT '',               -- name
   PRIMARY KEY (A01)
 );
 
--- TBA011PrX: items of a pairing promotion (read with b.*, Fun_App.3.vb reads C01, C03, C04)
+-- TBA011PrX: items of a pairing promotion (read with b.*, Fun_App.配對贈品.vb reads C01, C03, C04)
 CREATE TABLE TBA011PrX (
   A01    nvarchar(20)   NOT NULL,                          -- promotion (TBA011PrTyX.A01)
   A02    nvarchar(30)   NOT NULL,                          -- item/service code
@@ -298,7 +298,7 @@ CREATE TABLE TBA011PrX (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBA011PrAdd: add-on items of a promotion (Fun_App.4.vb:116-123)
+-- TBA011PrAdd: add-on items of a promotion (Fun_App.配對明細.vb:116-123)
 CREATE TABLE TBA011PrAdd (
   A01    nvarchar(20)   NOT NULL,                          -- promotion (TBA011PrTyX.A01)
   A02    nvarchar(1)    NOT NULL,                          -- 'D' service, 'B' item
@@ -482,7 +482,7 @@ CREATE TABLE TBA006Item (
 -- ==== Customers ====
 
 -- TBA037: customers
--- AddCuID (Fun_App2.6.vb:438-511) inserts A01,C01..C60 (the updates in the same sub: C31=zip, C40, C43, C44, C45, C59), C61 is read (frmCustOrderInput.6.vb:36) but never inserted
+-- AddCuID (Fun_App2.新客資.vb:438-511) inserts A01,C01..C60 (the updates in the same sub: C31=zip, C40, C43, C44, C45, C59), C61 is read (frmCustOrderInput.顧客資料.vb:36) but never inserted
 CREATE TABLE TBA037 (
   A01    nvarchar(20)   NOT NULL,                          -- customer code (numeric text, numbered by code)
   C01    nvarchar(50)   NOT NULL DEFAULT '',               -- card flag (rtrim(C01)='' in Fun_App.vb:116)
@@ -511,7 +511,7 @@ CREATE TABLE TBA037 (
   C24    nvarchar(100)  NULL,
   C25    nvarchar(100)  NULL,
   C26    nvarchar(10)   NULL,                              -- date yyyy/MM/dd
-  C27    nvarchar(10)   NULL,                              -- created date yyyy/MM/dd (Read_DataCount, Fun_App.6.vb:119)
+  C27    nvarchar(10)   NULL,                              -- created date yyyy/MM/dd (Read_DataCount, Fun_App.群組筆數.vb:119)
   C28    nvarchar(100)  NULL,
   C29    nvarchar(100)  NULL,
   C30    nvarchar(100)  NULL,
@@ -545,7 +545,7 @@ CREATE TABLE TBA037 (
   C58    nvarchar(100)  NULL,
   C59    nvarchar(20)   NULL,                              -- mobile-barcode invoice carrier
   C60    nvarchar(100)  NULL,
-  C61    nvarchar(100)  NULL,                              -- read only (frmCustOrderInput.6.vb:36)
+  C61    nvarchar(100)  NULL,                              -- read only (frmCustOrderInput.顧客資料.vb:36)
   PRIMARY KEY (A01)
 );
 
@@ -598,7 +598,7 @@ CREATE TABLE TBA129 (
   PRIMARY KEY (A01, A02)
 );
 
--- TBA137: platform shipping text -> shipping method (TBA104.A02), frmCustOrderInput_API_V2.11.vb:141 inserts (A01,A02,C01,C02,C03,C04,C05)
+-- TBA137: platform shipping text -> shipping method (TBA104.A02), frmCustOrderInput_API_V2.付款貨運.vb:141 inserts (A01,A02,C01,C02,C03,C04,C05)
 CREATE TABLE TBA137 (
   A01    nvarchar(50)   NOT NULL,                          -- import type
   A02    nvarchar(100)  NOT NULL,                          -- platform shipping text
@@ -610,7 +610,7 @@ CREATE TABLE TBA137 (
   PRIMARY KEY (A01, A02)
 );
 
--- TBA138: platform payment text -> payment method (TBB009AC.A01), frmCustOrderInput_API_V2.11.vb:47 inserts (A01,A02,C01,C02,C03,C04,C05)
+-- TBA138: platform payment text -> payment method (TBB009AC.A01), frmCustOrderInput_API_V2.付款貨運.vb:47 inserts (A01,A02,C01,C02,C03,C04,C05)
 CREATE TABLE TBA138 (
   A01    nvarchar(50)   NOT NULL,                          -- import type
   A02    nvarchar(100)  NOT NULL,                          -- platform payment text
@@ -622,7 +622,7 @@ CREATE TABLE TBA138 (
   PRIMARY KEY (A01, A02)
 );
 
--- TBA171: platform listing <-> item. Inserts name all 26 columns (frmCustOrderInput_API_V2.8.vb:172 and 5 more), A01 from "select max(A01) from TBA171" + 1, 12 digits (Fun_Appdef.vb:523)
+-- TBA171: platform listing <-> item. Inserts name all 26 columns (frmCustOrderInput_API_V2.平台資訊.vb:172 and 5 more), A01 from "select max(A01) from TBA171" + 1, 12 digits (Fun_Appdef.vb:523)
 CREATE TABLE TBA171 (
   A01    nvarchar(20)   NOT NULL,                          -- listing key
   C01    nvarchar(30)   NOT NULL DEFAULT '',               -- item (TBA011.A01), '' = not linked
@@ -680,13 +680,13 @@ CREATE TABLE TBA104 (
   A01    nvarchar(10)   NOT NULL,                          -- carrier (TBA103.A01)
   A02    nvarchar(10)   NOT NULL,                          -- method code
   C01    nvarchar(50)   NOT NULL DEFAULT '',               -- name (concatenated, matched to platform texts)
-  C02    decimal(18,4)  NOT NULL DEFAULT 0,                -- fee paid to the carrier / freight copied to TxtC77 (frmCustOrderInput_API.7.vb:545)
+  C02    decimal(18,4)  NOT NULL DEFAULT 0,                -- fee paid to the carrier / freight copied to TxtC77 (frmCustOrderInput_API.匯入.vb:545)
   C03    decimal(18,4)  NOT NULL DEFAULT 0,                -- fee charged
   C06    nvarchar(1)    NOT NULL DEFAULT '',               -- 'Y' = disabled (C06='' / C06<>'Y')
   PRIMARY KEY (A01, A02)
 );
 
--- TBB009AC: payment methods. Codes 00000-00004 are reserved (frmPhraseAll.vb:974): 00000 多種支付 = PubAR多種支付, 00001 現金 = PubAR現金, 00002 信用卡 = PubAR信用卡, 00003 應收帳款 (frmCustOrderInput_API_V2.11.vb:42-58), 00004 儲值抵扣 = PubAR儲值抵扣 (hidden in F99 mode, ShowHelp.vb:144)
+-- TBB009AC: payment methods. Codes 00000-00004 are reserved (frmPhraseAll.vb:974): 00000 多種支付 = PubAR多種支付, 00001 現金 = PubAR現金, 00002 信用卡 = PubAR信用卡, 00003 應收帳款 (frmCustOrderInput_API_V2.付款貨運.vb:42-58), 00004 儲值抵扣 = PubAR儲值抵扣 (hidden in F99 mode, ShowHelp.vb:144)
 CREATE TABLE TBB009AC (
   A01    nvarchar(5)    NOT NULL,
   C01    nvarchar(50)   NOT NULL DEFAULT '',               -- name (matched to platform payment texts)
@@ -704,7 +704,7 @@ CREATE TABLE TBB009AC (
 
 -- ==== Orders (TBB009L = header, TBB010L/TBB011L/TBB011LGR lines) ====
 
--- TBB009L: orders and quotations. Both inserts (Fun_App2.vb:313-405, Fun_App2.3.vb:311-400) name these 82 columns
+-- TBB009L: orders and quotations. Both inserts (Fun_App2.vb:313-405, Fun_App2.報價單頭.vb:311-400) name these 82 columns
 CREATE TABLE TBB009L (
   A01    nvarchar(20)   NOT NULL,                          -- order number (NumberMY)
   A02    nvarchar(10)   NOT NULL,                          -- store (TBA004.A01)
@@ -771,7 +771,7 @@ CREATE TABLE TBB009L (
   C74    nvarchar(100)  NULL,
   C75    nvarchar(100)  NULL,
   C76    nvarchar(100)  NULL,
-  C77    decimal(18,4)  NOT NULL DEFAULT 0,                -- freight (TBA104.C02 via TxtC77), written unquoted by Fun_App2.vb:383 but quoted by Fun_App2.vb:455 and Fun_App2.3.vb:381,447
+  C77    decimal(18,4)  NOT NULL DEFAULT 0,                -- freight (TBA104.C02 via TxtC77), written unquoted by Fun_App2.vb:383 but quoted by Fun_App2.vb:455 and Fun_App2.報價單頭.vb:381,447
   C78    nvarchar(100)  NULL,
   C79    decimal(18,4)  NOT NULL DEFAULT 0,
   C80    decimal(18,4)  NOT NULL DEFAULT 0,
@@ -791,7 +791,7 @@ CREATE TABLE TBB009L (
   PRIMARY KEY (A01, A02)
 );
 
--- TBB010L: order service lines, the column list is the resource string TBB010L (LangTBHand): Fun_App2.2.vb:265-289 and Fun_App2.4.vb:325-356 write 24 values in this order (mydt2 columns A01,A02,line,C01,C02,C03,C04,'',C07,C09,C10,'','','',G1Flag,C15,C17..C23,'')
+-- TBB010L: order service lines, the column list is the resource string TBB010L (LangTBHand): Fun_App2.訂單明細.vb:265-289 and Fun_App2.報價明細.vb:325-356 write 24 values in this order (mydt2 columns A01,A02,line,C01,C02,C03,C04,'',C07,C09,C10,'','','',G1Flag,C15,C17..C23,'')
 CREATE TABLE TBB010L (
   A01    nvarchar(20)   NOT NULL,                          -- order number (TBB009L.A01)
   A02    nvarchar(10)   NOT NULL,                          -- store (TBB009L.A02)
@@ -820,7 +820,7 @@ CREATE TABLE TBB010L (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBB011L: order item lines, the column list is the resource string TBB011L: Fun_App2.2.vb:318-352 and Fun_App2.4.vb:379-410 write 27 values in this order (mydt3 C09 is not written, G2Flag goes to C18 as in the mydt4 copy, Fun_App2.2.vb:370)
+-- TBB011L: order item lines, the column list is the resource string TBB011L: Fun_App2.訂單明細.vb:318-352 and Fun_App2.報價明細.vb:379-410 write 27 values in this order (mydt3 C09 is not written, G2Flag goes to C18 as in the mydt4 copy, Fun_App2.訂單明細.vb:370)
 CREATE TABLE TBB011L (
   A01    nvarchar(20)   NOT NULL,                          -- order number
   A02    nvarchar(10)   NOT NULL,                          -- store
@@ -852,7 +852,7 @@ CREATE TABLE TBB011L (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBB011LGR: order bundle lines, resource string TBB011LGR. Filled from #TBB011LGRTemp by "select *" (Fun_App2.2.vb:441) after the missing OrderIn_DtillUpdate_mydt4_ALL_TEST wrote the mydt4 rows (C01..C06, C13, C18, C22): same columns and order as TBB011L
+-- TBB011LGR: order bundle lines, resource string TBB011LGR. Filled from #TBB011LGRTemp by "select *" (Fun_App2.訂單明細.vb:441) after the missing OrderIn_DtillUpdate_mydt4_ALL_TEST wrote the mydt4 rows (C01..C06, C13, C18, C22): same columns and order as TBB011L
 CREATE TABLE TBB011LGR (
   A01    nvarchar(20)   NOT NULL,                          -- order number
   A02    nvarchar(10)   NOT NULL,                          -- store
@@ -956,7 +956,7 @@ CREATE TABLE TBB147 (
   PRIMARY KEY (A01, A02, A03)
 );
 
--- TBB005: stock per item and warehouse (Fun_App.4.vb:123 "(select A01,C01,C03,C04 from TBB005 where A03=...)", Ft_TBB5Sum gives C01, C03, C04)
+-- TBB005: stock per item and warehouse (Fun_App.配對明細.vb:123 "(select A01,C01,C03,C04 from TBB005 where A03=...)", Ft_TBB5Sum gives C01, C03, C04)
 CREATE TABLE TBB005 (
   A01    nvarchar(30)   NOT NULL,                          -- item
   A03    nvarchar(10)   NOT NULL,                          -- warehouse
@@ -1015,7 +1015,7 @@ CREATE TABLE TBB013 (
 
 -- ==== Log, images ====
 
--- TBC001: operation log (Fun_App.7.vb:52-76)
+-- TBC001: operation log (Fun_App.紀錄教學.vb:52-76)
 CREATE TABLE TBC001 (
   A01    datetime       NULL,                              -- time (getdate())
   C01    nvarchar(50)   NULL,                              -- class
@@ -1062,7 +1062,7 @@ INSERT INTO TBA007 (A01, C01, C02, C03, C04, C06, C22, C26, C31, C32, C33) VALUE
 INSERT INTO TBA001 (C15, C21, C26, C29, C41, C52, C101, C109, C113, C122, C123, C140, C153, C173, C248, C249, C703, C704, C708, C730, C748, C873, C879, C960) VALUES ('B', '', 'A', 'N', 'Y', 'A', 'B', 'B', 'B', 'B', 'A', 'A', 'B', '0', '', '', 'A', 'A', 'B', '20', '2', 'A', 'B', 'B');
 INSERT INTO TBA001M (A01) VALUES ('001');
 
--- payment methods. Globals: PubAR多種支付 = '00000', PubAR現金 = '00001', PubAR信用卡 = '00002', PubAR儲值抵扣 = '00004'. '00003' 應收帳款 is the code frmCustOrderInput_API_V2.11.vb:42 maps new Shopee payment texts to.
+-- payment methods. Globals: PubAR多種支付 = '00000', PubAR現金 = '00001', PubAR信用卡 = '00002', PubAR儲值抵扣 = '00004'. '00003' 應收帳款 is the code frmCustOrderInput_API_V2.付款貨運.vb:42 maps new Shopee payment texts to.
 INSERT INTO TBB009AC (A01, C01, C02, C03) VALUES ('00000', '多種支付', 'N', '');
 INSERT INTO TBB009AC (A01, C01, C02, C03) VALUES ('00001', '現金', 'Y', '');
 INSERT INTO TBB009AC (A01, C01, C02, C03) VALUES ('00002', '信用卡', 'N', '');

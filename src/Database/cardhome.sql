@@ -1,6 +1,6 @@
 -- cardhome.sql: T-SQL schema of the central database cardhome (help/tutorial links and subscriber accounts with their sync logs), which the program reads through ClassMSDB as cardhome.dbo.<table>, with one start row per table.
 
--- EZTEACH: tutorial links. open_teach_load (Fun_App.7.vb:87-93) loads "select a.ID,a.TW,a.CN from cardhome.dbo.EZTEACH a where a.OK='Y'" once,
+-- EZTEACH: tutorial links. open_teach_load (Fun_App.紀錄教學.vb:87-93) loads "select a.ID,a.TW,a.CN from cardhome.dbo.EZTEACH a where a.OK='Y'" once,
 -- get_teach(code) filters it on ID and opens TW (PuC153 = B) or CN in the browser.
 CREATE TABLE EZTEACH (
   ID  nvarchar(50)   NOT NULL,              -- help code passed to get_teach, for example N19 (frmCustOrderSet.vb:345) or frmItemAddshopee2
