@@ -109,9 +109,9 @@ Partial Public Class frmCustOrderInput_API
             Dim dtmp As New DataTable
             '/// (二)
             Dim vertical_code As Long = 843705
-            Dim vertical_api_key As String = "YOUR_SHOPEE_PARTNER_KEY"
+            Dim vertical_api_key As String = ini_get("Shopee", "PartnerKey", "")
             ' A new client is built on every call from the partner code, the shop account passed
-            ' in and the key.
+            ' in and the key, which is kept in the settings file, not in the program.
             dos = New ShopeeSDK.Client(vertical_code, long平台帳號, vertical_api_key)
 
             ' This fills myTable7 with the order numbers to visit and myTable72 with the rows

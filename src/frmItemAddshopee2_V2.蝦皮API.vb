@@ -69,7 +69,7 @@ Partial Public Class frmItemAddshopee2_V2
             End If
             'string partnerId, long shopId, string partnerKey
             Dim my_shopee As ShopeeSDK.Client
-            my_shopee = New ShopeeSDK.Client(0, l_shop_id, "YOUR_PARTNER_KEY")
+            my_shopee = New ShopeeSDK.Client(0, l_shop_id, ini_get("Shopee", "PartnerKey", ""))
 
             Dim l_offset As Integer
             Dim int_nn As Integer

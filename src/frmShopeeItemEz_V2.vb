@@ -278,7 +278,7 @@ Public Class frmShopeeItemEz_V2
             End If
 
             Dim 蝦皮client As ShopeeSDK.Client
-            蝦皮client = New ShopeeSDK.Client(0, iComputer, "YOUR_SHOPEE_PARTNER_KEY")
+            蝦皮client = New ShopeeSDK.Client(0, iComputer, ini_get("Shopee", "PartnerKey", ""))
             Dim resp As New ShopeeSDK.Models.Item.GetItemDetailResponse
             Dim ilRet As New ShopeeSDK.Models.Item.GetItemDetailResponse.DetailItem
 
