@@ -546,9 +546,9 @@ Partial Module Fun_App2
                 cmdtext &= String.Format("C72={0},", SqlInsert(myC72)) '自動日期編號
                 cmdtext &= String.Format("C73={0},", SqlInsert(myC73)) '訂單來源註記
                 cmdtext &= String.Format("C77={0}", SqlInsert(myC77))
-                ' The row is matched on both order number and warehouse. The affected-row count is
-                ' ignored, so an edit that matches no row still returns True.
-                cmdtext &= " Where A01=" & SqlInsert(myA01) & " and A02=" & SqlInsert(myA02)
+                ' The row is matched on the order number alone, so an edit that changes the
+                ' warehouse (A02, set above) still finds it.
+                cmdtext &= " Where A01=" & SqlInsert(myA01)
 
                 With AdoConn1
                     .objCmd.CommandText = cmdtext
