@@ -226,7 +226,8 @@ Partial Public Class frmCustOrderInput_API_V2
                                     蝦幣折扣 = CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.coins)
                                     蝦皮折扣 = CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.shopee_discount)
                                     賣家優惠券折扣 = CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.voucher_from_shopee)
-                                    運費細項 = CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.coins) + CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.shopee_discount) + CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.voucher_from_shopee)
+                                    ' Mode C leaves out coins and Shopee vouchers only; mode D also the Shopee discount.
+                                    運費細項 = CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.coins) + CDBL_X(rv蝦皮_escrow_detail_V2.response.order_income.voucher_from_shopee)
                                 End If
                                 Dim chk出貨 As Boolean = True
 
