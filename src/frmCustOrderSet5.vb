@@ -119,8 +119,8 @@ Public Class frmCustOrderSet5
                 TxtNotLike.Text = TxtNotLike.Text.Replace(vbNullChar, "")
             End If
             If TxtNotLike.Text.Trim() <> "" Then
-                ' Replace(1, "") removes every character "1" from the keywords.
-                TxtNotLike.Text = TxtNotLike.Text.Replace(1, "")
+                ' This removes the control character U+0001; the digit 1 stays in the keywords.
+                TxtNotLike.Text = TxtNotLike.Text.Replace(ChrW(1), "")
             End If
 
             ' The 1000-character limit is checked after the stripping above.

@@ -363,6 +363,7 @@ Public Class LookupSettingsTests
                                                             事件(f.ComboC20, "OnSelectionChangeCommitted", EventArgs.Empty)
                                                             f.ComboC21.SelectedValue = "A"
                                                             f.TxtC22.Text = "50"
+                                                            f.TxtNotLike.Text = "iPhone 11"
                                                             f.btnsave.PerformClick()
                                                             f.btnClose.PerformClick()
                                                         End Sub))
@@ -373,7 +374,8 @@ Public Class LookupSettingsTests
         Assert.Equal("Y", sYN)
         Assert.Equal("主倉庫", s據點)
         Assert.Equal("Y01A50", 查("select C19+C20+C21+cast(cast(C22 as int) as nvarchar(10)) from TBA142 where A01='shopee_API' and A02='10001'"))
-        執行("update TBA142 set C19='',C21='B',C22=100 where A01='shopee_API' and A02='10001'")
+        Assert.Equal("iPhone 11", 查("select C24 from TBA142 where A01='shopee_API' and A02='10001'"))
+        執行("update TBA142 set C19='',C21='B',C22=100,C24='' where A01='shopee_API' and A02='10001'")
     End Sub
 
     <Fact>
