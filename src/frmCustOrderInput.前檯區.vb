@@ -152,7 +152,7 @@ lyFO:                           mystr3 = dtO.Rows(e.RowIndex).Item(dtOCol平台�
     End Sub
     Private Sub gvP_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellContentClick
         If Me.gvP.RowCount <= 0 Then Exit Sub
-        If Me.gvP.CurrentCell.RowIndex < 0 Then Exit Sub
+        If Me.gvP.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
         Select Case e.ColumnIndex
             Case 0
 

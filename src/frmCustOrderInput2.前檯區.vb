@@ -130,7 +130,7 @@ Partial Public Class frmCustOrderInput2
     Private Sub gvP_CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles gvP.CellContentClick
         If gvP.RowCount <= 0 Then Exit Sub
         '----
-        If gvP.CurrentCell.RowIndex < 0 Then Exit Sub
+        If gvP.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
         Select Case e.ColumnIndex
             ' A click in column 0 removes that product line. If the current row cannot be used,
             ' the error is shown and no row is removed.

@@ -209,7 +209,7 @@ Partial Public Class frmCustOrderInput_API
     End Sub
 
     Private Sub gvP_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellContentClick
-        If gvP.RowCount <= 0 OrElse gvP.CurrentCell.RowIndex < 0 Then Exit Sub
+        If gvP.RowCount <= 0 OrElse gvP.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
 
         Dim x As Integer = e.ColumnIndex
         Select Case x

@@ -263,7 +263,7 @@ Partial Public Class frmCustOrderInput_API_V2
 
     Private Sub gvP_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellContentClick
         If gvP.RowCount <= 0 Then Exit Sub
-        If gvP.CurrentCell.RowIndex < 0 Then Exit Sub
+        If gvP.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
 
 
 

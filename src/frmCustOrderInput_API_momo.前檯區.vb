@@ -236,7 +236,7 @@ Partial Public Class frmCustOrderInput_API_momo
 
     Private Sub gvP_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles gvP.CellContentClick
         If gvP.RowCount > 0 Then
-            If gvP.CurrentCell.RowIndex < 0 Then Exit Sub
+            If gvP.CurrentCell.RowIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
             Select Case e.ColumnIndex
                 Case 0
                     Try

@@ -226,7 +226,7 @@ Partial Public Class frmCustOrderInput_API_momo1
     End Sub
     Private Sub gvP_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvP.CellContentClick
 
-        If gvP.RowCount > 0 AndAlso gvP.CurrentCell.RowIndex >= 0 Then
+        If gvP.RowCount > 0 AndAlso gvP.CurrentCell.RowIndex >= 0 AndAlso e.RowIndex >= 0 Then
             Dim Str As String = ""
             Dim errmsg As String = ""
             Select Case e.ColumnIndex

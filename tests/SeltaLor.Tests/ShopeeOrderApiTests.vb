@@ -315,6 +315,9 @@ Public Class ShopeeOrderApiTests
                 Assert.Equal("", 值(f.gvOrder, 0, "明細"))
                 Run(f.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))   '取消，再只勾第一筆
                 Run(f, "gvOrder_CellClick", f.gvOrder, New DataGridViewCellEventArgs(0, 0))
+                f.gvP.CurrentCell = f.gvP.Rows(0).Cells("商品代碼")
+                Run(f, "gvP_CellContentClick", f.gvP, New DataGridViewCellEventArgs(0, -1))   '點「刪」的欄名不刪明細
+                Assert.Equal(2, f.gvP.Rows.Count)
                 f.btnAdd.PerformClick()
 
                 Assert.Contains(d.Messages, Function(m) m.Contains("匯入成功，共產生 1 張訂單"))
@@ -329,6 +332,32 @@ Public Class ShopeeOrderApiTests
                 清除()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub V2_蝦皮折扣_C不除外蝦皮折扣_D除外()
+        '單4：2×350 + 運費 38，蝦幣 5；加上蝦皮折扣 20，顧客付 713
+        Dim p As String = IO.Path.Combine(Fun_Days.ini_get("StandIn", "DataFolder", ""), "shopee", "10001", "orders.json")
+        Dim json As String = IO.File.ReadAllText(p)
+        IO.File.WriteAllText(p, json.Replace("""coins"": 5, ""shopee_discount"": 0", """coins"": 5, ""shopee_discount"": 20"))
+        Try
+            For Each c In {"C", "D"}
+                Using d As New Dialogs()
+                    Dim f As New frmCustOrderInput_API_V2
+                    f.Show()
+                    Application.DoEvents()
+                    f.ComboDown.SelectedValue = c
+                    取得(f, f.Day1, f.Day2, f.btnIn, "2026/12/13", "2026/12/14")
+                    Try
+                        Assert.Equal(If(c = "C", "-20", "0"), 值(f.gvOrder, 2, "折扣"))
+                    Finally
+                        f.Close()
+                    End Try
+                End Using
+            Next
+        Finally
+            IO.File.WriteAllText(p, json)
+        End Try
     End Sub
 
     <Fact>
