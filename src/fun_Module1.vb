@@ -177,6 +177,7 @@ Module fun_Module1
             cmd_ConfirmDB.objCmd.CommandText = AdoNm
             cmd_ConfirmDB.objAdapt.SelectCommand = cmd_ConfirmDB.objCmd
             cmd_ConfirmDB.objAdapt.Fill(dtTmp)
+            Dim AdoSel As String = AdoNm
             If dtTmp.Rows.Count <= 0 Then
                 Err.Description = "請先至畫面右方【API設定】" + vbCrLf2 + _
                     "輸入您的蝦皮商店ID" + vbCrLf2 + _
@@ -248,6 +249,17 @@ Module fun_Module1
                         cmd_ConfirmDB.objCmd.CommandText = AdoNm
                         cmd_ConfirmDB.objCmd.ExecuteNonQuery()
 
+                        ' The tokens are read again under the lock: when the caller it waited for
+                        ' has refreshed them, those are used, as its refresh token is spent now.
+                        dtTmp.Clear()
+                        cmd_ConfirmDB.objCmd.CommandText = AdoSel
+                        cmd_ConfirmDB.objAdapt.Fill(dtTmp)
+                        clientV2 = New ShopeeSdkV2.Client(by_partner_id, by_long平台帳號, by_appkey, Fun_Days.Trim(dtTmp.Rows(0)("access_token")),
+                            Fun_Days.Trim(dtTmp.Rows(0)("refresh_token")), Fun_App.CINT_X(dtTmp.Rows(0)("expire_in")), dtTmp.Rows(0)("access_token_time"))
+                        If Not clientV2.IsExpired Then
+                            cmd_ConfirmDB.objCmd.Transaction.Commit()
+                            Return True
+                        End If
 
                         resp2 = clientV2.RefreshAccessToken()
                         If resp2.access_token Is Nothing Then
