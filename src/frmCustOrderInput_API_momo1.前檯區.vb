@@ -242,12 +242,11 @@ Partial Public Class frmCustOrderInput_API_momo1
                     RestMaoney()
                     If gvOrder.CurrentRow IsNot Nothing Then CheckDetailData(gvOrder.CurrentRow.Index, False)
                 Case dtPCol蝦皮商品名稱
-                    Dim B2B_URL2 As String = "https://scm.momoshop.com.tw/manage/login.jsp"
+                    Dim B2B_URL2 As String = "https://www.momoshop.com.tw/goods/GoodsDetail.jsp?i_code="
 
 
-                    ' The product code and a trailing "/" are appended to the login address before
-                    ' it is opened.
-                    Call GetWeb(B2B_URL2 & Trim(gvP(dtPCol蝦皮商品代碼, e.RowIndex).Value) & "/", False)
+                    ' The momo product code is the i_code of its product page.
+                    Call GetWeb(B2B_URL2 & Trim(gvP(dtPCol蝦皮商品代碼, e.RowIndex).Value), False)
 
             End Select
 
