@@ -339,6 +339,8 @@ Public Class ShopeeOrderApiTests
         '單4：2×350 + 運費 38，蝦幣 5；加上蝦皮折扣 20，顧客付 713
         Dim p As String = IO.Path.Combine(Fun_Days.ini_get("StandIn", "DataFolder", ""), "shopee", "10001", "orders.json")
         Dim json As String = IO.File.ReadAllText(p)
+        Dim down As String = ""     '取得訂單時畫面會記下所選的折扣方式，測試後還原
+        Fun_Days.ini_rw("EZTooL_RpWork", "frmCustOrderInput_API_ComboDown", down, False)
         IO.File.WriteAllText(p, json.Replace("""coins"": 5, ""shopee_discount"": 0", """coins"": 5, ""shopee_discount"": 20"))
         Try
             For Each c In {"C", "D"}
@@ -357,6 +359,7 @@ Public Class ShopeeOrderApiTests
             Next
         Finally
             IO.File.WriteAllText(p, json)
+            Fun_Days.ini_rw("EZTooL_RpWork", "frmCustOrderInput_API_ComboDown", down, True)
         End Try
     End Sub
 
